@@ -1,0 +1,210 @@
+Imports System.ComponentModel
+Imports App.State2
+Imports DataAccess2
+
+Namespace App.Search
+    Partial Friend Class MainForm
+        Inherits Form
+
+        Private _cachedResults As Object = New Timing.TimestampRecord()
+        Private _lateBoundTarget As Object = New DateTimePicker()
+        Private _fromPicker As Object = New DateTimePicker()
+        Private _isDirty2 As Boolean = False
+
+        Private Sub HandleCalcKeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
+            If MyTextBox7.Text <> 0 Then
+                MyTextBox8.Text = Math.Round(MyTextBox7.Text * MyTextBox9.Text)
+                If MyTextBox5.Text = 0 Then
+                    MyTextBox10.Text = ""
+                Else
+                    MyTextBox10.Text = Math.Round(MyTextBox8.Text / MyTextBox5.Text, 4)
+                End If
+                If MyTextBox7.Text <> 0 And MyTextBox5.Text <> 0 Then
+                    If RadioButton1.Checked Then
+                        MyTextBox3.Text = Math.Round(MyTextBox8.Text / MyTextBox7.Text / MyTextBox5.Text, 4)
+                    ElseIf RadioButton2.Checked Then
+                        MyTextBox1.Text = Math.Round(MyTextBox8.Text / MyTextBox7.Text / MyTextBox5.Text, 4)
+                    Else
+                        MyTextBox6.Text = Math.Round(MyTextBox8.Text / MyTextBox7.Text / MyTextBox5.Text, 4)
+                    End If
+                End If
+            End If
+        End Sub
+
+        Private Sub HandleCalcKeyUp(ByVal sender As Object, ByVal e As KeyEventArgs)
+            If MyTextBox5.Text <> 0 Then
+                MyTextBox8.Text = Math.Round(MyTextBox5.Text * MyTextBox10.Text)
+                If MyTextBox7.Text = 0 Then
+                    MyTextBox9.Text = ""
+                Else
+                    MyTextBox9.Text = Math.Round(MyTextBox8.Text / MyTextBox7.Text, 4)
+                End If
+                If MyTextBox7.Text <> 0 And MyTextBox5.Text <> 0 Then
+                    If RadioButton1.Checked Then
+                        MyTextBox3.Text = Math.Round(MyTextBox8.Text / MyTextBox7.Text / MyTextBox5.Text, 4)
+                    ElseIf RadioButton2.Checked Then
+                        MyTextBox1.Text = Math.Round(MyTextBox8.Text / MyTextBox7.Text / MyTextBox5.Text, 4)
+                    Else
+                        MyTextBox6.Text = Math.Round(MyTextBox8.Text / MyTextBox7.Text / MyTextBox5.Text, 4)
+                    End If
+                End If
+            End If
+        End Sub
+
+        Private Sub HandleKeyUpReset(ByVal sender As Object, ByVal e As KeyEventArgs)
+            RecalculateTotals()
+        End Sub
+
+        Private Sub HandleLoad(ByVal sender As Object, ByVal e As EventArgs)
+            If RadioButton1.Checked Then
+                Label18.Text = ""
+            End If
+            RecalculateTotals()
+        End Sub
+
+        Private Sub HandleShown(ByVal sender As Object, ByVal e As EventArgs)
+            If RadioButton2.Checked Then
+                Label18.Text = ""
+            End If
+            RecalculateTotals()
+        End Sub
+
+        Private Sub HandleFormClosed(ByVal sender As Object, ByVal e As EventArgs)
+            If RadioButton3.Checked Then
+                Label18.Text = ""
+            End If
+            RecalculateTotals()
+        End Sub
+
+        Private Sub OnFromPickerEnter(ByVal sender As Object, ByVal e As EventArgs)
+            Label16.ForeColor = Color.White
+            Label16.BackColor = Color.FromArgb(81, 163, 255)
+        End Sub
+
+        Private Sub OnFromPickerLeave(ByVal sender As Object, ByVal e As EventArgs)
+            Label16.ForeColor = Color.White
+            Label16.BackColor = Color.FromArgb(51, 133, 255)
+        End Sub
+
+        Private Sub OnToPickerEnter(ByVal sender As Object, ByVal e As EventArgs)
+            lblSearch.ForeColor = Color.White
+            lblSearch.BackColor = Color.FromArgb(81, 163, 255)
+        End Sub
+
+        Private Sub OnToPickerLeave(ByVal sender As Object, ByVal e As EventArgs)
+            lblSearch.ForeColor = Color.White
+            lblSearch.BackColor = Color.FromArgb(51, 133, 255)
+        End Sub
+
+        Private Sub LoadSettingsFromDialog(ByVal sender As Object, ByVal e As EventArgs)
+            Dim dialog As New hb.DialogForm()
+            If dialog.ShowDialog() = DialogResult.OK Then
+                MyTextBox2.Text = CType(aj.AppContext.CurrentState, FormState).Title
+                MyTextBox4.Text = CType(aj.AppContext.CurrentState, FormState).Owner
+                MyTextBox5.Text = CType(aj.AppContext.CurrentState, FormState).Rating
+            End If
+        End Sub
+
+        Private Sub ProcessRecords(ByVal sender As Object, ByVal e As EventArgs)
+            Dim db As New ConnectionManager(fv.JobCatalog.JobMode.Query)
+            ApplyItem(db.MySqlClient, aj.AppContext.ConnectionString)
+            If IsReady(db) Then
+                Dim condition As String = ""
+                If Trim(MyTextBox2.Text) <> "" Then
+                    If condition <> "" Then
+                        condition = condition & "" & Trim(MyTextBox2.Text) & ""
+                    Else
+                        condition = "" & Trim(MyTextBox2.Text) & ""
+                    End If
+                End If
+                If Trim(MyTextBox4.Text) <> "" Then
+                    If condition <> "" Then
+                        condition = condition & "" & Trim(MyTextBox4.Text) & ""
+                    Else
+                        condition = "" & Trim(MyTextBox4.Text) & ""
+                    End If
+                End If
+                If Trim(MyComboBox1.Text) <> "" Then
+                    If condition <> "" Then
+                        condition = condition & "" & Trim(MyComboBox1.Text) & ""
+                    Else
+                        condition = "" & Trim(MyComboBox1.Text) & ""
+                    End If
+                End If
+                If Trim(MyComboBox2.Text) <> "" Then
+                    If condition <> "" Then
+                        condition = condition & "" & Trim(MyComboBox2.Text) & ""
+                    Else
+                        condition = "" & Trim(MyComboBox2.Text) & ""
+                    End If
+                End If
+                If Trim(MyComboBox3.Text) <> "" Then
+                    If condition <> "" Then
+                        condition = condition & "" & Trim(MyComboBox3.Text) & ""
+                    Else
+                        condition = "" & Trim(MyComboBox3.Text) & ""
+                    End If
+                End If
+                If Trim(MyComboBox4.Text) <> "" Then
+                    If condition <> "" Then
+                        condition = condition & "" & Trim(MyComboBox4.Text) & ""
+                    Else
+                        condition = "" & Trim(MyComboBox4.Text) & ""
+                    End If
+                End If
+                If condition <> "" Then
+                    condition = "" & condition
+                End If
+                Dim state As FormState = New FormState()
+                state = CType(ResolveStateOperation(condition, ReadDataValue(db)), FormState)
+                If state.Title <> "" Or state.Owner <> "" Then
+                    MyTextBox3.Text = state.Weight
+                    MyTextBox1.Text = state.Width
+                    MyTextBox6.Text = state.Height
+                    If MyTextBox5.Text = 0 Then
+                        MyTextBox5.Text = state.Rating
+                    End If
+                    MyTextBox2.Text = state.Title
+                    MyTextBox4.Text = state.Owner
+                End If
+            End If
+            IsDataEnabled(db)
+        End Sub
+
+        Public Sub New()
+            InitializeComponent()
+            _lateBoundTarget.Format = DateTimePickerFormat.Custom
+            _lateBoundTarget.CustomFormat = ""
+            _lateBoundTarget.Width = 155
+            ToolStrip1.Items.Insert(1, New ToolStripControlHost(CType(_lateBoundTarget, Control)))
+            _fromPicker.Format = DateTimePickerFormat.Custom
+            _fromPicker.CustomFormat = ""
+            _fromPicker.Width = 155
+            ToolStrip1.Items.Insert(3, New ToolStripControlHost(CType(_fromPicker, Control)))
+        End Sub
+
+        Private Sub HandleDoWork(ByVal sender As Object, ByVal e As DoWorkEventArgs)
+            Dim db As New ConnectionManager(fv.JobCatalog.JobMode.Query)
+            ApplyItem(db.MySqlClient, aj.AppContext.ConnectionString)
+            If IsReady(db) Then
+                Me.Invoke(New EventHandler(AddressOf OnDataTableChanged), New Object() {ExecuteValueResolution(CType(_lateBoundTarget, DateTimePicker), CType(_fromPicker, DateTimePicker), ReadDataValue(db))})
+            End If
+            IsDataEnabled(db)
+        End Sub
+
+        Private Sub HandleWorkCompleted(ByVal sender As Object, ByVal e As RunWorkerCompletedEventArgs)
+            _isDirty2 = True
+            SetTaskFlag(MyProgress1, False)
+            RefreshRowPositions()
+        End Sub
+
+        Private Sub OnTableRowChanged(ByVal sender As DataTable, ByVal e As EventArgs)
+            Try
+                DataGridView1.DataSource = Nothing
+                DataGridView1.Columns.Clear()
+            Catch ex As Exception
+            End Try
+            DataGridView1.DataSource = sender
+        End Sub
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace DataAccess2
+Partial Friend Class ConnectionManager
+
+End Class
+End Namespace
