@@ -93,7 +93,7 @@ Class DataReportForm
 
     Private Sub BackgroundWorker1_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles LoadWorker.DoWork
         Dim f As New DataAccess2.ConnectionManager(fv.JobCatalog.JobMode.Query)
-        f.MySqlClient.BuildConnectionString(aj.AppContext.fqt)
+        f.MySqlClient.BuildConnectionString(aj.AppContext.UserConnectionArgs)
         Dim upd As Boolean = f.TestConnection
         If upd Then
             ' DoWork runs off the UI thread, so the grid is bound through Invoke. If the

@@ -28,7 +28,7 @@ Friend Class MainForm
         Me.KeyPreview = True
         Me.MyProgress1.SetTarget(Me.Panel2)
         Me.MyTextBox1.Text = initialText
-        aj.AppContext.frd = New App.Models2.SessionState
+        aj.AppContext.CurrentSession = New App.Models2.SessionState
         queryKey = Localization.StringTable.acbo(51972) & Me.MyTextBox1.Text.Trim() & Localization.StringTable.acbo(51694)
         BackgroundWorker1.WorkerReportsProgress = True
         BackgroundWorker1.WorkerSupportsCancellation = True
@@ -60,7 +60,7 @@ Friend Class MainForm
                 item.Suffix = CStr(DataGridView1.Rows(rowIndex).Cells(2).Value)
                 ischanxin = (item.Suffix <> "")
                 If ischanxin = True Then
-                    aj.AppContext.frd = item
+                    aj.AppContext.CurrentSession = item
                     Me.Close()
                 End If
             End If
@@ -80,7 +80,7 @@ Friend Class MainForm
             item.Suffix = CStr(DataGridView1.Rows(rowIndex).Cells(2).Value)
             ischanxin = (item.Suffix <> "")
             If ischanxin = True Then
-                aj.AppContext.frd = item
+                aj.AppContext.CurrentSession = item
                 Me.Close()
             End If
         Catch ex As Exception
@@ -146,7 +146,7 @@ Friend Class MainForm
 
     Private Sub BackgroundWorker1_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
         Dim d As New DataAccess2.ConnectionManager(fv.JobCatalog.JobMode.Query)
-        d.MySqlClient.BuildConnectionString(aj.AppContext.fqt)
+        d.MySqlClient.BuildConnectionString(aj.AppContext.UserConnectionArgs)
         Dim connected As Boolean = d.TestConnection()
         If connected Then
             Me.Invoke(New EventHandler(AddressOf ShowTable), New Object() {App.Data2.DataAccess5.QueryTableWithKey(queryKey, d.GetMySqlConnection())})

@@ -171,7 +171,7 @@ Class ReportGridForm
     Private Sub BackgroundWorker1_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
 
         Dim speedCalculator As New DataAccess2.ConnectionManager(JobCatalog.JobMode.ThreeDaysWayBill)
-        speedCalculator.MySqlClient.BuildConnectionString(AppContext.ConnectionArgs)
+        speedCalculator.MySqlClient.BuildConnectionString(aj.AppContext.UserConnectionArgs)
         If speedCalculator.TestConnection() Then
             ' Grid binding must happen on the UI thread, hence Invoke. The table is bound before
             ' the header record is fetched.

@@ -129,15 +129,15 @@ Partial Friend Class MainForm
         If ShowModal(dialog) = DialogResult.OK Then
             ' The fields change only on OK. CType throws if frb holds something other than a
             ' FormState.
-            SetTextBoxText(ReadTextBox2(Me), CType(aj.AppContext.frb, FormState).Title)
-            SetTextBoxText(ReadTextBox4(Me), CType(aj.AppContext.frb, FormState).Owner)
-            SetTextBoxText(ReadTextBox5(Me), FormatNumber(CType(aj.AppContext.frb, FormState).Rating))
+            SetTextBoxText(ReadTextBox2(Me), CType(aj.AppContext.CurrentState, FormState).Title)
+            SetTextBoxText(ReadTextBox4(Me), CType(aj.AppContext.CurrentState, FormState).Owner)
+            SetTextBoxText(ReadTextBox5(Me), FormatNumber(CType(aj.AppContext.CurrentState, FormState).Rating))
         End If
     End Sub
 
     Private Sub BuildFilterQuery(sender As Object, e As EventArgs)
         Dim connection As ConnectionManager = New ConnectionManager(fv.JobCatalog.JobMode.Query)
-        ApplyDocument(connection.MySqlClient, aj.AppContext.fqt)
+        ApplyDocument(connection.MySqlClient, aj.AppContext.UserConnectionArgs)
         If CheckEntryValid(connection) Then
             Dim filter As String = ""
             ' Each criterion is added only when its trimmed text is not blank. The text goes
@@ -213,7 +213,7 @@ Partial Friend Class MainForm
 
     Private Sub OnLoadDataWork(sender As Object, e As DoWorkEventArgs)
         Dim connection As ConnectionManager = New ConnectionManager(fv.JobCatalog.JobMode.Query)
-        ApplyDocument(connection.MySqlClient, aj.AppContext.fqt)
+        ApplyDocument(connection.MySqlClient, aj.AppContext.UserConnectionArgs)
         If CheckEntryValid(connection) Then
             ' The table is built on the worker thread and handed to OnTableChanged through
             ' InvokeOnControl, not bound to the grid here.

@@ -152,7 +152,7 @@ Partial Friend Class MainForm
         If CType(_currentRecord, hr.BoardRecord).EntryNo = MyTextBox14.Text Then
             record.EntryDate = CDate(Format(CType(_currentRecord, hr.BoardRecord).EntryDate, StringTable.GetString(6240)))
         Else
-            record.EntryDate = CDate(Format(aj.AppContext.CurrentDate, StringTable.GetString(6240)))
+            record.EntryDate = CDate(Format(aj.AppContext.CurrentTime, StringTable.GetString(6240)))
         End If
         record.EntryNo = MyTextBox14.Text
         record.Item2 = TextBox2.Text
@@ -220,7 +220,7 @@ Partial Friend Class MainForm
             Dim dialog As New ConfirmationDialog(StringTable.GetString(58664) & record.EntryNo, StringTable.GetString(13930))
             If dialog.ShowDialog() = DialogResult.OK Then
                 Dim manager As New ConnectionManager(fv.JobCatalog.JobMode.Lookup)
-                ApplyDocument(manager.MySqlClient, aj.AppContext.CurrentDocument)
+                ApplyDocument(manager.MySqlClient, aj.AppContext.UserConnectionArgs)
                 If CheckEntryValid(manager) Then
                     ' The save only goes ahead when the entered number matches the value read back
                     ' through the manager.

@@ -28,7 +28,7 @@ Namespace Hardware
             ' 14 below overwrites the blank value.
             ShowRecordInControls(New BoardRecord())
             Dim connection As New ConnectionManager(JobCatalog.JobMode.Hardware)
-            ApplyDocument(connection.MySqlClient, aj.AppContext.fqt)
+            ApplyDocument(connection.MySqlClient, aj.AppContext.UserConnectionArgs)
             Dim ok As Boolean = CheckEntryValid(connection)
             If ok Then
                 SetTextBoxText(GetMyTextBox14(Me), ReadValue(GetEntryValue(connection)))
@@ -46,7 +46,7 @@ Namespace Hardware
         ''' </summary>
         Private Sub OnSaveClicked(ByVal sender As Object, ByVal e As EventArgs)
             Dim connection As New ConnectionManager(JobCatalog.JobMode.Hardware)
-            ApplyDocument(connection.MySqlClient, aj.AppContext.fqt)
+            ApplyDocument(connection.MySqlClient, aj.AppContext.UserConnectionArgs)
             Dim ok As Boolean = CheckEntryValid(connection)
             If ok Then
                 If _isLoaded Then
@@ -116,7 +116,7 @@ Namespace Hardware
         Private Sub OnMouseSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
             Try
                 Dim connection As New ConnectionManager(JobCatalog.JobMode.Hardware)
-                ApplyDocument(connection.MySqlClient, aj.AppContext.fqt)
+                ApplyDocument(connection.MySqlClient, aj.AppContext.UserConnectionArgs)
                 Dim ok As Boolean = CheckEntryValid(connection)
                 If ok Then
                     Dim rowIndex As Long = -1
@@ -230,7 +230,7 @@ Namespace Hardware
             SetToolStripItemEnabled(GetToolStripButton3(Me), True)
             ShowRecordInControls(record)
             Dim connection As New ConnectionManager(JobCatalog.JobMode.Hardware)
-            ApplyDocument(connection.MySqlClient, aj.AppContext.fqt)
+            ApplyDocument(connection.MySqlClient, aj.AppContext.UserConnectionArgs)
             Dim ok As Boolean = CheckEntryValid(connection)
             If ok Then
                 ' Box 14 is only filled when the entry check passes. Otherwise it keeps whatever
@@ -244,24 +244,24 @@ Namespace Hardware
 
         Private Sub OnFormLoaded(ByVal sender As Object, ByVal e As EventArgs)
             ' The box text is passed to the viewer, and the result is read from the shared
-            ' AppContext.frd once the modal window closes.
+            ' AppContext.CurrentSession once the modal window closes.
             Dim viewer As New DataViewer.MainForm(DirectCast(GetTextBoxText(GetMyTextBox11(Me)), String))
             ShowModal(viewer)
-            Dim hasSuffix As Boolean = CompareText(DirectCast(aj.AppContext.frd, SessionState).Suffix, "", False) <> 0
+            Dim hasSuffix As Boolean = CompareText(DirectCast(aj.AppContext.CurrentSession, SessionState).Suffix, "", False) <> 0
             ' An empty Suffix leaves the text box as it was.
             If hasSuffix Then
-                SetTextBoxText(GetMyTextBox11(Me), DirectCast(aj.AppContext.frd, SessionState).Suffix)
+                SetTextBoxText(GetMyTextBox11(Me), DirectCast(aj.AppContext.CurrentSession, SessionState).Suffix)
             End If
         End Sub
 
         Private Sub OnDetailsLoaded(ByVal sender As Object, ByVal e As EventArgs)
             Dim details As New App.Views.MainForm(DirectCast(GetTextBoxText(GetMyTextBox12(Me)), String))
             ShowModal(details)
-            ' The result comes back through AppContext.frc, not from the form. An empty FirstValue
+            ' The result comes back through AppContext.CurrentConfig, not from the form. An empty FirstValue
             ' leaves box 12 as it was.
-            Dim hasValue As Boolean = CompareText(DirectCast(aj.AppContext.frc, ConfigRecord).FirstValue, "", False) <> 0
+            Dim hasValue As Boolean = CompareText(DirectCast(aj.AppContext.CurrentConfig, ConfigRecord).FirstValue, "", False) <> 0
             If hasValue Then
-                SetTextBoxText(GetMyTextBox12(Me), DirectCast(aj.AppContext.frc, ConfigRecord).FirstValue)
+                SetTextBoxText(GetMyTextBox12(Me), DirectCast(aj.AppContext.CurrentConfig, ConfigRecord).FirstValue)
             End If
         End Sub
 

@@ -25,11 +25,11 @@ Class RegistrationForm
             Dim find As Boolean = _captchaText.ToLower() = MyTextBox5.Text.Trim().ToLower() '获取判断结果
             If find Then
                 Dim conn As New DataAccess2.ConnectionManager(fv.JobCatalog.JobMode.Register)
-                conn.MySqlClient.BuildConnectionString(aj.AppContext.ConnectionArgs)
+                conn.MySqlClient.BuildConnectionString(aj.AppContext.DefaultConnectionArgs)
                 Dim connected As Boolean = conn.TestConnection()
                 If connected Then
                     Dim count As Long = 0
-                    count = bd.ValueComparer.CountRegistrations(aj.AppContext.MachineCode, conn.GetMySqlConnection())
+                    count = bd.ValueComparer.CountRegistrations(aj.AppContext.MachineId, conn.GetMySqlConnection())
                     Dim limitReached As Boolean = count >= 3
                     If limitReached Then
                         Dim limitForm As New App.TitleBar.BorderlessForm("", "")
@@ -41,7 +41,7 @@ Class RegistrationForm
                         Exit Sub
                     End If
 
-                    Dim exists As Boolean = bd.ValueComparer.IsRegistered(aj.AppContext.Encrypt(MyTextBox1.Text.Trim(), MyTextBox1.Text.Trim()), conn.GetMySqlConnection())
+                    Dim exists As Boolean = bd.ValueComparer.IsRegistered(aj.AppContext.CombineValues(MyTextBox1.Text.Trim(), MyTextBox1.Text.Trim()), conn.GetMySqlConnection())
                     If exists Then
                         Dim existsForm As New App.TitleBar.BorderlessForm("", "")
                         existsForm.TopMost = True
@@ -163,7 +163,7 @@ Class RegistrationForm
         Try
             Dim MobileText As String = App.Hashing.FileHasher.ComputeStringHash(Me.MyTextBox1.Text)
             MobileText = MobileText.Replace("-", "")
-            resultText = Servicephp.BSService.Module1.ws.add(Me.MyTextBox1.Text & "" & MobileText & "" & aj.AppContext.Encrypt(Me.MyTextBox1.Text, Me.MyTextBox1.Text) & "" & registerDate & "" & Me.MyTextBox3.Text.Trim() & "" & aj.AppContext.Encrypt(Me.MyTextBox3.Text, Me.MyTextBox3.Text) & "" & aj.AppContext.MachineCode & "" & aj.AppContext.Encrypt(Me.MyTextBox1.Text, ""), "")
+            resultText = Servicephp.BSService.Module1.ws.add(Me.MyTextBox1.Text & "" & MobileText & "" & aj.AppContext.CombineValues(Me.MyTextBox1.Text, Me.MyTextBox1.Text) & "" & registerDate & "" & Me.MyTextBox3.Text.Trim() & "" & aj.AppContext.CombineValues(Me.MyTextBox3.Text, Me.MyTextBox3.Text) & "" & aj.AppContext.MachineId & "" & aj.AppContext.CombineValues(Me.MyTextBox1.Text, ""), "")
             responds = resultText
         Catch ex As Exception
             responds = "再获取一个试试"

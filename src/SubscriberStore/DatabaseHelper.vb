@@ -6,7 +6,7 @@ Class DatabaseHelper
         Dim s As String
         Dim tableName As String
         Dim ds As DataTable
-        Dim sql As MySql.Data.MySqlClient.MySqlConnection = aj.AppContext.fqr.GetMySqlConnection()
+        Dim sql As MySql.Data.MySqlClient.MySqlConnection = aj.AppContext.ConnectionManager.GetMySqlConnection()
         s = StringTable.acbo(17134) & Format(CType(startPicker, DateTimePicker).Value, StringTable.acbo(6240)) & StringTable.acbo(15610) & Format(CType(endPicker, DateTimePicker).Value, StringTable.acbo(6240)) & StringTable.acbo(11528)
         tableName = StringTable.acbo(15628)
         ds = FillTableFromQuery(s, tableName, sql)
@@ -38,7 +38,7 @@ Class DatabaseHelper
         Dim ifcg As Boolean
         Dim bool As Boolean
         s = StringTable.acbo(17258) & CStr(ShouJiHao) & StringTable.acbo(11528)
-        sql = aj.AppContext.fqr.GetMySqlConnection()
+        sql = aj.AppContext.ConnectionManager.GetMySqlConnection()
         cmd = New MySql.Data.MySqlClient.MySqlCommand(s, sql)
         dr = cmd.ExecuteReader()
         bool = dr.Read()
@@ -61,7 +61,7 @@ Class DatabaseHelper
         Dim mu As New ba.Subscriber()
         Dim bool As Boolean
         s = StringTable.acbo(17332) & CStr(ShouJiHao) & StringTable.acbo(11528)
-        sql = aj.AppContext.fqr.GetMySqlConnection()
+        sql = aj.AppContext.ConnectionManager.GetMySqlConnection()
         cmd = New MySql.Data.MySqlClient.MySqlCommand(s, sql)
         dr = cmd.ExecuteReader()
         bool = dr.Read()
@@ -84,7 +84,7 @@ Class DatabaseHelper
         Dim ifcg As Boolean
         Dim sql As MySql.Data.MySqlClient.MySqlConnection
         s = StringTable.acbo(17778) & CStr(valuecs) & StringTable.acbo(11528)
-        sql = aj.AppContext.fqr.GetMySqlConnection()
+        sql = aj.AppContext.ConnectionManager.GetMySqlConnection()
         cmd = New MySql.Data.MySqlClient.MySqlCommand(s, sql)
 
         If cmd.ExecuteNonQuery > 0 Then
@@ -103,7 +103,7 @@ Class DatabaseHelper
         Dim cmd As MySql.Data.MySqlClient.MySqlCommand
         Dim ifcg As Boolean
         Dim params() As MySql.Data.MySqlClient.MySqlParameter
-        Dim sql As MySql.Data.MySqlClient.MySqlConnection = aj.AppContext.fqr.GetMySqlConnection()
+        Dim sql As MySql.Data.MySqlClient.MySqlConnection = aj.AppContext.ConnectionManager.GetMySqlConnection()
 
 
         s = StringTable.acbo(17630)
@@ -139,7 +139,7 @@ Class DatabaseHelper
         Dim cmd As MySql.Data.MySqlClient.MySqlCommand
         Dim ifcg As Boolean
         Dim params() As MySql.Data.MySqlClient.MySqlParameter
-        Dim sql As MySql.Data.MySqlClient.MySqlConnection = aj.AppContext.fqr.GetMySqlConnection()
+        Dim sql As MySql.Data.MySqlClient.MySqlConnection = aj.AppContext.ConnectionManager.GetMySqlConnection()
         s = StringTable.acbo(17440)
         params = New MySql.Data.MySqlClient.MySqlParameter() {New MySql.Data.MySqlClient.MySqlParameter(StringTable.acbo(17580), MySql.Data.MySqlClient.MySqlDbType.DateTime), _
                                             New MySql.Data.MySqlClient.MySqlParameter(StringTable.acbo(17594), MySql.Data.MySqlClient.MySqlDbType.VarChar), _

@@ -105,7 +105,7 @@ Partial Friend Class RegistrationForm
             If CStr(CaptchaText).ToLower = MyTextBox5.Text.Trim.ToLower Then
                 strReg = ""
                 Try
-                    strReg = Servicephp.BSService.Module1.ws.add(aj.AppContext.fqi & ib.StringTable.acbo(21230) & aj.AppContext.fqj & ib.StringTable.acbo(21230) & MyTextBox1.Text.Trim & ib.StringTable.acbo(21230) & MyTextBox3.Text.Trim & ib.StringTable.acbo(21230) & aj.AppContext.fru(MyTextBox1.Text.Trim, MyTextBox1.Text.Trim) & ib.StringTable.acbo(21230) & aj.AppContext.fru(MyTextBox3.Text.Trim, MyTextBox3.Text.Trim) & ib.StringTable.acbo(51034) & aj.AppContext.fql, ib.StringTable.acbo(51056))
+                    strReg = Servicephp.BSService.Module1.ws.add(aj.AppContext.AccountInput & ib.StringTable.acbo(21230) & aj.AppContext.fqj & ib.StringTable.acbo(21230) & MyTextBox1.Text.Trim & ib.StringTable.acbo(21230) & MyTextBox3.Text.Trim & ib.StringTable.acbo(21230) & aj.AppContext.CombineValues(MyTextBox1.Text.Trim, MyTextBox1.Text.Trim) & ib.StringTable.acbo(21230) & aj.AppContext.CombineValues(MyTextBox3.Text.Trim, MyTextBox3.Text.Trim) & ib.StringTable.acbo(51034) & aj.AppContext.fql, ib.StringTable.acbo(51056))
                 Catch myerror As Exception
                     ' Any service exception becomes a fixed message shown to the user.
                     strReg = ib.StringTable.acbo(51084)
@@ -115,7 +115,7 @@ Partial Friend Class RegistrationForm
                 ' Login data is saved and the form closes only on an exact match with the success
                 ' reply.
                 If strReg = ib.StringTable.acbo(51096) Then
-                    aj.AppContext.fqt.tbb(aj.AppContext.fsc(aj.AppContext.fqi), aj.AppContext.fsc(MyTextBox3.Text.Trim))
+                    aj.AppContext.UserConnectionArgs.SetCredentials(aj.AppContext.NormalizeText(aj.AppContext.AccountInput), aj.AppContext.NormalizeText(MyTextBox3.Text.Trim))
                     Me.Close()
                 End If
                 ' Every attempt, passed or failed, gets a new captcha, so a solved one is never

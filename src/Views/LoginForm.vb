@@ -220,7 +220,7 @@ Friend Class LoginForm
         ' The server time is read right after the test. It is the clock the 30-second rule uses.
         ' On failure the previous value is kept, because the ByRef argument is only assigned on
         ' success.
-        ReadServerTime(aj.AppContext.ServerTime, _connectionManager.GetMySqlConnection())
+        ReadServerTime(aj.AppContext.CurrentTime, _connectionManager.GetMySqlConnection())
     End Sub
 
     Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
@@ -360,7 +360,7 @@ Friend Class LoginForm
         Ams.MySqlClient.BuildConnectionString(aj.AppContext.UserConnectionArgs)
         If Ams.TestConnection() Then
             _loginConnected = True
-            ReadServerTime(aj.AppContext.ServerTime, Ams.GetMySqlConnection())
+            ReadServerTime(aj.AppContext.CurrentTime, Ams.GetMySqlConnection())
         Else
             _loginConnected = False
         End If
@@ -399,7 +399,7 @@ Friend Class LoginForm
                         ' seconds of the server time. With a last login at 10:00:00, a server time
                         ' of 10:00:25 is refused and 10:00:31 is let through. The check uses the
                         ' database clock, not the local one.
-                        If DateTime.Compare(lastLoginTime.AddSeconds(30), aj.AppContext.ServerTime) >= 0 Then
+                        If DateTime.Compare(lastLoginTime.AddSeconds(30), aj.AppContext.CurrentTime) >= 0 Then
                             ShowPopup(Localization.StringTable.GetString(15108))
                             _captchaText = CreateValidateCode(4)
                             GetDynamicPassword(_captchaText)
@@ -413,12 +413,12 @@ Friend Class LoginForm
                     ' Otherwise a new record binds the account to this machine, stamped with the
                     ' server time.
                     If az.LicenseService.VerifyAccount(aj.AppContext.AccountName, Ams.GetMySqlConnection()) Then
-                        az.LicenseService.ValidateLicense(aj.AppContext.AccountName, aj.AppContext.MachineId, aj.AppContext.ServerTime, Ams.GetMySqlConnection())
+                        az.LicenseService.ValidateLicense(aj.AppContext.AccountName, aj.AppContext.MachineId, aj.AppContext.CurrentTime, Ams.GetMySqlConnection())
                     Else
                         Dim newProfile As New App.Profiles.AccountProfile()
                         newProfile.ZhangHao = aj.AppContext.AccountName
                         newProfile.DianNaoShiBieMa = aj.AppContext.MachineId
-                        newProfile.DianNaoRiQi = Format(aj.AppContext.ServerTime, Localization.StringTable.GetString(6240))
+                        newProfile.DianNaoRiQi = Format(aj.AppContext.CurrentTime, Localization.StringTable.GetString(6240))
                         az.LicenseService.SaveRecord(newProfile, Ams.GetMySqlConnection())
                     End If
                     ' The main window is shown before this form closes.

@@ -57,7 +57,7 @@ Partial Class DashboardForm
         LoadingCircle1.Active = True
         ' The range starts seven days before the work date because the worker adds one day before
         ' each query. For work date 10, the first queried day is the 4th and the last is the 10th.
-        tmpdt = CDate(Format(aj.AppContext.WorkDate, ""))
+        tmpdt = CDate(Format(aj.AppContext.CurrentTime, ""))
         startDate = CDate(tmpdt & " 0:0:0")
         endDate = CDate(tmpdt & " 23:59:59")
         startDate = startDate.AddDays(-7)
@@ -84,7 +84,7 @@ Partial Class DashboardForm
         Dim jc As Integer
         Dim csp As DataAccess2.ConnectionManager
         csp = New DataAccess2.ConnectionManager(fv.JobCatalog.JobMode.LocalModel)
-        csp.MySqlClient.BuildConnectionString(aj.AppContext.ConnectionArgs)
+        csp.MySqlClient.BuildConnectionString(aj.AppContext.UserConnectionArgs)
         csp.TestConnection()
         rt = New App.Metrics.MetricsSnapshot
         ''按天加载

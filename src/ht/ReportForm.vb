@@ -105,7 +105,7 @@ Partial Class ReportForm
         Dim nowd As Boolean
 
         getd = New DataAccess2.ConnectionManager(2)
-        getd.MySqlClient.BuildConnectionString(aj.AppContext.fqt)
+        getd.MySqlClient.BuildConnectionString(aj.AppContext.UserConnectionArgs)
         nowd = getd.TestConnection()
 
         If nowd = True Then
@@ -127,7 +127,7 @@ Partial Class ReportForm
         Dim nowd As Boolean
 
         getd = New DataAccess2.ConnectionManager(2)
-        getd.MySqlClient.BuildConnectionString(aj.AppContext.fqt)
+        getd.MySqlClient.BuildConnectionString(aj.AppContext.UserConnectionArgs)
         nowd = getd.TestConnection()
 
         If nowd = True Then
@@ -149,7 +149,7 @@ Partial Class ReportForm
         Dim nowd As Boolean
 
         getd = New DataAccess2.ConnectionManager(2)
-        getd.MySqlClient.BuildConnectionString(aj.AppContext.fqt)
+        getd.MySqlClient.BuildConnectionString(aj.AppContext.UserConnectionArgs)
         nowd = getd.TestConnection()
 
         If nowd = True Then

@@ -53,7 +53,7 @@ Friend Class ToolbarData
 
     Private Sub BackgroundWorker1_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
         Dim conn As New ConnectionManager(Global.fv.JobCatalog.JobMode.MySql)
-        conn.MySqlClient.BuildConnectionString(Global.aj.AppContext.fqt)
+        conn.MySqlClient.BuildConnectionString(Global.aj.AppContext.UserConnectionArgs)
         If conn.TestConnection() Then
             Me.Invoke(New EventHandler(AddressOf ShowData), New Object() {DataQueries.GetTableByDateRange(dtpStart, dtpEnd, conn.GetMySqlConnection())})
         End If
@@ -121,7 +121,7 @@ Friend Class ToolbarData
 
     Private Sub BackgroundWorker2_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker2.DoWork
         Dim conn As New ConnectionManager(Global.fv.JobCatalog.JobMode.MySql)
-        conn.MySqlClient.BuildConnectionString(Global.aj.AppContext.fqt)
+        conn.MySqlClient.BuildConnectionString(Global.aj.AppContext.UserConnectionArgs)
         If conn.TestConnection() Then
             Me.Invoke(New EventHandler(AddressOf ShowData), New Object() {DataQueries.GetTableByFilter(MySheetNewName, conn.GetMySqlConnection())})
         End If
@@ -199,7 +199,7 @@ Friend Class ToolbarData
 
     Private Sub BackgroundWorker3_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker3.DoWork
         Dim conn As New ConnectionManager(Global.fv.JobCatalog.JobMode.MySql)
-        conn.MySqlClient.BuildConnectionString(Global.aj.AppContext.fqt)
+        conn.MySqlClient.BuildConnectionString(Global.aj.AppContext.UserConnectionArgs)
         If conn.TestConnection() Then
             Me.Invoke(New EventHandler(AddressOf ShowData), New Object() {DataQueries.GetTableByKey(filterSql, conn.GetMySqlConnection())})
         End If

@@ -11,7 +11,7 @@ Partial Class MainForm
         Dim state As FormState
 
         client = New ConnectionManager(JobCatalog.JobMode.Query)
-        RunCommand(client.MySqlClient, AppContext.CommandText)
+        RunCommand(client.MySqlClient, aj.AppContext.UserConnectionArgs)
         If HasPendingWork(client) Then
             query = ""
             If CompareStrings(TrimText(GetTextBoxText(ReadMyTextBox2(Me))), "", False) <> 0 Then

@@ -11,7 +11,7 @@ Namespace App.Directions
             ' RecordDate does not come straight from the current time. The time is first written
             ' out with the table's format string and then read back, so the record keeps only what
             ' that format string preserves.
-            record.RecordDate = ToDateValue(FormatValue(AppContext.CurrentTime, StringTable.GetString(6240)))
+            record.RecordDate = ToDateValue(FormatValue(aj.AppContext.CurrentTime, StringTable.GetString(6240)))
             record.TextBox2Text = GetTextBoxText(Me.MyTextBox2)
             record.TextBox4Text = GetTextBoxText(Me.MyTextBox4)
             record.TextBox5Value = ParseValue(GetTextBoxText(Me.MyTextBox5))

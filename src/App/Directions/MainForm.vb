@@ -16,7 +16,7 @@ Partial Class MainForm
 
     Private Sub HandleFormLoad(ByVal sender As Object, ByVal e As EventArgs)
         ' Each load replaces the shared FormState with a fresh one.
-        aj.AppContext.frb = New App.State2.FormState()
+        aj.AppContext.CurrentState = New App.State2.FormState()
         ' Progress and cancellation are switched on before the worker is started.
         SetWorkerReportsProgress(GetDesignerInstance(Me), True)
         SetWorkerSupportsCancellation(GetDesignerInstance(Me), True)

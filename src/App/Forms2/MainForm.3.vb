@@ -20,7 +20,7 @@ Partial Friend Class MainForm
             Dim confirm As ConfirmationDialog = New ConfirmationDialog(StringTable.GetString(50406), StringTable.GetString(13930))
             If ShowFormDialog(confirm) = DialogResult.OK Then
                 Dim manager As ConnectionManager = New ConnectionManager(fv.JobCatalog.JobMode.Orders)
-                ProcessTransformWith(manager.MySqlClient, aj.AppContext.ConnectionString)
+                ProcessTransformWith(manager.MySqlClient, aj.AppContext.UserConnectionArgs)
                 QueryCheckSourceFirst(manager)
 
                 If RunTsrRule(current.Title, current.Owner, current.Note, current.Label, current.Source, current.Description, QueryCheckSourceObject(manager)) Then
@@ -86,7 +86,7 @@ Partial Friend Class MainForm
 
     Private Sub HandleSaveClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim manager As ConnectionManager = New ConnectionManager(fv.JobCatalog.JobMode.Orders)
-        ProcessTransformWith(manager.MySqlClient, aj.AppContext.ConnectionString)
+        ProcessTransformWith(manager.MySqlClient, aj.AppContext.UserConnectionArgs)
         QueryCheckSourceFirst(manager)
 
         ' IsBusy True means the fields hold a new entry (set by Cancel), False means an existing
@@ -168,7 +168,7 @@ Partial Friend Class MainForm
 
     Private Sub RunQueryInBackground(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
         Dim manager As ConnectionManager = New ConnectionManager(fv.JobCatalog.JobMode.Orders)
-        ProcessTransformWith(manager.MySqlClient, aj.AppContext.ConnectionString)
+        ProcessTransformWith(manager.MySqlClient, aj.AppContext.UserConnectionArgs)
         QueryCheckSourceFirst(manager)
 
         ' These are reset before every background run, so each reload requests with Mode 1 and

@@ -18,7 +18,7 @@ Namespace App.Forms3
             Else
                 ' The comparison is case-sensitive (ignoreCase is False), so codes differing only
                 ' in letter case also count as a mismatch.
-                If CompareStrings(GetMachineCode(_dataSet), aj.AppContext.MachineCode, False) <> 0 Then
+                If CompareStrings(GetMachineCode(_dataSet), aj.AppContext.MachineId, False) <> 0 Then
                     ' The timer is stopped before the modal dialog so it cannot fire again while
                     ' the message is open and the program is closing.
                     SetTimerEnabled(ReadStartupValue(Me), False)
@@ -36,7 +36,7 @@ Namespace App.Forms3
                     expiryDate = ToDateValue(FormatValue(ParseDateTime(GetExpiryDate(_connectionInfo)), ib.StringTable.GetString(6240)))
                     ' Only a current date strictly later than the expiry counts as expired. An
                     ' equal value still passes.
-                    If CompareDates(aj.AppContext.CurrentDate, expiryDate) > 0 Then
+                    If CompareDates(aj.AppContext.CurrentTime, expiryDate) > 0 Then
                         _isBusy = True
                         ' With _isRunning set, expiry ends the program. Otherwise the detail
                         ' dialog is shown and the program carries on.

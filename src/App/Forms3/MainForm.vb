@@ -119,7 +119,7 @@ Namespace App.Forms3
             '开启系统时间,每个窗体是这一个时间 2015年6月22日
             SetTimerEnabled(ReadSessionState(Me), True)
             SetItemText(GetStatusLabel1(Me), ConcatText(Localization.StringTable.GetString(6150), aj.AppContext.CurrentTime.ToString()))
-            ProcessItem(CType(_connection, DataAccess2.ConnectionManager).MySqlClient, aj.AppContext.ConnectionString)
+            ProcessItem(CType(_connection, DataAccess2.ConnectionManager).MySqlClient, aj.AppContext.UserConnectionArgs)
             SetTimerEnabled(ReadSessionState(Me), True)
             SetWorkerReportsProgress(ReadCacheValue(Me), True)
             SetWorkerSupportsCancellation(ReadCacheValue(Me), True)
@@ -184,7 +184,7 @@ Namespace App.Forms3
                     ' writes the copy back when the call returns. A successful read replaces the
                     ' local clock with the server time; a failed read writes back the same value.
                     LoadFreightData(aj.AppContext.CurrentTime, CType(GetCurrentRow(_connection), MySqlConnection))
-                    _connectionInfo = ResolveValue(aj.AppContext.UserAccount, GetCurrentRow(_connection))
+                    _connectionInfo = ResolveValue(aj.AppContext.AccountName, GetCurrentRow(_connection))
                 End If
             Catch ex As Exception
             End Try
@@ -248,9 +248,9 @@ Namespace App.Forms3
             ' Account data and the licence record are refreshed only after the server time has
             ' been read.
             If _isCancelled Then
-                ValidateDate(aj.AppContext.UserAccount, aj.AppContext.CurrentTime, GetCurrentRow(_connection))
-                _dataSet = VerifyCode(aj.AppContext.UserAccount, GetCurrentRow(_connection))
-                _connectionInfo = ResolveValue(aj.AppContext.UserAccount, GetCurrentRow(_connection))
+                ValidateDate(aj.AppContext.AccountName, aj.AppContext.CurrentTime, GetCurrentRow(_connection))
+                _dataSet = VerifyCode(aj.AppContext.AccountName, GetCurrentRow(_connection))
+                _connectionInfo = ResolveValue(aj.AppContext.AccountName, GetCurrentRow(_connection))
             End If
         End Sub
 #End Region

@@ -107,7 +107,7 @@ Namespace App.Search
 
         Private Sub ProcessRecords(ByVal sender As Object, ByVal e As EventArgs)
             Dim db As New ConnectionManager(fv.JobCatalog.JobMode.Query)
-            ApplyItem(db.MySqlClient, aj.AppContext.ConnectionString)
+            ApplyItem(db.MySqlClient, aj.AppContext.UserConnectionArgs)
             If IsReady(db) Then
                 Dim condition As String = ""
                 If Trim(MyTextBox2.Text) <> "" Then
@@ -185,7 +185,7 @@ Namespace App.Search
 
         Private Sub HandleDoWork(ByVal sender As Object, ByVal e As DoWorkEventArgs)
             Dim db As New ConnectionManager(fv.JobCatalog.JobMode.Query)
-            ApplyItem(db.MySqlClient, aj.AppContext.ConnectionString)
+            ApplyItem(db.MySqlClient, aj.AppContext.UserConnectionArgs)
             If IsReady(db) Then
                 Me.Invoke(New EventHandler(AddressOf OnDataTableChanged), New Object() {ExecuteValueResolution(CType(_lateBoundTarget, DateTimePicker), CType(_fromPicker, DateTimePicker), ReadDataValue(db))})
             End If

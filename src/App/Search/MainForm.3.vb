@@ -164,7 +164,7 @@ Namespace App.Search
             If isSameLabel Then
                 record.Timestamp = CDate(Format(CType(_cachedResults, TimestampRecord).Timestamp, StringTable.acbo(6240)))
             Else
-                record.Timestamp = CDate(Format(aj.AppContext.fqn, StringTable.acbo(6240)))
+                record.Timestamp = CDate(Format(aj.AppContext.CurrentTime, StringTable.acbo(6240)))
             End If
 
             record.Label = GetTextBoxText(GetMyTextBox14(Me))
@@ -250,7 +250,7 @@ Namespace App.Search
 
             ' The database is reached only after the user confirms.
             Dim connection As ConnectionManager = New ConnectionManager(fv.JobCatalog.JobMode.Query)
-            ApplyItem(connection.MySqlClient, aj.AppContext.fqt)
+            ApplyItem(connection.MySqlClient, aj.AppContext.UserConnectionArgs)
             Dim isReady As Boolean = IsReady(connection)
             If isReady Then
                 Dim isMatch As Boolean = IsYhcMatch(record.Label, ReadDataValue(connection))

@@ -29,7 +29,7 @@ Namespace App.Search
             ToolStripButton3.Enabled = True
             PopulateControls(New TimestampRecord())
             Dim conn As New ConnectionManager(JobMode.MySql)
-            ApplyItem(conn.MySqlClient, AppContext.ConnectionString)
+            ApplyItem(conn.MySqlClient, AppContext.UserConnectionArgs)
             Dim opened As Boolean = IsReady(conn)
             If opened Then
                 ' This text box is set only when the connection opens; otherwise it keeps its
@@ -41,7 +41,7 @@ Namespace App.Search
 
         Private Sub OnSaveClick2(sender As Object, e As EventArgs)
             Dim conn As New ConnectionManager(JobMode.MySql)
-            ApplyItem(conn.MySqlClient, AppContext.ConnectionString)
+            ApplyItem(conn.MySqlClient, AppContext.UserConnectionArgs)
             Dim opened As Boolean = IsReady(conn)
             If opened Then
                 ' When the flag is True the save inserts a new record, and when it is False the
@@ -123,7 +123,7 @@ Namespace App.Search
             ' form stays as it was.
             Try
                 Dim conn As New ConnectionManager(JobMode.MySql)
-                ApplyItem(conn.MySqlClient, AppContext.ConnectionString)
+                ApplyItem(conn.MySqlClient, AppContext.UserConnectionArgs)
                 Dim opened As Boolean = IsReady(conn)
                 If opened Then
                     Dim rowIndex As Long = -1
@@ -226,7 +226,7 @@ Namespace App.Search
             ToolStripButton3.Enabled = True
             PopulateControls(record)
             Dim conn As New ConnectionManager(JobMode.MySql)
-            ApplyItem(conn.MySqlClient, AppContext.ConnectionString)
+            ApplyItem(conn.MySqlClient, AppContext.UserConnectionArgs)
             Dim opened As Boolean = IsReady(conn)
             If opened Then
                 MyTextBox14.Text = ResolveYhd(ReadDataValue(conn))

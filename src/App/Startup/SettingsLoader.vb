@@ -38,7 +38,7 @@ Friend Class SettingsLoader
     ''' </summary>
     Public Shared Function LoadSettings() As Boolean
 
-        Dim blnEnabled As Boolean = aj.AppContext.fre
+        Dim blnEnabled As Boolean = aj.AppContext.AudioReady
         If Not blnEnabled Then
             Return False
         End If
@@ -89,7 +89,7 @@ Friend Class SettingsLoader
 
     Public Shared Function InitializeFirst() As Boolean
 
-        Dim blnEnabled As Boolean = aj.AppContext.fre
+        Dim blnEnabled As Boolean = aj.AppContext.AudioReady
         If Not blnEnabled Then
             Return False
         End If
@@ -106,7 +106,7 @@ Friend Class SettingsLoader
 
     Public Shared Function InitializeSecond() As Boolean
 
-        Dim blnEnabled As Boolean = aj.AppContext.fre
+        Dim blnEnabled As Boolean = aj.AppContext.AudioReady
         If Not blnEnabled Then
             Return False
         End If

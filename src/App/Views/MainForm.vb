@@ -54,7 +54,7 @@ Partial Friend Class MainForm
         MyTextBox1.Text = CStr(SearchText)
         ' The result is reset first, so closing without a pick leaves an empty record for the
         ' caller.
-        AppContext.frc = New App.Records.ConfigRecord
+        aj.AppContext.CurrentConfig = New App.Records.ConfigRecord
         ' The keyword is escaped because it is concatenated into a double-quoted LIKE literal.
         QuerySql = String.Concat("select * from product where (P_weight>0) and (P_name like ""%", MySqlHelper.EscapeString(MyTextBox1.Text.Trim), "%"") order by P_id ")
         BackgroundWorker1.WorkerReportsProgress = True
@@ -87,7 +87,7 @@ Partial Friend Class MainForm
                 ' An empty first cell marks the filler row, so nothing is returned and the form
                 ' stays open.
                 If reg.FirstValue <> "" Then
-                    AppContext.frc = reg
+                    aj.AppContext.CurrentConfig = reg
                     Me.Close()
                 End If
             End If
@@ -105,7 +105,7 @@ Partial Friend Class MainForm
             reg.ThirdValue = CStr(DataGridView1.Rows.Item(CInt(ids)).Cells(2).Value)
             reg.FourthValue = CStr(DataGridView1.Rows.Item(CInt(ids)).Cells(3).Value)
             If reg.FirstValue <> "" Then
-                AppContext.frc = reg
+                aj.AppContext.CurrentConfig = reg
                 Me.Close()
             End If
         Catch ex As Exception
@@ -237,7 +237,7 @@ Partial Friend Class MainForm
 
     Private Sub BackgroundWorker1_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
         Dim client As New DataAccess2.ConnectionManager(JobCatalog.JobMode.sqlunid)
-        client.MySqlClient.BuildConnectionString(AppContext.fqt)
+        client.MySqlClient.BuildConnectionString(aj.AppContext.UserConnectionArgs)
         If (client.TestConnection()) Then
             ' DoWork runs off the UI thread, so the table is bound through Invoke. SetGridRows
             ' takes the EventHandler shape and receives the table as sender. If the connection
