@@ -121,12 +121,12 @@ Class DataReportForm
         Try
             ' The indexes refer to the 20 columns built in InitializeGrid. If any field throws,
             ' the remaining headers are left unchanged.
-            Me.DataGridView2.Columns(4).HeaderText = CType(saveparams, hr.BoardRecord).yip.ToString()
-            Me.DataGridView2.Columns(11).HeaderText = CType(saveparams, hr.BoardRecord).yiw.ToString()
-            Me.DataGridView2.Columns(12).HeaderText = CType(saveparams, hr.BoardRecord).yix.ToString()
-            Me.DataGridView2.Columns(13).HeaderText = CType(saveparams, hr.BoardRecord).yiy.ToString()
-            Me.DataGridView2.Columns(14).HeaderText = CType(saveparams, hr.BoardRecord).yiz.ToString()
-            Me.DataGridView2.Columns(16).HeaderText = CType(saveparams, hr.BoardRecord).yjb.ToString()
+            Me.DataGridView2.Columns(4).HeaderText = CType(saveparams, hr.BoardRecord).Rate.ToString()
+            Me.DataGridView2.Columns(11).HeaderText = CType(saveparams, hr.BoardRecord).Weight.ToString()
+            Me.DataGridView2.Columns(12).HeaderText = CType(saveparams, hr.BoardRecord).Offset.ToString()
+            Me.DataGridView2.Columns(13).HeaderText = CType(saveparams, hr.BoardRecord).Ratio.ToString()
+            Me.DataGridView2.Columns(14).HeaderText = CType(saveparams, hr.BoardRecord).Scale.ToString()
+            Me.DataGridView2.Columns(16).HeaderText = CType(saveparams, hr.BoardRecord).Margin.ToString()
         Catch es As Exception
         End Try
     End Sub

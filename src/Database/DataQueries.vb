@@ -14,7 +14,7 @@ Namespace Database
             ' any time of day set on the pickers is dropped. Both arguments must be DateTimePicker
             ' controls, or the CType casts fail.
             sqltxt = "select * from phy_allOnly where phyDateTime>='" & Format(CType(startPicker, DateTimePicker).Value, "yyyy-MM-dd") & "' and phyDateTime<='" & Format(CType(endPicker, DateTimePicker).Value, "yyyy-MM-dd") & "'"
-            tableName = ""
+            tableName = "phy"
             Return FillTable(sqltxt, tableName, connection)
         End Function
 
@@ -24,7 +24,7 @@ Namespace Database
             ' A Nothing filter becomes an empty string. The value is escaped and then placed
             ' inside single quotes.
             sqltxt = "select * from phy where clientCode='" & MySqlHelper.EscapeString(If(CStr(filterValue), "")) & "'"
-            tableName = ""
+            tableName = "phy"
             Return FillTable(sqltxt, tableName, connection)
         End Function
 
@@ -34,7 +34,7 @@ Namespace Database
             ' sourceName is placed into the SQL unquoted and unescaped, so it must be a bare table
             ' or view name.
             sqltxt = "select * from " & sourceName
-            tableName = ""
+            tableName = "phy"
             Return FillTable(sqltxt, tableName, connection)
         End Function
 
@@ -107,28 +107,28 @@ Namespace Database
                 ' depends on the column order of table phy. Reordering or adding columns there
                 ' shifts every field. A NULL column fails the CLng, CDate, CStr or CDbl conversion
                 ' with InvalidCastException.
-                tmp1.yik = CLng(mydr.GetValue(0))
-                tmp1.yil = CDate(mydr.GetValue(1))
-                tmp1.yim = CStr(mydr.GetValue(2))
-                tmp1.yin = CStr(mydr.GetValue(3))
-                tmp1.yio = CStr(mydr.GetValue(4))
-                tmp1.yip = CDbl(mydr.GetValue(5))
-                tmp1.yiq = CStr(mydr.GetValue(6))
-                tmp1.yir = CStr(mydr.GetValue(7))
-                tmp1.yis = CStr(mydr.GetValue(8))
-                tmp1.yit = CStr(mydr.GetValue(9))
-                tmp1.yiu = CStr(mydr.GetValue(10))
-                tmp1.yiv = CStr(mydr.GetValue(11))
-                tmp1.yiw = CDbl(mydr.GetValue(12))
-                tmp1.yix = CDbl(mydr.GetValue(13))
-                tmp1.yiy = CDbl(mydr.GetValue(14))
-                tmp1.yiz = CDbl(mydr.GetValue(15))
-                tmp1.yja = CStr(mydr.GetValue(16))
-                tmp1.yjb = CDbl(mydr.GetValue(17))
-                tmp1.yjc = CDbl(mydr.GetValue(18))
-                tmp1.yjd = CDbl(mydr.GetValue(19))
+                tmp1.Sequence = CLng(mydr.GetValue(0))
+                tmp1.Timestamp = CDate(mydr.GetValue(1))
+                tmp1.Label = CStr(mydr.GetValue(2))
+                tmp1.Title = CStr(mydr.GetValue(3))
+                tmp1.Notes = CStr(mydr.GetValue(4))
+                tmp1.Rate = CDbl(mydr.GetValue(5))
+                tmp1.Source = CStr(mydr.GetValue(6))
+                tmp1.Target = CStr(mydr.GetValue(7))
+                tmp1.Owner = CStr(mydr.GetValue(8))
+                tmp1.Region = CStr(mydr.GetValue(9))
+                tmp1.Author = CStr(mydr.GetValue(10))
+                tmp1.Category = CStr(mydr.GetValue(11))
+                tmp1.Weight = CDbl(mydr.GetValue(12))
+                tmp1.Offset = CDbl(mydr.GetValue(13))
+                tmp1.Ratio = CDbl(mydr.GetValue(14))
+                tmp1.Scale = CDbl(mydr.GetValue(15))
+                tmp1.Kind = CStr(mydr.GetValue(16))
+                tmp1.Margin = CDbl(mydr.GetValue(17))
+                tmp1.Padding = CDbl(mydr.GetValue(18))
+                tmp1.Depth = CDbl(mydr.GetValue(19))
 
-                tmp1.yje = CStr(mydr.GetValue(20))
+                tmp1.Comment = CStr(mydr.GetValue(20))
                 mydr.Close()
                 Return tmp1
             Else
@@ -144,18 +144,18 @@ Namespace Database
             Dim params() As MySqlParameter
             Dim cmdd As MySqlCommand
 
-            ' phyCode is not in the column list, so yik is never written by an insert.
+            ' phyCode is not in the column list, so Sequence is never written by an insert.
             sqltxt = "insert into phy(clientCode,city,province,country,phyOrderNo,phyBillno,YSBillNo,phyDateTime,subject,unit,Amount1,field1,field2,field3,field4,Amount2,ClientPrice,KLPrice,LMPrice,OtherPrice) " & _
 "values(?clientCode,?city,?province,?country,?phyOrderNo,?phyBillno,?YSBillNo,?phyDateTime,?subject,?unit,?Amount1,?field1,?field2,?field3,?field4,?Amount2,?ClientPrice,?KLPrice,?LMPrice,?OtherPrice)"
             params = New MySqlParameter() { _
-                New MySqlParameter("?clientCode", MySqlDbType.DateTime), _
+                New MySqlParameter("?phyDateTime", MySqlDbType.DateTime), _
                 New MySqlParameter("?city", MySqlDbType.VarChar), _
                 New MySqlParameter("?province", MySqlDbType.VarChar), _
                 New MySqlParameter("?country", MySqlDbType.VarChar), _
                 New MySqlParameter("?phyOrderNo", MySqlDbType.Decimal), _
                 New MySqlParameter("?phyBillno", MySqlDbType.VarChar), _
                 New MySqlParameter("?YSBillNo", MySqlDbType.VarChar), _
-                New MySqlParameter("?phyDateTime", MySqlDbType.VarChar), _
+                New MySqlParameter("?clientCode", MySqlDbType.VarChar), _
                 New MySqlParameter("?subject", MySqlDbType.VarChar), _
                 New MySqlParameter("?unit", MySqlDbType.VarChar), _
                 New MySqlParameter("?Amount1", MySqlDbType.VarChar), _
@@ -172,29 +172,29 @@ Namespace Database
 
             If (params IsNot Nothing) Then cmdd.Parameters.AddRange(params)
             ' Each params index is one position behind the ReadRecord column it mirrors: params(0)
-            ' takes yil (column 1), through params(19), which takes yje (column 20). The
+            ' takes Timestamp (column 1), through params(19), which takes Comment (column 20). The
             ' parameters are matched to the SQL by name, so the array order matters only for these
             ' index assignments.
-            params(0).Value = CType(record, hr.BoardRecord).yil
-            params(1).Value = CType(record, hr.BoardRecord).yim
-            params(2).Value = CType(record, hr.BoardRecord).yin
-            params(3).Value = CType(record, hr.BoardRecord).yio
-            params(4).Value = CType(record, hr.BoardRecord).yip
-            params(5).Value = CType(record, hr.BoardRecord).yiq
-            params(6).Value = CType(record, hr.BoardRecord).yir
-            params(7).Value = CType(record, hr.BoardRecord).yis
-            params(8).Value = CType(record, hr.BoardRecord).yit
-            params(9).Value = CType(record, hr.BoardRecord).yiu
-            params(10).Value = CType(record, hr.BoardRecord).yiv
-            params(11).Value = CType(record, hr.BoardRecord).yiw
-            params(12).Value = CType(record, hr.BoardRecord).yix
-            params(13).Value = CType(record, hr.BoardRecord).yiy
-            params(14).Value = CType(record, hr.BoardRecord).yiz
-            params(15).Value = CType(record, hr.BoardRecord).yja
-            params(16).Value = CType(record, hr.BoardRecord).yjb
-            params(17).Value = CType(record, hr.BoardRecord).yjc
-            params(18).Value = CType(record, hr.BoardRecord).yjd
-            params(19).Value = CType(record, hr.BoardRecord).yje
+            params(0).Value = CType(record, hr.BoardRecord).Timestamp
+            params(1).Value = CType(record, hr.BoardRecord).Label
+            params(2).Value = CType(record, hr.BoardRecord).Title
+            params(3).Value = CType(record, hr.BoardRecord).Notes
+            params(4).Value = CType(record, hr.BoardRecord).Rate
+            params(5).Value = CType(record, hr.BoardRecord).Source
+            params(6).Value = CType(record, hr.BoardRecord).Target
+            params(7).Value = CType(record, hr.BoardRecord).Owner
+            params(8).Value = CType(record, hr.BoardRecord).Region
+            params(9).Value = CType(record, hr.BoardRecord).Author
+            params(10).Value = CType(record, hr.BoardRecord).Category
+            params(11).Value = CType(record, hr.BoardRecord).Weight
+            params(12).Value = CType(record, hr.BoardRecord).Offset
+            params(13).Value = CType(record, hr.BoardRecord).Ratio
+            params(14).Value = CType(record, hr.BoardRecord).Scale
+            params(15).Value = CType(record, hr.BoardRecord).Kind
+            params(16).Value = CType(record, hr.BoardRecord).Margin
+            params(17).Value = CType(record, hr.BoardRecord).Padding
+            params(18).Value = CType(record, hr.BoardRecord).Depth
+            params(19).Value = CType(record, hr.BoardRecord).Comment
             ' True when the driver reports at least one inserted row.
             If cmdd.ExecuteNonQuery > 0 Then Return True Else Return False
 
@@ -227,14 +227,14 @@ Namespace Database
                 "OtherPrice=?OtherPrice " & _
                 "where phyCode=?phyCode"
             params = New MySqlParameter() { _
-                New MySqlParameter("?clientCode", MySqlDbType.DateTime), _
+                New MySqlParameter("?phyDateTime", MySqlDbType.DateTime), _
                 New MySqlParameter("?city", MySqlDbType.VarChar), _
                 New MySqlParameter("?province", MySqlDbType.VarChar), _
                 New MySqlParameter("?country", MySqlDbType.VarChar), _
                 New MySqlParameter("?phyOrderNo", MySqlDbType.Decimal), _
                 New MySqlParameter("?phyBillno", MySqlDbType.VarChar), _
                 New MySqlParameter("?YSBillNo", MySqlDbType.VarChar), _
-                New MySqlParameter("?phyDateTime", MySqlDbType.VarChar), _
+                New MySqlParameter("?clientCode", MySqlDbType.VarChar), _
                 New MySqlParameter("?subject", MySqlDbType.VarChar), _
                 New MySqlParameter("?unit", MySqlDbType.VarChar), _
                 New MySqlParameter("?Amount1", MySqlDbType.VarChar), _
@@ -251,26 +251,26 @@ Namespace Database
             If (params IsNot Nothing) Then cmdd.Parameters.AddRange(params)
             ' phyCode is bound separately because it appears only in the where clause.
             cmdd.Parameters.AddWithValue("?phyCode", code)
-            params(0).Value = CType(record, hr.BoardRecord).yil
-            params(1).Value = CType(record, hr.BoardRecord).yim
-            params(2).Value = CType(record, hr.BoardRecord).yin
-            params(3).Value = CType(record, hr.BoardRecord).yio
-            params(4).Value = CType(record, hr.BoardRecord).yip
-            params(5).Value = CType(record, hr.BoardRecord).yiq
-            params(6).Value = CType(record, hr.BoardRecord).yir
-            params(7).Value = CType(record, hr.BoardRecord).yis
-            params(8).Value = CType(record, hr.BoardRecord).yit
-            params(9).Value = CType(record, hr.BoardRecord).yiu
-            params(10).Value = CType(record, hr.BoardRecord).yiv
-            params(11).Value = CType(record, hr.BoardRecord).yiw
-            params(12).Value = CType(record, hr.BoardRecord).yix
-            params(13).Value = CType(record, hr.BoardRecord).yiy
-            params(14).Value = CType(record, hr.BoardRecord).yiz
-            params(15).Value = CType(record, hr.BoardRecord).yja
-            params(16).Value = CType(record, hr.BoardRecord).yjb
-            params(17).Value = CType(record, hr.BoardRecord).yjc
-            params(18).Value = CType(record, hr.BoardRecord).yjd
-            params(19).Value = CType(record, hr.BoardRecord).yje
+            params(0).Value = CType(record, hr.BoardRecord).Timestamp
+            params(1).Value = CType(record, hr.BoardRecord).Label
+            params(2).Value = CType(record, hr.BoardRecord).Title
+            params(3).Value = CType(record, hr.BoardRecord).Notes
+            params(4).Value = CType(record, hr.BoardRecord).Rate
+            params(5).Value = CType(record, hr.BoardRecord).Source
+            params(6).Value = CType(record, hr.BoardRecord).Target
+            params(7).Value = CType(record, hr.BoardRecord).Owner
+            params(8).Value = CType(record, hr.BoardRecord).Region
+            params(9).Value = CType(record, hr.BoardRecord).Author
+            params(10).Value = CType(record, hr.BoardRecord).Category
+            params(11).Value = CType(record, hr.BoardRecord).Weight
+            params(12).Value = CType(record, hr.BoardRecord).Offset
+            params(13).Value = CType(record, hr.BoardRecord).Ratio
+            params(14).Value = CType(record, hr.BoardRecord).Scale
+            params(15).Value = CType(record, hr.BoardRecord).Kind
+            params(16).Value = CType(record, hr.BoardRecord).Margin
+            params(17).Value = CType(record, hr.BoardRecord).Padding
+            params(18).Value = CType(record, hr.BoardRecord).Depth
+            params(19).Value = CType(record, hr.BoardRecord).Comment
 
             ' Returns False when no row has the given code, as well as when the driver reports no
             ' rows affected.

@@ -146,85 +146,85 @@ Partial Friend Class MainForm
 
     Private Function BuildRecordFromControls() As hr.BoardRecord
         Dim record As New hr.BoardRecord()
-        ' _currentRecord must hold an hr.BoardRecord; Nothing makes .EntryNo throw. An unchanged
+        ' _currentRecord must hold an hr.BoardRecord; Nothing makes .Label throw. An unchanged
         ' entry number keeps the original date; otherwise today's date is used. Both pass through
         ' the string-table format, so only what that format keeps survives.
-        If CType(_currentRecord, hr.BoardRecord).EntryNo = MyTextBox14.Text Then
-            record.EntryDate = CDate(Format(CType(_currentRecord, hr.BoardRecord).EntryDate, StringTable.GetString(6240)))
+        If CType(_currentRecord, hr.BoardRecord).Label = MyTextBox14.Text Then
+            record.Timestamp = CDate(Format(CType(_currentRecord, hr.BoardRecord).Timestamp, StringTable.GetString(6240)))
         Else
-            record.EntryDate = CDate(Format(aj.AppContext.CurrentTime, StringTable.GetString(6240)))
+            record.Timestamp = CDate(Format(aj.AppContext.CurrentTime, StringTable.GetString(6240)))
         End If
-        record.EntryNo = MyTextBox14.Text
-        record.Item2 = TextBox2.Text
-        record.Item4 = TextBox4.Text
-        record.Value5 = ParseNumber(TextBox5.Text)
-        record.Option1 = MyComboBox1.Text
-        record.Option2 = MyComboBox2.Text
-        record.Option3 = MyComboBox3.Text
-        record.Option4 = MyComboBox4.Text
-        record.Item11 = MyTextBox11.Text
-        record.Item12 = MyTextBox12.Text
-        record.Value3 = ParseNumber(MyTextBox3.Text)
-        record.Value1 = ParseNumber(MyTextBox1.Text)
-        record.Value6 = ParseNumber(MyTextBox6.Text)
-        record.Value7 = ParseNumber(MyTextBox7.Text)
+        record.Label = MyTextBox14.Text
+        record.Title = TextBox2.Text
+        record.Notes = TextBox4.Text
+        record.Rate = ParseNumber(TextBox5.Text)
+        record.Source = MyComboBox1.Text
+        record.Target = MyComboBox2.Text
+        record.Owner = MyComboBox3.Text
+        record.Region = MyComboBox4.Text
+        record.Author = MyTextBox11.Text
+        record.Category = MyTextBox12.Text
+        record.Weight = ParseNumber(MyTextBox3.Text)
+        record.Offset = ParseNumber(MyTextBox1.Text)
+        record.Ratio = ParseNumber(MyTextBox6.Text)
+        record.Scale = ParseNumber(MyTextBox7.Text)
         ' The category comes from the radio buttons; if neither of the first two is checked, the
         ' third value is used.
         If RadioButton1.Checked Then
-            record.Category = StringTable.GetString(53444)
+            record.Kind = StringTable.GetString(53444)
         ElseIf RadioButton2.Checked Then
-            record.Category = StringTable.GetString(58640)
+            record.Kind = StringTable.GetString(58640)
         Else
-            record.Category = StringTable.GetString(27034)
+            record.Kind = StringTable.GetString(27034)
         End If
-        record.Value8 = ParseNumber(MyTextBox8.Text)
-        record.Value9 = ParseNumber(MyTextBox9.Text)
-        record.Value10 = ParseNumber(MyTextBox10.Text)
-        record.Item13 = MyTextBox13.Text
+        record.Margin = ParseNumber(MyTextBox8.Text)
+        record.Padding = ParseNumber(MyTextBox9.Text)
+        record.Depth = ParseNumber(MyTextBox10.Text)
+        record.Comment = MyTextBox13.Text
         Return record
     End Function
 
     Private Sub ShowRecordInControls(record As hr.BoardRecord)
-        MyTextBox14.Text = record.EntryNo
-        TextBox2.Text = record.Item2
-        TextBox4.Text = record.Item4
-        TextBox5.Text = FormatNumber(record.Value5)
-        MyComboBox1.Text = record.Option1
-        MyComboBox2.Text = record.Option2
-        MyComboBox3.Text = record.Option3
-        MyComboBox4.Text = record.Option4
-        MyTextBox11.Text = record.Item11
-        MyTextBox12.Text = record.Item12
-        MyTextBox3.Text = FormatNumber(record.Value3)
-        MyTextBox1.Text = FormatNumber(record.Value1)
-        MyTextBox6.Text = FormatNumber(record.Value6)
-        MyTextBox7.Text = FormatNumber(record.Value7)
+        MyTextBox14.Text = record.Label
+        TextBox2.Text = record.Title
+        TextBox4.Text = record.Notes
+        TextBox5.Text = FormatNumber(record.Rate)
+        MyComboBox1.Text = record.Source
+        MyComboBox2.Text = record.Target
+        MyComboBox3.Text = record.Owner
+        MyComboBox4.Text = record.Region
+        MyTextBox11.Text = record.Author
+        MyTextBox12.Text = record.Category
+        MyTextBox3.Text = FormatNumber(record.Weight)
+        MyTextBox1.Text = FormatNumber(record.Offset)
+        MyTextBox6.Text = FormatNumber(record.Ratio)
+        MyTextBox7.Text = FormatNumber(record.Scale)
         ' Any category that isn't one of the first two values shows as RadioButton3.
-        If record.Category = StringTable.GetString(53444) Then
+        If record.Kind = StringTable.GetString(53444) Then
             RadioButton1.Checked = True
-        ElseIf record.Category = StringTable.GetString(58640) Then
+        ElseIf record.Kind = StringTable.GetString(58640) Then
             RadioButton2.Checked = True
         Else
             RadioButton3.Checked = True
         End If
-        MyTextBox8.Text = FormatNumber(record.Value8)
-        MyTextBox9.Text = FormatNumber(record.Value9)
-        MyTextBox10.Text = FormatNumber(record.Value10)
-        MyTextBox13.Text = record.Item13
+        MyTextBox8.Text = FormatNumber(record.Margin)
+        MyTextBox9.Text = FormatNumber(record.Padding)
+        MyTextBox10.Text = FormatNumber(record.Depth)
+        MyTextBox13.Text = record.Comment
     End Sub
 
     Private Sub HandleSaveClick(sender As Object, e As EventArgs)
         Dim record As hr.BoardRecord = BuildRecordFromControls()
         ' An empty entry number does nothing: no dialog, no save.
-        If record.EntryNo <> "" Then
-            Dim dialog As New ConfirmationDialog(StringTable.GetString(58664) & record.EntryNo, StringTable.GetString(13930))
+        If record.Label <> "" Then
+            Dim dialog As New ConfirmationDialog(StringTable.GetString(58664) & record.Label, StringTable.GetString(13930))
             If dialog.ShowDialog() = DialogResult.OK Then
                 Dim manager As New ConnectionManager(fv.JobCatalog.JobMode.Lookup)
                 ApplyDocument(manager.MySqlClient, aj.AppContext.UserConnectionArgs)
                 If CheckEntryValid(manager) Then
                     ' The save only goes ahead when the entered number matches the value read back
                     ' through the manager.
-                    If MatchValue(record.EntryNo, GetEntryValue(manager)) Then
+                    If MatchValue(record.Label, GetEntryValue(manager)) Then
                         BackgroundWorker1.WorkerReportsProgress = True
                         BackgroundWorker1.WorkerSupportsCancellation = True
                         If Not BackgroundWorker1.IsBusy Then
@@ -249,7 +249,7 @@ Partial Friend Class MainForm
 
     Private Sub HandleEditChanged(sender As Object, e As EventArgs)
         Dim record As hr.BoardRecord = BuildRecordFromControls()
-        If record.EntryNo <> "" Then
+        If record.Label <> "" Then
             _isLoaded = False
             DisableControlsForMode()
             ToolStripLabel1.Enabled = False

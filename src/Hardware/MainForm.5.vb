@@ -54,10 +54,10 @@ Namespace Hardware
                     record = BuildRecordFromControls()
                     ' The checks run in a fixed order: an empty key is rejected before
                     ' CheckCondition and TestRelation are reached, so neither sees a blank key.
-                    If CompareText(TrimText(record.yim), "", False) = 0 Then
+                    If CompareText(TrimText(record.Label), "", False) = 0 Then
                         Dim message As New BorderlessForm(StringTable.acbo(58682), StringTable.acbo(6344))
                         ShowModal(message)
-                    ElseIf CheckCondition(record.yim, GetEntryValue(connection)) Then
+                    ElseIf CheckCondition(record.Label, GetEntryValue(connection)) Then
                         Dim message As New BorderlessForm(StringTable.acbo(58700), StringTable.acbo(6344))
                         ShowModal(message)
                     ElseIf TestRelation(record, GetEntryValue(connection)) Then
@@ -85,8 +85,8 @@ Namespace Hardware
                     Dim record As New BoardRecord()
                     record = BuildRecordFromControls()
                     ' This path needs _currentRecord to hold a BoardRecord. With Nothing, reading
-                    ' yim throws outside any Try.
-                    If TestRelationWithOption(record, DirectCast(_currentRecord, BoardRecord).yim, GetEntryValue(connection)) Then
+                    ' Label throws outside any Try.
+                    If TestRelationWithOption(record, DirectCast(_currentRecord, BoardRecord).Label, GetEntryValue(connection)) Then
                         ' The grid cells are written only after TestRelationWithOption succeeds,
                         ' so a rejected edit leaves the row as it was.
                         WriteRecordFields(record)
@@ -127,13 +127,13 @@ Namespace Hardware
                     ' sets up as the first column.
                     key = DirectCast(FormatObject(GetCellValue(GetCellAt(GetRowCells(GetRowAt(GetGridRows(GetDataGridView1(Me)), CInt(rowIndex))), 0))), String)
                     record = DirectCast(ConvertValue(key, GetEntryValue(connection)), BoardRecord)
-                    ' The grid row index is kept in yik so that WriteRecordFields can later write
+                    ' The grid row index is kept in Sequence so that WriteRecordFields can later write
                     ' back to this same row.
-                    record.yik = rowIndex
+                    record.Sequence = rowIndex
                     ' _currentRecord is replaced even when the lookup returns a record with an
-                    ' empty yim. In that case the fields and toolbar below are left unchanged.
+                    ' empty Label. In that case the fields and toolbar below are left unchanged.
                     _currentRecord = record
-                    Dim hasKey As Boolean = CompareText(record.yim, "", False) <> 0
+                    Dim hasKey As Boolean = CompareText(record.Label, "", False) <> 0
                     If hasKey Then
                         ShowRecordInControls(record)
                         EnableControlsForMode()
@@ -154,35 +154,35 @@ Namespace Hardware
 #End Region
 
         ''' <summary>
-        ''' Writes cells in grid row record.yik. The column indexes 0 to 19 must match the order in
+        ''' Writes cells in grid row record.Sequence. The column indexes 0 to 19 must match the order in
         ''' ApplyColumnCaptions.
         ''' </summary>
         Private Sub WriteRecordFields(ByVal record As BoardRecord)
-            ' The cells are set one at a time. An exception such as an out-of-range yik is
+            ' The cells are set one at a time. An exception such as an out-of-range Sequence is
             ' swallowed, so a row can end up only partly written.
             Try
-                SetCellValue(GetCellAt(GetRowCells(GetRowAt(GetGridRows(GetDataGridView1(Me)), CInt(record.yik))), 0), record.yim)
+                SetCellValue(GetCellAt(GetRowCells(GetRowAt(GetGridRows(GetDataGridView1(Me)), CInt(record.Sequence))), 0), record.Label)
                 ' Column 1 is the only cell that is formatted, using the pattern from
                 ' StringTable.acbo(6240).
-                SetCellValue(GetCellAt(GetRowCells(GetRowAt(GetGridRows(GetDataGridView1(Me)), CInt(record.yik))), 1), FormatText(record.yil, StringTable.acbo(6240)))
-                SetCellValue(GetCellAt(GetRowCells(GetRowAt(GetGridRows(GetDataGridView1(Me)), CInt(record.yik))), 2), record.yin)
-                SetCellValue(GetCellAt(GetRowCells(GetRowAt(GetGridRows(GetDataGridView1(Me)), CInt(record.yik))), 3), record.yio)
-                SetCellValue(GetCellAt(GetRowCells(GetRowAt(GetGridRows(GetDataGridView1(Me)), CInt(record.yik))), 4), record.yip)
-                SetCellValue(GetCellAt(GetRowCells(GetRowAt(GetGridRows(GetDataGridView1(Me)), CInt(record.yik))), 5), record.yiq)
-                SetCellValue(GetCellAt(GetRowCells(GetRowAt(GetGridRows(GetDataGridView1(Me)), CInt(record.yik))), 6), record.yir)
-                SetCellValue(GetCellAt(GetRowCells(GetRowAt(GetGridRows(GetDataGridView1(Me)), CInt(record.yik))), 7), record.yis)
-                SetCellValue(GetCellAt(GetRowCells(GetRowAt(GetGridRows(GetDataGridView1(Me)), CInt(record.yik))), 8), record.yit)
-                SetCellValue(GetCellAt(GetRowCells(GetRowAt(GetGridRows(GetDataGridView1(Me)), CInt(record.yik))), 9), record.yiu)
-                SetCellValue(GetCellAt(GetRowCells(GetRowAt(GetGridRows(GetDataGridView1(Me)), CInt(record.yik))), 10), record.yiv)
-                SetCellValue(GetCellAt(GetRowCells(GetRowAt(GetGridRows(GetDataGridView1(Me)), CInt(record.yik))), 11), record.yiw)
-                SetCellValue(GetCellAt(GetRowCells(GetRowAt(GetGridRows(GetDataGridView1(Me)), CInt(record.yik))), 12), record.yix)
-                SetCellValue(GetCellAt(GetRowCells(GetRowAt(GetGridRows(GetDataGridView1(Me)), CInt(record.yik))), 13), record.yiy)
-                SetCellValue(GetCellAt(GetRowCells(GetRowAt(GetGridRows(GetDataGridView1(Me)), CInt(record.yik))), 14), record.yiz)
-                SetCellValue(GetCellAt(GetRowCells(GetRowAt(GetGridRows(GetDataGridView1(Me)), CInt(record.yik))), 15), record.yja)
-                SetCellValue(GetCellAt(GetRowCells(GetRowAt(GetGridRows(GetDataGridView1(Me)), CInt(record.yik))), 16), record.yjb)
-                SetCellValue(GetCellAt(GetRowCells(GetRowAt(GetGridRows(GetDataGridView1(Me)), CInt(record.yik))), 17), record.yjc)
-                SetCellValue(GetCellAt(GetRowCells(GetRowAt(GetGridRows(GetDataGridView1(Me)), CInt(record.yik))), 18), record.yjd)
-                SetCellValue(GetCellAt(GetRowCells(GetRowAt(GetGridRows(GetDataGridView1(Me)), CInt(record.yik))), 19), record.yje)
+                SetCellValue(GetCellAt(GetRowCells(GetRowAt(GetGridRows(GetDataGridView1(Me)), CInt(record.Sequence))), 1), FormatText(record.Timestamp, StringTable.acbo(6240)))
+                SetCellValue(GetCellAt(GetRowCells(GetRowAt(GetGridRows(GetDataGridView1(Me)), CInt(record.Sequence))), 2), record.Title)
+                SetCellValue(GetCellAt(GetRowCells(GetRowAt(GetGridRows(GetDataGridView1(Me)), CInt(record.Sequence))), 3), record.Notes)
+                SetCellValue(GetCellAt(GetRowCells(GetRowAt(GetGridRows(GetDataGridView1(Me)), CInt(record.Sequence))), 4), record.Rate)
+                SetCellValue(GetCellAt(GetRowCells(GetRowAt(GetGridRows(GetDataGridView1(Me)), CInt(record.Sequence))), 5), record.Source)
+                SetCellValue(GetCellAt(GetRowCells(GetRowAt(GetGridRows(GetDataGridView1(Me)), CInt(record.Sequence))), 6), record.Target)
+                SetCellValue(GetCellAt(GetRowCells(GetRowAt(GetGridRows(GetDataGridView1(Me)), CInt(record.Sequence))), 7), record.Owner)
+                SetCellValue(GetCellAt(GetRowCells(GetRowAt(GetGridRows(GetDataGridView1(Me)), CInt(record.Sequence))), 8), record.Region)
+                SetCellValue(GetCellAt(GetRowCells(GetRowAt(GetGridRows(GetDataGridView1(Me)), CInt(record.Sequence))), 9), record.Author)
+                SetCellValue(GetCellAt(GetRowCells(GetRowAt(GetGridRows(GetDataGridView1(Me)), CInt(record.Sequence))), 10), record.Category)
+                SetCellValue(GetCellAt(GetRowCells(GetRowAt(GetGridRows(GetDataGridView1(Me)), CInt(record.Sequence))), 11), record.Weight)
+                SetCellValue(GetCellAt(GetRowCells(GetRowAt(GetGridRows(GetDataGridView1(Me)), CInt(record.Sequence))), 12), record.Offset)
+                SetCellValue(GetCellAt(GetRowCells(GetRowAt(GetGridRows(GetDataGridView1(Me)), CInt(record.Sequence))), 13), record.Ratio)
+                SetCellValue(GetCellAt(GetRowCells(GetRowAt(GetGridRows(GetDataGridView1(Me)), CInt(record.Sequence))), 14), record.Scale)
+                SetCellValue(GetCellAt(GetRowCells(GetRowAt(GetGridRows(GetDataGridView1(Me)), CInt(record.Sequence))), 15), record.Kind)
+                SetCellValue(GetCellAt(GetRowCells(GetRowAt(GetGridRows(GetDataGridView1(Me)), CInt(record.Sequence))), 16), record.Margin)
+                SetCellValue(GetCellAt(GetRowCells(GetRowAt(GetGridRows(GetDataGridView1(Me)), CInt(record.Sequence))), 17), record.Padding)
+                SetCellValue(GetCellAt(GetRowCells(GetRowAt(GetGridRows(GetDataGridView1(Me)), CInt(record.Sequence))), 18), record.Depth)
+                SetCellValue(GetCellAt(GetRowCells(GetRowAt(GetGridRows(GetDataGridView1(Me)), CInt(record.Sequence))), 19), record.Comment)
             Catch ex As Exception
             End Try
         End Sub

@@ -2,7 +2,7 @@ Namespace Licensing
 Class LicenseRecord
 
     '第一个对象属性数组
-    Public Shared LabelSetOne
+    Public Shared LabelSetOne As String()
     '第二个对象属性数组
     Public Shared LabelSetTwo
     Public Shared LabelSetThree
@@ -11,7 +11,7 @@ Class LicenseRecord
         ' Index i in all three arrays describes the same field, in the order used by the
         ' properties and ToSummary; keep lengths and order aligned when adding a field.
         LabelSetOne = {"XuHao", "ZhuCeRiQi", "DaoQiRiQi", "ZhangHao", "MiMa", "YouXiang"}
-        LabelSetTwo = {"序号", "注册日期", "到期日期", "帐号", "密码", "邮箱"}
+        LabelSetTwo = {"SerialNumber", "RegisterDate", "ExpireDate", "ZhangHao", "Password", "YouXiang"}
         LabelSetThree = {"15", "", "", "", "", ""}
     End Sub
 

@@ -50,3 +50,11 @@ Namespace Sessions
         End Sub
     End Class
 End Namespace
+
+' DataAccess3.MySqlDataAccess calls its hook the same way.
+Namespace DataAccess3
+    Partial Friend Class MySqlDataAccess
+        Friend Shared Sub InitializeInstance(ByVal instance As Object)
+        End Sub
+    End Class
+End Namespace

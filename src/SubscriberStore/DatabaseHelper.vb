@@ -15,8 +15,8 @@ Class DatabaseHelper
 
     Shared Function FillTableFromQuery(ByVal query As Object, ByVal tableName As Object, ByVal connection As Object) As DataTable
         Dim da As New MySql.Data.MySqlClient.MySqlDataAdapter()
-        Dim sds As New Data.DataSet()
-        Dim ds As New Data.DataTable()
+        Dim sds As New Global.System.Data.DataSet()
+        Dim ds As New Global.System.Data.DataTable()
         Dim s As String
         Dim cmd As MySql.Data.MySqlClient.MySqlCommand
         s = CStr(query)
@@ -117,11 +117,10 @@ Class DatabaseHelper
         If params IsNot Nothing Then
             cmd.Parameters.AddRange(params)
         End If
-        params(0).Value = CType(value, ba.Subscriber).XuHao
-        params(1).Value = CType(value, ba.Subscriber).TianJiaRiQi
-        params(2).Value = CType(value, ba.Subscriber).ShouJiHao
-        params(3).Value = CType(value, ba.Subscriber).YanZhengMa
-        params(4).Value = CType(value, ba.Subscriber).ShiBieMa
+        params(0).Value = CType(value, ba.Subscriber).TianJiaRiQi
+        params(1).Value = CType(value, ba.Subscriber).ShouJiHao
+        params(2).Value = CType(value, ba.Subscriber).YanZhengMa
+        params(3).Value = CType(value, ba.Subscriber).ShiBieMa
         If cmd.ExecuteNonQuery > 0 Then
             ifcg = True
         Else

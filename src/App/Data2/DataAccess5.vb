@@ -15,16 +15,16 @@ Class DataAccess5
 
     Public Shared Function FillTable(ByVal sqlstring As Object, ByVal tablename As Object, ByVal db As Object) As DataTable
         Dim data As DataTable
-        Dim dataAdapter As New MySql.Data.MySqlClient.MySqlDataAdapter
+        Dim dataAdapter As New Global.MySql.Data.MySqlClient.MySqlDataAdapter
         Dim dataSet As DataSet
         Dim Msqlstring As [String]
-        Dim mysqlv As MySql.Data.MySqlClient.MySqlCommand
+        Dim mysqlv As Global.MySql.Data.MySqlClient.MySqlCommand
         dataSet = New DataSet
         data = New DataTable
         ' DirectCast sits outside the Try, so a non-String sqlstring throws InvalidCastException
         ' to the caller.
         Msqlstring = DirectCast(sqlstring, String)
-        mysqlv = New MySql.Data.MySqlClient.MySqlCommand(Msqlstring, CType(db, MySql.Data.MySqlClient.MySqlConnection))
+        mysqlv = New Global.MySql.Data.MySqlClient.MySqlCommand(Msqlstring, CType(db, Global.MySql.Data.MySqlClient.MySqlConnection))
         ' Any failure inside this block leaves the empty table created above, so an empty result
         ' can mean either no rows or an error.
         Try
@@ -39,9 +39,9 @@ Class DataAccess5
 
     Public Shared Function RecordExists(ByVal postal As Object, ByVal db As Object) As Boolean
         Dim cmdstring As String = Localization.StringTable.acbo(46022) & EscapeValue(postal) & Localization.StringTable.acbo(11528)
-        Dim mysqlv As New MySql.Data.MySqlClient.MySqlCommand(cmdstring, CType(db, MySql.Data.MySqlClient.MySqlConnection))
+        Dim mysqlv As New Global.MySql.Data.MySqlClient.MySqlCommand(cmdstring, CType(db, Global.MySql.Data.MySqlClient.MySqlConnection))
         ' A connection allows one open reader, so it is closed on both branches before returning.
-        Dim myReader As MySql.Data.MySqlClient.MySqlDataReader = mysqlv.ExecuteReader()
+        Dim myReader As Global.MySql.Data.MySqlClient.MySqlDataReader = mysqlv.ExecuteReader()
         If myReader.Read = True Then
             myReader.Close()
             Return True
@@ -54,8 +54,8 @@ Class DataAccess5
     Public Shared Function ReadRecord(ByVal postal As Object, ByVal db As Object) As App.Models2.SessionState
         Dim retuenp As New App.Models2.SessionState
         Dim cmdstring As String = Localization.StringTable.acbo(46090) & EscapeValue(postal) & Localization.StringTable.acbo(11528)
-        Dim mysqlv As New MySql.Data.MySqlClient.MySqlCommand(cmdstring, CType(db, MySql.Data.MySqlClient.MySqlConnection))
-        Dim myReader As MySql.Data.MySqlClient.MySqlDataReader = mysqlv.ExecuteReader()
+        Dim mysqlv As New Global.MySql.Data.MySqlClient.MySqlCommand(cmdstring, CType(db, Global.MySql.Data.MySqlClient.MySqlConnection))
+        Dim myReader As Global.MySql.Data.MySqlClient.MySqlDataReader = mysqlv.ExecuteReader()
         ' With no matching row the caller gets a default SessionState rather than Nothing.
         If myReader.Read = True Then
             ' Columns are read by ordinal, so the select list must keep this order. A DBNull here
@@ -71,9 +71,9 @@ Class DataAccess5
 
     Public Shared Function InsertRecord(ByVal row As Object, ByVal db As Object) As Boolean
         Dim cmdstring As String = Localization.StringTable.acbo(46180)
-        Dim mysqlv As MySql.Data.MySqlClient.MySqlCommand
-        Dim pars As MySql.Data.MySqlClient.MySqlParameter() = {New MySql.Data.MySqlClient.MySqlParameter(Localization.StringTable.acbo(46284), MySql.Data.MySqlClient.MySqlDbType.VarChar), New MySql.Data.MySqlClient.MySqlParameter(Localization.StringTable.acbo(46294), MySql.Data.MySqlClient.MySqlDbType.VarChar), New MySql.Data.MySqlClient.MySqlParameter(Localization.StringTable.acbo(46304), MySql.Data.MySqlClient.MySqlDbType.VarChar)}
-        mysqlv = New MySql.Data.MySqlClient.MySqlCommand(cmdstring, CType(db, MySql.Data.MySqlClient.MySqlConnection))
+        Dim mysqlv As Global.MySql.Data.MySqlClient.MySqlCommand
+        Dim pars As Global.MySql.Data.MySqlClient.MySqlParameter() = {New Global.MySql.Data.MySqlClient.MySqlParameter(Localization.StringTable.acbo(46284), Global.MySql.Data.MySqlClient.MySqlDbType.VarChar), New Global.MySql.Data.MySqlClient.MySqlParameter(Localization.StringTable.acbo(46294), Global.MySql.Data.MySqlClient.MySqlDbType.VarChar), New Global.MySql.Data.MySqlClient.MySqlParameter(Localization.StringTable.acbo(46304), Global.MySql.Data.MySqlClient.MySqlDbType.VarChar)}
+        mysqlv = New Global.MySql.Data.MySqlClient.MySqlCommand(cmdstring, CType(db, Global.MySql.Data.MySqlClient.MySqlConnection))
         Dim k As Boolean = pars IsNot Nothing
         If k Then
             mysqlv.Parameters.AddRange(pars)
@@ -94,9 +94,9 @@ Class DataAccess5
     Public Shared Function UpdateRecord(ByVal row As Object, ByVal PostalId As Object, ByVal db As Object) As Boolean
         ' The id is escaped into the command text, while the three fields are bound as parameters.
         Dim cmdstring As String = Localization.StringTable.acbo(46318) & EscapeValue(PostalId) & Localization.StringTable.acbo(11528)
-        Dim mysqlv As MySql.Data.MySqlClient.MySqlCommand
-        Dim pars As MySql.Data.MySqlClient.MySqlParameter() = {New MySql.Data.MySqlClient.MySqlParameter(Localization.StringTable.acbo(46284), MySql.Data.MySqlClient.MySqlDbType.VarChar), New MySql.Data.MySqlClient.MySqlParameter(Localization.StringTable.acbo(46294), MySql.Data.MySqlClient.MySqlDbType.VarChar), New MySql.Data.MySqlClient.MySqlParameter(Localization.StringTable.acbo(46304), MySql.Data.MySqlClient.MySqlDbType.VarChar)}
-        mysqlv = New MySql.Data.MySqlClient.MySqlCommand(cmdstring, CType(db, MySql.Data.MySqlClient.MySqlConnection))
+        Dim mysqlv As Global.MySql.Data.MySqlClient.MySqlCommand
+        Dim pars As Global.MySql.Data.MySqlClient.MySqlParameter() = {New Global.MySql.Data.MySqlClient.MySqlParameter(Localization.StringTable.acbo(46284), Global.MySql.Data.MySqlClient.MySqlDbType.VarChar), New Global.MySql.Data.MySqlClient.MySqlParameter(Localization.StringTable.acbo(46294), Global.MySql.Data.MySqlClient.MySqlDbType.VarChar), New Global.MySql.Data.MySqlClient.MySqlParameter(Localization.StringTable.acbo(46304), Global.MySql.Data.MySqlClient.MySqlDbType.VarChar)}
+        mysqlv = New Global.MySql.Data.MySqlClient.MySqlCommand(cmdstring, CType(db, Global.MySql.Data.MySqlClient.MySqlConnection))
         Dim k As Boolean = pars IsNot Nothing
         If k Then
             mysqlv.Parameters.AddRange(pars)
@@ -113,7 +113,7 @@ Class DataAccess5
 
     Public Shared Function DeleteRecord(ByVal PostalId As Object, ByVal db As Object) As Boolean
         Dim cmdstring As String = Localization.StringTable.acbo(46434) & EscapeValue(PostalId) & Localization.StringTable.acbo(11528)
-        Dim mysqlv As New MySql.Data.MySqlClient.MySqlCommand(cmdstring, CType(db, MySql.Data.MySqlClient.MySqlConnection))
+        Dim mysqlv As New Global.MySql.Data.MySqlClient.MySqlCommand(cmdstring, CType(db, Global.MySql.Data.MySqlClient.MySqlConnection))
         ' Returns False when no row matched the id.
         If mysqlv.ExecuteNonQuery() > 0 Then
             Return True
@@ -130,7 +130,7 @@ Class DataAccess5
         End If
         ' Escaped text is concatenated into command text, while record fields travel as
         ' parameters.
-        Return MySql.Data.MySqlClient.MySqlHelper.EscapeString(text)
+        Return Global.MySql.Data.MySqlClient.MySqlHelper.EscapeString(text)
     End Function
 End Class
 End Namespace

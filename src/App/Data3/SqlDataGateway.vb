@@ -13,7 +13,7 @@ Class SqlDataGateway
         Dim sql As String
         ' Appending an empty string turns a Nothing key into an empty string before escaping; the
         ' key is spliced into the SQL text, not bound.
-        sql = Localization.StringTable.acbo(48310) & MySql.Data.MySqlClient.MySqlHelper.EscapeString(CStr(key) & "")
+        sql = Localization.StringTable.acbo(48310) & Global.MySql.Data.MySqlClient.MySqlHelper.EscapeString(CStr(key) & "")
         tablename = Localization.StringTable.acbo(15628)
         Return FillTable(sql, tablename, connection)
     End Function
@@ -23,11 +23,11 @@ Class SqlDataGateway
     ''' query looks the same as one with no rows.
     ''' </summary>
     Public Shared Function FillTable(ByVal query, ByVal tableName, ByVal connection) As System.Data.DataTable
-        Dim mysqlad As New MySql.Data.MySqlClient.MySqlDataAdapter
+        Dim mysqlad As New Global.MySql.Data.MySqlClient.MySqlDataAdapter
         Dim dset As New DataSet
         Dim dt As New DataTable
         Dim sqlstr As String = query
-        Dim mysqlcom As New MySql.Data.MySqlClient.MySqlCommand(sqlstr, connection)
+        Dim mysqlcom As New Global.MySql.Data.MySqlClient.MySqlCommand(sqlstr, connection)
         Try
             mysqlad.SelectCommand = mysqlcom
             mysqlad.Fill(dset, CStr(tableName))
@@ -42,9 +42,9 @@ Class SqlDataGateway
     End Function
 
     Public Shared Function QueryHasRows(ByVal key, ByVal connection) As Boolean
-        Dim strCK As String = Localization.StringTable.acbo(48382) & MySql.Data.MySqlClient.MySqlHelper.EscapeString(CStr(key) & "") & Localization.StringTable.acbo(11528)
-        Dim mysCK As New MySql.Data.MySqlClient.MySqlCommand(strCK, connection)
-        Dim datareader As MySql.Data.MySqlClient.MySqlDataReader
+        Dim strCK As String = Localization.StringTable.acbo(48382) & Global.MySql.Data.MySqlClient.MySqlHelper.EscapeString(CStr(key) & "") & Localization.StringTable.acbo(11528)
+        Dim mysCK As New Global.MySql.Data.MySqlClient.MySqlCommand(strCK, connection)
+        Dim datareader As Global.MySql.Data.MySqlClient.MySqlDataReader
         datareader = mysCK.ExecuteReader()
         ' Only whether a first row exists matters. The reader is closed on both paths because a
         ' MySQL connection allows one open reader at a time.
@@ -65,11 +65,11 @@ Class SqlDataGateway
 
         Dim dset As New App.Records.ConfigRecord
         Dim sql As String
-        sql = Localization.StringTable.acbo(48450) & MySql.Data.MySqlClient.MySqlHelper.EscapeString(CStr(key) & "") & Localization.StringTable.acbo(11528)
+        sql = Localization.StringTable.acbo(48450) & Global.MySql.Data.MySqlClient.MySqlHelper.EscapeString(CStr(key) & "") & Localization.StringTable.acbo(11528)
 
-        Dim mysqlcom As New MySql.Data.MySqlClient.MySqlCommand(sql, connection)
+        Dim mysqlcom As New Global.MySql.Data.MySqlClient.MySqlCommand(sql, connection)
 
-        Dim datareader As MySql.Data.MySqlClient.MySqlDataReader
+        Dim datareader As Global.MySql.Data.MySqlClient.MySqlDataReader
 
         datareader = mysqlcom.ExecuteReader()
 
@@ -96,15 +96,15 @@ Class SqlDataGateway
     ''' </summary>
     Public Shared Function UpdateConfigRow(ByVal record, ByVal connection) As Boolean
         Dim sqlstr As String
-        Dim param As MySql.Data.MySqlClient.MySqlParameter() = Nothing
-        Dim mysqlcom As MySql.Data.MySqlClient.MySqlCommand
+        Dim param As Global.MySql.Data.MySqlClient.MySqlParameter() = Nothing
+        Dim mysqlcom As Global.MySql.Data.MySqlClient.MySqlCommand
         Dim bp As Boolean
         sqlstr = Localization.StringTable.acbo(48550)
 
         ' Parameter names must match the placeholders in the query text.
-        param = New MySql.Data.MySqlClient.MySqlParameter() {New MySql.Data.MySqlClient.MySqlParameter(Localization.StringTable.acbo(48676), MySql.Data.MySqlClient.MySqlDbType.VarChar), New MySql.Data.MySqlClient.MySqlParameter(Localization.StringTable.acbo(48690), MySql.Data.MySqlClient.MySqlDbType.VarChar), New MySql.Data.MySqlClient.MySqlParameter(Localization.StringTable.acbo(48704), MySql.Data.MySqlClient.MySqlDbType.VarChar), New MySql.Data.MySqlClient.MySqlParameter(Localization.StringTable.acbo(48714), MySql.Data.MySqlClient.MySqlDbType.VarChar)}
+        param = New Global.MySql.Data.MySqlClient.MySqlParameter() {New Global.MySql.Data.MySqlClient.MySqlParameter(Localization.StringTable.acbo(48676), Global.MySql.Data.MySqlClient.MySqlDbType.VarChar), New Global.MySql.Data.MySqlClient.MySqlParameter(Localization.StringTable.acbo(48690), Global.MySql.Data.MySqlClient.MySqlDbType.VarChar), New Global.MySql.Data.MySqlClient.MySqlParameter(Localization.StringTable.acbo(48704), Global.MySql.Data.MySqlClient.MySqlDbType.VarChar), New Global.MySql.Data.MySqlClient.MySqlParameter(Localization.StringTable.acbo(48714), Global.MySql.Data.MySqlClient.MySqlDbType.VarChar)}
 
-        mysqlcom = New MySql.Data.MySqlClient.MySqlCommand(sqlstr, connection)
+        mysqlcom = New Global.MySql.Data.MySqlClient.MySqlCommand(sqlstr, connection)
 
         bp = param IsNot Nothing
 
@@ -129,18 +129,18 @@ Class SqlDataGateway
 
     Public Shared Function InsertConfigRow(ByVal record, ByVal key, ByVal connection) As Boolean
         Dim sql As String
-        Dim mysqlcom As MySql.Data.MySqlClient.MySqlCommand
-        Dim param As MySql.Data.MySqlClient.MySqlParameter()
+        Dim mysqlcom As Global.MySql.Data.MySqlClient.MySqlCommand
+        Dim param As Global.MySql.Data.MySqlClient.MySqlParameter()
         Dim bp As Boolean
 
         ' The key goes into the SQL text while the four values are bound through the same
         ' parameter names as the update.
-        sql = Localization.StringTable.acbo(48724) & MySql.Data.MySqlClient.MySqlHelper.EscapeString(CStr(key) & "") & Localization.StringTable.acbo(11528)
+        sql = Localization.StringTable.acbo(48724) & Global.MySql.Data.MySqlClient.MySqlHelper.EscapeString(CStr(key) & "") & Localization.StringTable.acbo(11528)
 
-        param = New MySql.Data.MySqlClient.MySqlParameter() {New MySql.Data.MySqlClient.MySqlParameter(Localization.StringTable.acbo(48676), MySql.Data.MySqlClient.MySqlDbType.VarChar), New MySql.Data.MySqlClient.MySqlParameter(Localization.StringTable.acbo(48690), MySql.Data.MySqlClient.MySqlDbType.VarChar), New MySql.Data.MySqlClient.MySqlParameter(Localization.StringTable.acbo(48704), MySql.Data.MySqlClient.MySqlDbType.VarChar), New MySql.Data.MySqlClient.MySqlParameter(Localization.StringTable.acbo(48714), MySql.Data.MySqlClient.MySqlDbType.VarChar)}
+        param = New Global.MySql.Data.MySqlClient.MySqlParameter() {New Global.MySql.Data.MySqlClient.MySqlParameter(Localization.StringTable.acbo(48676), Global.MySql.Data.MySqlClient.MySqlDbType.VarChar), New Global.MySql.Data.MySqlClient.MySqlParameter(Localization.StringTable.acbo(48690), Global.MySql.Data.MySqlClient.MySqlDbType.VarChar), New Global.MySql.Data.MySqlClient.MySqlParameter(Localization.StringTable.acbo(48704), Global.MySql.Data.MySqlClient.MySqlDbType.VarChar), New Global.MySql.Data.MySqlClient.MySqlParameter(Localization.StringTable.acbo(48714), Global.MySql.Data.MySqlClient.MySqlDbType.VarChar)}
 
 
-        mysqlcom = New MySql.Data.MySqlClient.MySqlCommand(sql, connection)
+        mysqlcom = New Global.MySql.Data.MySqlClient.MySqlCommand(sql, connection)
 
         bp = param IsNot Nothing
         If bp Then
@@ -163,11 +163,11 @@ Class SqlDataGateway
 
     Public Shared Function DeleteRow(ByVal key, ByVal connection) As Boolean
         Dim sqlstr As String
-        Dim mysqlcom As MySql.Data.MySqlClient.MySqlCommand
+        Dim mysqlcom As Global.MySql.Data.MySqlClient.MySqlCommand
 
-        sqlstr = Localization.StringTable.acbo(48862) & MySql.Data.MySqlClient.MySqlHelper.EscapeString(CStr(key) & "") & Localization.StringTable.acbo(11528)
+        sqlstr = Localization.StringTable.acbo(48862) & Global.MySql.Data.MySqlClient.MySqlHelper.EscapeString(CStr(key) & "") & Localization.StringTable.acbo(11528)
 
-        mysqlcom = New MySql.Data.MySqlClient.MySqlCommand(sqlstr, connection)
+        mysqlcom = New Global.MySql.Data.MySqlClient.MySqlCommand(sqlstr, connection)
 
         ' False means no row matched the key.
         If mysqlcom.ExecuteNonQuery > 0 Then

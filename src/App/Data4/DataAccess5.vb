@@ -18,7 +18,7 @@ Class DataAccess5
         Dim 数据 As DataTable
         Dim 语句 As String
         Dim 表名 As String
-        语句 = "SELECT 支出流水.*,AccountName 支出帐户名称 FROM 支出流水 join Account on Account.id=支出流水.ID LEFT join 银行开户行 on 银行开户行.ID=Account.BankID WHERE 支出流水.供应商ID='" & MySql.Data.MySqlClient.MySqlHelper.EscapeString(CStr(供应商ID)) & "' order by 日期 desc"
+        语句 = "SELECT 支出流水.*,AccountName 支出帐户名称 FROM 支出流水 join Account on Account.id=支出流水.ID LEFT join 银行开户行 on 银行开户行.ID=Account.BankID WHERE 支出流水.供应商ID='" & Global.MySql.Data.MySqlClient.MySqlHelper.EscapeString(CStr(供应商ID)) & "' order by 日期 desc"
         表名 = "支出流水"
         数据 = FillDataTable(语句, 表名, myConnection)
         Return 数据
@@ -30,7 +30,7 @@ Class DataAccess5
         Dim 数据 As DataTable
         Dim 语句 As String
         Dim 表名 As String
-        语句 = "SELECT 支出流水.*,AccountName 支出帐户名称 FROM 支出流水 join Account on Account.id=支出流水.ID LEFT join 银行开户行 on 银行开户行.ID=Account.BankID WHERE 已结算=0 and 支出流水.供应商ID='" & MySql.Data.MySqlClient.MySqlHelper.EscapeString(CStr(供应商ID)) & "'"
+        语句 = "SELECT 支出流水.*,AccountName 支出帐户名称 FROM 支出流水 join Account on Account.id=支出流水.ID LEFT join 银行开户行 on 银行开户行.ID=Account.BankID WHERE 已结算=0 and 支出流水.供应商ID='" & Global.MySql.Data.MySqlClient.MySqlHelper.EscapeString(CStr(供应商ID)) & "'"
         表名 = "支出流水"
         数据 = FillDataTable(语句, 表名, myConnection)
         Return 数据
@@ -39,12 +39,12 @@ Class DataAccess5
     ''' Sums cash payments for rows with ID=1 whose date falls in the inclusive range. The second
     ''' value is cash paid minus claimed fees, and the third is cash paid alone.
     ''' </summary>
-    Public Shared Function ReadSummaryByDateRange(ByVal 开始时间 As Date, ByVal 结束时间 As Date, ByVal myConnection) As App.Metrics.MetricsSnapshot
-        Dim maReader As MySql.Data.MySqlClient.MySqlDataReader = Nothing
+    Public Shared Function ReadSummaryByDateRange(ByVal 开始时间 As Date, ByVal 结束时间 As Date, ByVal myConnection As Object) As App.Metrics.MetricsSnapshot
+        Dim maReader As Global.MySql.Data.MySqlClient.MySqlDataReader = Nothing
         Dim 合计 As App.Metrics.MetricsSnapshot = New App.Metrics.MetricsSnapshot
         Try
             Dim sqlstr As String = "select ID,SUM(现金支付)-SUM(索取费用) 出纳支出,SUM(现金支付) 现金支付  from 支出流水 where DATE_FORMAT(日期,'%Y-%m-%d')>='" & Format(开始时间, "yyyy-MM-dd") & "' and DATE_FORMAT(日期,'%Y-%m-%d')<='" & Format(结束时间, "yyyy-MM-dd") & "' and ID=1"
-            Dim 命令 As MySql.Data.MySqlClient.MySqlCommand = New MySql.Data.MySqlClient.MySqlCommand(sqlstr, CType(myConnection, MySql.Data.MySqlClient.MySqlConnection))
+            Dim 命令 As Global.MySql.Data.MySqlClient.MySqlCommand = New Global.MySql.Data.MySqlClient.MySqlCommand(sqlstr, CType(myConnection, Global.MySql.Data.MySqlClient.MySqlConnection))
             maReader = 命令.ExecuteReader
             ' An aggregate without GROUP BY always yields one row, so Read succeeds even when
             ' nothing matches. In that case the sums and ID are NULL, GetInt32 throws, and the
@@ -74,14 +74,14 @@ Class DataAccess5
     ''' no columns. Callers cannot tell a failure from an empty result.
     ''' </summary>
     Public Shared Function FillDataTable(ByVal 语句, ByVal 表名, ByVal myConnection) As DataTable
-        Dim maAdapter As MySql.Data.MySqlClient.MySqlDataAdapter
-        maAdapter = New MySql.Data.MySqlClient.MySqlDataAdapter()
+        Dim maAdapter As Global.MySql.Data.MySqlClient.MySqlDataAdapter
+        maAdapter = New Global.MySql.Data.MySqlClient.MySqlDataAdapter()
         Dim maSet As DataSet
         maSet = New DataSet()
         Dim 数据 As DataTable
         数据 = New DataTable
-        Dim 命令 As MySql.Data.MySqlClient.MySqlCommand
-        命令 = New MySql.Data.MySqlClient.MySqlCommand(CStr(语句), CType(myConnection, MySql.Data.MySqlClient.MySqlConnection))
+        Dim 命令 As Global.MySql.Data.MySqlClient.MySqlCommand
+        命令 = New Global.MySql.Data.MySqlClient.MySqlCommand(CStr(语句), CType(myConnection, Global.MySql.Data.MySqlClient.MySqlConnection))
         Try
             maAdapter.SelectCommand = 命令
             ' A data adapter opens a closed connection for the fill and closes it again, but
@@ -99,10 +99,10 @@ Class DataAccess5
     ''' </summary>
     Public Shared Function HasRecords(ByVal ID, ByVal myConnection) As Boolean
         Dim sqlstr As String
-        Dim 命令 As MySql.Data.MySqlClient.MySqlCommand
-        Dim maReader As MySql.Data.MySqlClient.MySqlDataReader
+        Dim 命令 As Global.MySql.Data.MySqlClient.MySqlCommand
+        Dim maReader As Global.MySql.Data.MySqlClient.MySqlDataReader
         sqlstr = "select 重量 from 支出流水 where ID=@ID"
-        命令 = New MySql.Data.MySqlClient.MySqlCommand(sqlstr, CType(myConnection, MySql.Data.MySqlClient.MySqlConnection))
+        命令 = New Global.MySql.Data.MySqlClient.MySqlCommand(sqlstr, CType(myConnection, Global.MySql.Data.MySqlClient.MySqlConnection))
         命令.Parameters.AddWithValue("@ID", ID)
         maReader = 命令.ExecuteReader
         If maReader.Read Then
@@ -123,10 +123,10 @@ Class DataAccess5
         支出 = New Timing.TimestampRecord
         Dim sqlstr As String
         sqlstr = "select * from 支出流水 left join 物流公司 on 物流公司.ID=支出流水.供应商ID left join 供应商 on 供应商.ID=支出流水.供应商ID where 支出流水.ID=@ID"
-        Dim 命令 As MySql.Data.MySqlClient.MySqlCommand
-        命令 = New MySql.Data.MySqlClient.MySqlCommand(sqlstr, CType(myConnection, MySql.Data.MySqlClient.MySqlConnection))
+        Dim 命令 As Global.MySql.Data.MySqlClient.MySqlCommand
+        命令 = New Global.MySql.Data.MySqlClient.MySqlCommand(sqlstr, CType(myConnection, Global.MySql.Data.MySqlClient.MySqlConnection))
         命令.Parameters.AddWithValue("@ID", ID)
-        Dim maReader As MySql.Data.MySqlClient.MySqlDataReader
+        Dim maReader As Global.MySql.Data.MySqlClient.MySqlDataReader
         maReader = 命令.ExecuteReader
         ' A NULL in any mapped column makes its conversion throw.
         If maReader.Read Then
@@ -162,31 +162,31 @@ Class DataAccess5
     End Function
     Public Shared Function SaveRecord(ByVal 支出, ByVal myConnection) As Boolean
         Dim 语句 As String
-        Dim 参数 As MySql.Data.MySqlClient.MySqlParameter()
-        Dim 命令 As MySql.Data.MySqlClient.MySqlCommand
+        Dim 参数 As Global.MySql.Data.MySqlClient.MySqlParameter()
+        Dim 命令 As Global.MySql.Data.MySqlClient.MySqlCommand
         语句 = "insert into 支出流水(酒店编号,日期,供应商ID,`帐户ID`,索取费用,重量,合计,易腐费用,配送费用,运费,其他费用,现金支付,每件金额,出库重量,国际运费,备注,领用人,开始时间,结束时间,单号)values(@酒店编号,@日期,@供应商ID,@帐户ID,@索取费用,@重量,@合计,@易腐费用,@配送费用,@运费,@其他费用,@现金支付,@每件金额,@出库重量,@国际运费,@备注,@领用人,@开始时间,@结束时间,@单号)"
-        参数 = New MySql.Data.MySqlClient.MySqlParameter() {
-            New MySql.Data.MySqlClient.MySqlParameter("@日期", MySql.Data.MySqlClient.MySqlDbType.DateTime),
-            New MySql.Data.MySqlClient.MySqlParameter("@酒店编号", MySql.Data.MySqlClient.MySqlDbType.VarChar),
-            New MySql.Data.MySqlClient.MySqlParameter("@供应商ID", MySql.Data.MySqlClient.MySqlDbType.VarChar),
-            New MySql.Data.MySqlClient.MySqlParameter("@帐户ID", MySql.Data.MySqlClient.MySqlDbType.VarChar),
-            New MySql.Data.MySqlClient.MySqlParameter("@索取费用", MySql.Data.MySqlClient.MySqlDbType.Decimal),
-            New MySql.Data.MySqlClient.MySqlParameter("@重量", MySql.Data.MySqlClient.MySqlDbType.VarChar),
-            New MySql.Data.MySqlClient.MySqlParameter("@合计", MySql.Data.MySqlClient.MySqlDbType.VarChar),
-            New MySql.Data.MySqlClient.MySqlParameter("@易腐费用", MySql.Data.MySqlClient.MySqlDbType.VarChar),
-            New MySql.Data.MySqlClient.MySqlParameter("@配送费用", MySql.Data.MySqlClient.MySqlDbType.VarChar),
-            New MySql.Data.MySqlClient.MySqlParameter("@运费", MySql.Data.MySqlClient.MySqlDbType.VarChar),
-            New MySql.Data.MySqlClient.MySqlParameter("@其他费用", MySql.Data.MySqlClient.MySqlDbType.VarChar),
-            New MySql.Data.MySqlClient.MySqlParameter("@现金支付", MySql.Data.MySqlClient.MySqlDbType.Decimal),
-            New MySql.Data.MySqlClient.MySqlParameter("@每件金额", MySql.Data.MySqlClient.MySqlDbType.Decimal),
-            New MySql.Data.MySqlClient.MySqlParameter("@出库重量", MySql.Data.MySqlClient.MySqlDbType.Decimal),
-            New MySql.Data.MySqlClient.MySqlParameter("@国际运费", MySql.Data.MySqlClient.MySqlDbType.Decimal),
-            New MySql.Data.MySqlClient.MySqlParameter("@备注", MySql.Data.MySqlClient.MySqlDbType.VarChar),
-            New MySql.Data.MySqlClient.MySqlParameter("@领用人", MySql.Data.MySqlClient.MySqlDbType.Decimal),
-            New MySql.Data.MySqlClient.MySqlParameter("@开始时间", MySql.Data.MySqlClient.MySqlDbType.Decimal),
-            New MySql.Data.MySqlClient.MySqlParameter("@结束时间", MySql.Data.MySqlClient.MySqlDbType.Decimal),
-            New MySql.Data.MySqlClient.MySqlParameter("@单号", MySql.Data.MySqlClient.MySqlDbType.VarChar)}
-        命令 = New MySql.Data.MySqlClient.MySqlCommand(语句, CType(myConnection, MySql.Data.MySqlClient.MySqlConnection))
+        参数 = New Global.MySql.Data.MySqlClient.MySqlParameter() {
+            New Global.MySql.Data.MySqlClient.MySqlParameter("@日期", Global.MySql.Data.MySqlClient.MySqlDbType.DateTime),
+            New Global.MySql.Data.MySqlClient.MySqlParameter("@酒店编号", Global.MySql.Data.MySqlClient.MySqlDbType.VarChar),
+            New Global.MySql.Data.MySqlClient.MySqlParameter("@供应商ID", Global.MySql.Data.MySqlClient.MySqlDbType.VarChar),
+            New Global.MySql.Data.MySqlClient.MySqlParameter("@帐户ID", Global.MySql.Data.MySqlClient.MySqlDbType.VarChar),
+            New Global.MySql.Data.MySqlClient.MySqlParameter("@索取费用", Global.MySql.Data.MySqlClient.MySqlDbType.Decimal),
+            New Global.MySql.Data.MySqlClient.MySqlParameter("@重量", Global.MySql.Data.MySqlClient.MySqlDbType.VarChar),
+            New Global.MySql.Data.MySqlClient.MySqlParameter("@合计", Global.MySql.Data.MySqlClient.MySqlDbType.VarChar),
+            New Global.MySql.Data.MySqlClient.MySqlParameter("@易腐费用", Global.MySql.Data.MySqlClient.MySqlDbType.VarChar),
+            New Global.MySql.Data.MySqlClient.MySqlParameter("@配送费用", Global.MySql.Data.MySqlClient.MySqlDbType.VarChar),
+            New Global.MySql.Data.MySqlClient.MySqlParameter("@运费", Global.MySql.Data.MySqlClient.MySqlDbType.VarChar),
+            New Global.MySql.Data.MySqlClient.MySqlParameter("@其他费用", Global.MySql.Data.MySqlClient.MySqlDbType.VarChar),
+            New Global.MySql.Data.MySqlClient.MySqlParameter("@现金支付", Global.MySql.Data.MySqlClient.MySqlDbType.Decimal),
+            New Global.MySql.Data.MySqlClient.MySqlParameter("@每件金额", Global.MySql.Data.MySqlClient.MySqlDbType.Decimal),
+            New Global.MySql.Data.MySqlClient.MySqlParameter("@出库重量", Global.MySql.Data.MySqlClient.MySqlDbType.Decimal),
+            New Global.MySql.Data.MySqlClient.MySqlParameter("@国际运费", Global.MySql.Data.MySqlClient.MySqlDbType.Decimal),
+            New Global.MySql.Data.MySqlClient.MySqlParameter("@备注", Global.MySql.Data.MySqlClient.MySqlDbType.VarChar),
+            New Global.MySql.Data.MySqlClient.MySqlParameter("@领用人", Global.MySql.Data.MySqlClient.MySqlDbType.Decimal),
+            New Global.MySql.Data.MySqlClient.MySqlParameter("@开始时间", Global.MySql.Data.MySqlClient.MySqlDbType.Decimal),
+            New Global.MySql.Data.MySqlClient.MySqlParameter("@结束时间", Global.MySql.Data.MySqlClient.MySqlDbType.Decimal),
+            New Global.MySql.Data.MySqlClient.MySqlParameter("@单号", Global.MySql.Data.MySqlClient.MySqlDbType.VarChar)}
+        命令 = New Global.MySql.Data.MySqlClient.MySqlCommand(语句, CType(myConnection, Global.MySql.Data.MySqlClient.MySqlConnection))
         If 参数 IsNot Nothing Then
             命令.Parameters.AddRange(参数)
         End If
@@ -223,31 +223,31 @@ Class DataAccess5
     ''' </summary>
     Public Shared Function UpdateRecord(ByVal 支出, ByVal ID, ByVal myConnection) As Boolean
         Dim 语句 As String
-        Dim 参数 As MySql.Data.MySqlClient.MySqlParameter()
-        Dim 命令 As MySql.Data.MySqlClient.MySqlCommand
+        Dim 参数 As Global.MySql.Data.MySqlClient.MySqlParameter()
+        Dim 命令 As Global.MySql.Data.MySqlClient.MySqlCommand
         语句 = "update 支出流水 set  日期=@日期,供应商ID=@供应商ID,`帐户ID`=@帐户ID,索取费用=@索取费用,重量=@重量,合计=@合计,易腐费用=@易腐费用,配送费用=@配送费用,运费=@运费,其他费用=@其他费用,现金支付=@现金支付,每件金额=@每件金额,出库重量=@出库重量,国际运费=@国际运费,备注=@备注,领用人=@领用人,开始时间=@开始时间,结束时间=@结束时间,单号=@单号 where ID=@ID"
-        参数 = New MySql.Data.MySqlClient.MySqlParameter() {
-            New MySql.Data.MySqlClient.MySqlParameter("@日期", MySql.Data.MySqlClient.MySqlDbType.DateTime),
-            New MySql.Data.MySqlClient.MySqlParameter("@酒店编号", MySql.Data.MySqlClient.MySqlDbType.VarChar),
-            New MySql.Data.MySqlClient.MySqlParameter("@供应商ID", MySql.Data.MySqlClient.MySqlDbType.VarChar),
-            New MySql.Data.MySqlClient.MySqlParameter("@帐户ID", MySql.Data.MySqlClient.MySqlDbType.VarChar),
-            New MySql.Data.MySqlClient.MySqlParameter("@索取费用", MySql.Data.MySqlClient.MySqlDbType.Decimal),
-            New MySql.Data.MySqlClient.MySqlParameter("@重量", MySql.Data.MySqlClient.MySqlDbType.VarChar),
-            New MySql.Data.MySqlClient.MySqlParameter("@合计", MySql.Data.MySqlClient.MySqlDbType.VarChar),
-            New MySql.Data.MySqlClient.MySqlParameter("@易腐费用", MySql.Data.MySqlClient.MySqlDbType.VarChar),
-            New MySql.Data.MySqlClient.MySqlParameter("@配送费用", MySql.Data.MySqlClient.MySqlDbType.VarChar),
-            New MySql.Data.MySqlClient.MySqlParameter("@运费", MySql.Data.MySqlClient.MySqlDbType.VarChar),
-            New MySql.Data.MySqlClient.MySqlParameter("@其他费用", MySql.Data.MySqlClient.MySqlDbType.VarChar),
-            New MySql.Data.MySqlClient.MySqlParameter("@现金支付", MySql.Data.MySqlClient.MySqlDbType.Decimal),
-            New MySql.Data.MySqlClient.MySqlParameter("@每件金额", MySql.Data.MySqlClient.MySqlDbType.Decimal),
-            New MySql.Data.MySqlClient.MySqlParameter("@出库重量", MySql.Data.MySqlClient.MySqlDbType.Decimal),
-            New MySql.Data.MySqlClient.MySqlParameter("@国际运费", MySql.Data.MySqlClient.MySqlDbType.Decimal),
-            New MySql.Data.MySqlClient.MySqlParameter("@备注", MySql.Data.MySqlClient.MySqlDbType.VarChar),
-            New MySql.Data.MySqlClient.MySqlParameter("@领用人", MySql.Data.MySqlClient.MySqlDbType.Decimal),
-            New MySql.Data.MySqlClient.MySqlParameter("@开始时间", MySql.Data.MySqlClient.MySqlDbType.Decimal),
-            New MySql.Data.MySqlClient.MySqlParameter("@结束时间", MySql.Data.MySqlClient.MySqlDbType.Decimal),
-            New MySql.Data.MySqlClient.MySqlParameter("@单号", MySql.Data.MySqlClient.MySqlDbType.VarChar)}
-        命令 = New MySql.Data.MySqlClient.MySqlCommand(语句, CType(myConnection, MySql.Data.MySqlClient.MySqlConnection))
+        参数 = New Global.MySql.Data.MySqlClient.MySqlParameter() {
+            New Global.MySql.Data.MySqlClient.MySqlParameter("@日期", Global.MySql.Data.MySqlClient.MySqlDbType.DateTime),
+            New Global.MySql.Data.MySqlClient.MySqlParameter("@酒店编号", Global.MySql.Data.MySqlClient.MySqlDbType.VarChar),
+            New Global.MySql.Data.MySqlClient.MySqlParameter("@供应商ID", Global.MySql.Data.MySqlClient.MySqlDbType.VarChar),
+            New Global.MySql.Data.MySqlClient.MySqlParameter("@帐户ID", Global.MySql.Data.MySqlClient.MySqlDbType.VarChar),
+            New Global.MySql.Data.MySqlClient.MySqlParameter("@索取费用", Global.MySql.Data.MySqlClient.MySqlDbType.Decimal),
+            New Global.MySql.Data.MySqlClient.MySqlParameter("@重量", Global.MySql.Data.MySqlClient.MySqlDbType.VarChar),
+            New Global.MySql.Data.MySqlClient.MySqlParameter("@合计", Global.MySql.Data.MySqlClient.MySqlDbType.VarChar),
+            New Global.MySql.Data.MySqlClient.MySqlParameter("@易腐费用", Global.MySql.Data.MySqlClient.MySqlDbType.VarChar),
+            New Global.MySql.Data.MySqlClient.MySqlParameter("@配送费用", Global.MySql.Data.MySqlClient.MySqlDbType.VarChar),
+            New Global.MySql.Data.MySqlClient.MySqlParameter("@运费", Global.MySql.Data.MySqlClient.MySqlDbType.VarChar),
+            New Global.MySql.Data.MySqlClient.MySqlParameter("@其他费用", Global.MySql.Data.MySqlClient.MySqlDbType.VarChar),
+            New Global.MySql.Data.MySqlClient.MySqlParameter("@现金支付", Global.MySql.Data.MySqlClient.MySqlDbType.Decimal),
+            New Global.MySql.Data.MySqlClient.MySqlParameter("@每件金额", Global.MySql.Data.MySqlClient.MySqlDbType.Decimal),
+            New Global.MySql.Data.MySqlClient.MySqlParameter("@出库重量", Global.MySql.Data.MySqlClient.MySqlDbType.Decimal),
+            New Global.MySql.Data.MySqlClient.MySqlParameter("@国际运费", Global.MySql.Data.MySqlClient.MySqlDbType.Decimal),
+            New Global.MySql.Data.MySqlClient.MySqlParameter("@备注", Global.MySql.Data.MySqlClient.MySqlDbType.VarChar),
+            New Global.MySql.Data.MySqlClient.MySqlParameter("@领用人", Global.MySql.Data.MySqlClient.MySqlDbType.Decimal),
+            New Global.MySql.Data.MySqlClient.MySqlParameter("@开始时间", Global.MySql.Data.MySqlClient.MySqlDbType.Decimal),
+            New Global.MySql.Data.MySqlClient.MySqlParameter("@结束时间", Global.MySql.Data.MySqlClient.MySqlDbType.Decimal),
+            New Global.MySql.Data.MySqlClient.MySqlParameter("@单号", Global.MySql.Data.MySqlClient.MySqlDbType.VarChar)}
+        命令 = New Global.MySql.Data.MySqlClient.MySqlCommand(语句, CType(myConnection, Global.MySql.Data.MySqlClient.MySqlConnection))
         命令.Parameters.AddWithValue("@ID", ID)
         If 参数 IsNot Nothing Then
             命令.Parameters.AddRange(参数)
@@ -285,9 +285,9 @@ Class DataAccess5
     ''' </summary>
     Public Shared Function ExecuteCommand(ByVal 支出流水ID, ByVal myConnection) As Boolean
         Dim 语句 As String
-        Dim 命令 As MySql.Data.MySqlClient.MySqlCommand
+        Dim 命令 As Global.MySql.Data.MySqlClient.MySqlCommand
         语句 = "UPDATE 支出流水 SET 已结算=0 WHERE ID=@ID"
-        命令 = New MySql.Data.MySqlClient.MySqlCommand(语句, CType(myConnection, MySql.Data.MySqlClient.MySqlConnection))
+        命令 = New Global.MySql.Data.MySqlClient.MySqlCommand(语句, CType(myConnection, Global.MySql.Data.MySqlClient.MySqlConnection))
         命令.Parameters.AddWithValue("@ID", 支出流水ID)
         If 命令.ExecuteNonQuery() > 0 Then
             Return True

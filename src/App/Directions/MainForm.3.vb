@@ -8,38 +8,38 @@ Namespace App.Directions
         ''' </summary>
         Private Function BuildReport() As BoardRecord
             Dim record As New BoardRecord()
-            ' RecordDate does not come straight from the current time. The time is first written
+            ' Timestamp does not come straight from the current time. The time is first written
             ' out with the table's format string and then read back, so the record keeps only what
             ' that format string preserves.
-            record.RecordDate = ToDateValue(FormatValue(aj.AppContext.CurrentTime, StringTable.GetString(6240)))
-            record.TextBox2Text = GetTextBoxText(Me.MyTextBox2)
-            record.TextBox4Text = GetTextBoxText(Me.MyTextBox4)
-            record.TextBox5Value = ParseValue(GetTextBoxText(Me.MyTextBox5))
-            record.ComboBox1Text = GetComboBoxText(Me.MyComboBox1)
-            record.ComboBox2Text = GetComboBoxText(Me.MyComboBox2)
-            record.ComboBox3Text = GetComboBoxText(Me.MyComboBox3)
-            record.ComboBox4Text = GetComboBoxText(Me.MyComboBox4)
-            record.TextBox3Value = ParseValue(GetTextBoxText(Me.MyTextBox3))
-            record.TextBox1Value = ParseValue(GetTextBoxText(Me.MyTextBox1))
-            record.TextBox6Value = ParseValue(GetTextBoxText(Me.MyTextBox6))
-            record.TextBox7Value = ParseValue(GetTextBoxText(Me.MyTextBox7))
+            record.Timestamp = ToDateValue(FormatValue(aj.AppContext.CurrentTime, StringTable.GetString(6240)))
+            record.Title = GetTextBoxText(Me.MyTextBox2)
+            record.Notes = GetTextBoxText(Me.MyTextBox4)
+            record.Rate = ParseValue(GetTextBoxText(Me.MyTextBox5))
+            record.Source = GetComboBoxText(Me.MyComboBox1)
+            record.Target = GetComboBoxText(Me.MyComboBox2)
+            record.Owner = GetComboBoxText(Me.MyComboBox3)
+            record.Region = GetComboBoxText(Me.MyComboBox4)
+            record.Weight = ParseValue(GetTextBoxText(Me.MyTextBox3))
+            record.Offset = ParseValue(GetTextBoxText(Me.MyTextBox1))
+            record.Ratio = ParseValue(GetTextBoxText(Me.MyTextBox6))
+            record.Scale = ParseValue(GetTextBoxText(Me.MyTextBox7))
             ' RadioButton1 takes precedence over RadioButton2. RadioButton3 is never read: the
             ' third mode text is the fallback whenever neither of the first two is checked,
             ' including when no button is checked at all.
             Dim firstChecked As Boolean = IsChecked(Me.RadioButton1)
             If firstChecked Then
-                record.ModeText = StringTable.GetString(53444)
+                record.Kind = StringTable.GetString(53444)
             Else
                 Dim secondChecked As Boolean = IsChecked(Me.RadioButton2)
                 If secondChecked Then
-                    record.ModeText = StringTable.GetString(58640)
+                    record.Kind = StringTable.GetString(58640)
                 Else
-                    record.ModeText = StringTable.GetString(27034)
+                    record.Kind = StringTable.GetString(27034)
                 End If
             End If
-            record.TextBox8Value = ParseValue(GetTextBoxText(Me.MyTextBox8))
-            record.TextBox9Value = ParseValue(GetTextBoxText(Me.MyTextBox9))
-            record.TextBox10Value = ParseValue(GetTextBoxText(Me.MyTextBox10))
+            record.Margin = ParseValue(GetTextBoxText(Me.MyTextBox8))
+            record.Padding = ParseValue(GetTextBoxText(Me.MyTextBox9))
+            record.Depth = ParseValue(GetTextBoxText(Me.MyTextBox10))
             Return record
         End Function
 

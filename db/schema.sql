@@ -1,0 +1,74 @@
+-- The tables and the view that the program's literal SQL names, in the plainest form that its
+-- readers accept. Columns are in the order the readers take them by position: phy as
+-- Database.DataQueries.ReadRecord reads it, 支出流水 as App.Data4.DataAccess5.ReadRecord reads it.
+SET NAMES utf8mb4;
+
+CREATE TABLE phy (
+  phyCode BIGINT AUTO_INCREMENT PRIMARY KEY,
+  phyDateTime DATETIME,
+  city VARCHAR(255),
+  province VARCHAR(255),
+  country VARCHAR(255),
+  phyOrderNo DOUBLE,
+  phyBillno VARCHAR(255),
+  YSBillNo VARCHAR(255),
+  clientCode VARCHAR(255),
+  subject VARCHAR(255),
+  unit VARCHAR(255),
+  Amount1 VARCHAR(255),
+  field1 DOUBLE,
+  field2 DOUBLE,
+  field3 DOUBLE,
+  field4 DOUBLE,
+  Amount2 VARCHAR(255),
+  ClientPrice DOUBLE,
+  KLPrice DOUBLE,
+  LMPrice DOUBLE,
+  OtherPrice VARCHAR(255)
+);
+
+CREATE VIEW phy_allOnly AS SELECT * FROM phy;
+
+CREATE TABLE 支出流水 (
+  ID BIGINT AUTO_INCREMENT PRIMARY KEY,
+  日期 DATETIME,
+  酒店编号 VARCHAR(255),
+  供应商ID VARCHAR(255),
+  帐户ID VARCHAR(255),
+  索取费用 DOUBLE,
+  重量 VARCHAR(255),
+  合计 VARCHAR(255),
+  易腐费用 VARCHAR(255),
+  配送费用 VARCHAR(255),
+  运费 VARCHAR(255),
+  其他费用 VARCHAR(255),
+  现金支付 DOUBLE,
+  每件金额 DOUBLE,
+  出库重量 DOUBLE,
+  国际运费 DOUBLE,
+  备注 VARCHAR(255),
+  领用人 DOUBLE,
+  开始时间 DOUBLE,
+  结束时间 DOUBLE,
+  单号 VARCHAR(255),
+  已结算 INT NOT NULL DEFAULT 0
+);
+
+CREATE TABLE Account (id BIGINT PRIMARY KEY, AccountName VARCHAR(255), BankID BIGINT);
+CREATE TABLE 银行开户行 (ID BIGINT PRIMARY KEY);
+CREATE TABLE 物流公司 (ID VARCHAR(255) PRIMARY KEY);
+CREATE TABLE 供应商 (ID VARCHAR(255) PRIMARY KEY);
+
+CREATE TABLE product (
+  P_id INT AUTO_INCREMENT PRIMARY KEY,
+  P_name VARCHAR(255),
+  P_weight DOUBLE,
+  P_tpye VARCHAR(255)
+);
+
+-- DataAccess4.MySqlGateway reads a TransCustomer row as (ID, second column).
+CREATE TABLE TransCustomer (ID BIGINT PRIMARY KEY, Name VARCHAR(255) NOT NULL DEFAULT '');
+CREATE TABLE TransOffice_Route_Rule (TransOfficeID BIGINT, GColID BIGINT);
+CREATE TABLE Receipt_Merchants (ID BIGINT PRIMARY KEY);
+CREATE TABLE Merchant (Get_Prize_ps VARCHAR(255));
+CREATE TABLE sys (CK_CY_DefaultValueChange VARCHAR(255));
