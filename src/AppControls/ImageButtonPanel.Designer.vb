@@ -84,12 +84,12 @@ Partial Class ImageButtonPanel
         '
         Me.PngButton1.BackColor = System.Drawing.Color.Transparent
         Me.PngButton1.BackgroundImage = Global.Properties.Resources2.GetImage3666()
-        Me.PngButton1.rey(Global.Properties.Resources2.GetImage3666())
-        Me.PngButton1.rfa("")
-        Me.PngButton1.rew(Global.Properties.Resources2.GetImage3686())
-        Me.PngButton1.rfe(255)
-        Me.PngButton1.rfc(System.Drawing.Color.White)
-        Me.PngButton1.reu(Global.Properties.Resources2.GetImage3666())
+        Me.PngButton1.SetImage(Global.Properties.Resources2.GetImage3666())
+        Me.PngButton1.SetPath("")
+        Me.PngButton1.SetBackImage(Global.Properties.Resources2.GetImage3686())
+        Me.PngButton1.SetOpacity(255)
+        Me.PngButton1.SetTint(System.Drawing.Color.White)
+        Me.PngButton1.SetPressedImage(Global.Properties.Resources2.GetImage3666())
         Me.PngButton1.Cursor = System.Windows.Forms.Cursors.Hand
         Me.PngButton1.Dock = System.Windows.Forms.DockStyle.Fill
         Me.PngButton1.Location = New System.Drawing.Point(0, 0)

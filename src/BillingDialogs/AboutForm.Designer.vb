@@ -40,12 +40,12 @@ Partial Class AboutForm
         Me.PngButton1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.PngButton1.BackColor = System.Drawing.Color.Transparent
         Me.PngButton1.BackgroundImage = Global.Properties.Resources2.GetImage1564()
-        Me.PngButton1.rey(Global.Properties.Resources2.GetImage1632())
-        Me.PngButton1.rfa("")
-        Me.PngButton1.rew(Global.Properties.Resources2.GetImage1598())
-        Me.PngButton1.rfe(255)
-        Me.PngButton1.rfc(System.Drawing.Color.White)
-        Me.PngButton1.reu(Global.Properties.Resources2.GetImage1564())
+        Me.PngButton1.SetImage(Global.Properties.Resources2.GetImage1632())
+        Me.PngButton1.SetPath("")
+        Me.PngButton1.SetBackImage(Global.Properties.Resources2.GetImage1598())
+        Me.PngButton1.SetOpacity(255)
+        Me.PngButton1.SetTint(System.Drawing.Color.White)
+        Me.PngButton1.SetPressedImage(Global.Properties.Resources2.GetImage1564())
         Me.PngButton1.Location = New System.Drawing.Point(452, 0)
         Me.PngButton1.Name = Localization.StringTable.acbo(11822)
         Me.PngButton1.Size = New System.Drawing.Size(43, 23)
@@ -112,12 +112,12 @@ Partial Class AboutForm
         'CommandLink1
         '
         Me.CommandLink1.BackColor = System.Drawing.Color.Transparent
-        Me.CommandLink1.acor = True
-        Me.CommandLink1.acos = ""
+        Me.CommandLink1.TextBold = True
+        Me.CommandLink1.Caption = ""
         Me.CommandLink1.Font = New System.Drawing.Font(Localization.StringTable.acbo(13906), 10.5!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
-        Me.CommandLink1.acoq = Localization.StringTable.acbo(13914)
-        Me.CommandLink1.acot = Nothing
-        Me.CommandLink1.acou = New System.Drawing.Size(16, 16)
+        Me.CommandLink1.Description = Localization.StringTable.acbo(13914)
+        Me.CommandLink1.LinkImage = Nothing
+        Me.CommandLink1.ImageSize = New System.Drawing.Size(16, 16)
         Me.CommandLink1.Location = New System.Drawing.Point(398, 245)
         Me.CommandLink1.Name = Localization.StringTable.acbo(5500)
         Me.CommandLink1.Size = New System.Drawing.Size(81, 29)
@@ -151,7 +151,7 @@ Partial Class AboutForm
         Me.Controls.Add(Me.Panel1)
         Me.Icon = CType(resources.GetObject(Localization.StringTable.acbo(8270)), System.Drawing.Icon)
         Me.Name = Localization.StringTable.acbo(28666)
-        Me.aclo = False
+        Me.CanResize = False
         Me.Text = Localization.StringTable.acbo(28666)
         Me.Controls.SetChildIndex(Me.Panel1, 0)
         Me.Controls.SetChildIndex(Me.Label4, 0)

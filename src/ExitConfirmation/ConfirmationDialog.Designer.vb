@@ -65,10 +65,10 @@ Partial Class ConfirmationDialog
         '
         'CommandLink2
         '
-        Me.CommandLink2.acos = ""
+        Me.CommandLink2.Caption = ""
         Me.CommandLink2.Font = New System.Drawing.Font("微软雅黑", 10.5!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
-        Me.CommandLink2.acoq = ""
-        Me.CommandLink2.acou = New System.Drawing.Size(16, 16)
+        Me.CommandLink2.Description = ""
+        Me.CommandLink2.ImageSize = New System.Drawing.Size(16, 16)
         Me.CommandLink2.Location = New System.Drawing.Point(306, 102)
         Me.CommandLink2.Name = "CommandLink2"
         Me.CommandLink2.Size = New System.Drawing.Size(81, 29)
@@ -76,10 +76,10 @@ Partial Class ConfirmationDialog
         '
         'CommandLink1
         '
-        Me.CommandLink1.acos = ""
+        Me.CommandLink1.Caption = ""
         Me.CommandLink1.Font = New System.Drawing.Font("微软雅黑", 10.5!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
-        Me.CommandLink1.acoq = ""
-        Me.CommandLink1.acou = New System.Drawing.Size(16, 16)
+        Me.CommandLink1.Description = ""
+        Me.CommandLink1.ImageSize = New System.Drawing.Size(16, 16)
         Me.CommandLink1.Location = New System.Drawing.Point(219, 102)
         Me.CommandLink1.Name = "CommandLink1"
         Me.CommandLink1.Size = New System.Drawing.Size(81, 29)
@@ -94,7 +94,7 @@ Partial Class ConfirmationDialog
         Me.Controls.Add(Me.Panel2)
         Me.Controls.Add(Me.Panel1)
         Me.DoubleBuffered = True
-        Me.acln = System.Windows.Forms.FormBorderStyle.None
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.Name = "百思消息窗口"

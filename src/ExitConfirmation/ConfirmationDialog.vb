@@ -4,6 +4,12 @@ Imports System.Drawing.Drawing2D
 Namespace ExitConfirmation
 Partial Class ConfirmationDialog
 
+    Public Sub New(ByVal message As String, ByVal caption As String)
+        InitializeComponent()
+        Label1.Text = message
+        Me.Text = caption
+    End Sub
+
     <DllImportAttribute("user32.dll", EntryPoint:="ReleaseCapture")> _
     Public Shared Function ReleaseCapture() As Boolean
     End Function

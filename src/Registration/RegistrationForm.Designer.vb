@@ -130,11 +130,11 @@ Partial Class RegistrationForm
         'CommandLink1
         '
         Me.CommandLink1.BackColor = System.Drawing.Color.LightSkyBlue
-        Me.CommandLink1.ShowArrow = True
-        Me.CommandLink1.Title = "确定密码"
+        Me.CommandLink1.TextBold = True
+        Me.CommandLink1.Caption = "确定密码"
         Me.CommandLink1.Font = New System.Drawing.Font("微软雅黑", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.CommandLink1.Note = "更改"
-        Me.CommandLink1.Glyph = Nothing
+        Me.CommandLink1.Description = "更改"
+        Me.CommandLink1.LinkImage = Nothing
         Me.CommandLink1.Location = New System.Drawing.Point(125, 298)
         Me.CommandLink1.Name = "CommandLink1"
         Me.CommandLink1.Size = New System.Drawing.Size(181, 39)

@@ -9,7 +9,7 @@ Class RegistrationForm
     Private _ownerForm As Form
 
     Private Sub RegistrationForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        AppState = FormBorderStyle.FixedSingle
+        FormBorderStyle = FormBorderStyle.FixedSingle
 
         '生成验证码变量赋值到全局变量
         _captchaText = CreateRandomCode(4)
@@ -62,7 +62,7 @@ Class RegistrationForm
                         MyTextBox3.Enabled = False
                         MyTextBox4.Enabled = False
                         MyTextBox5.Enabled = False
-                        CommandLink1.Note = ""
+                        CommandLink1.Description = ""
                         BackgroundWorker1.RunWorkerAsync()
                     End If
                 Else
@@ -177,7 +177,7 @@ Class RegistrationForm
         MyTextBox3.Enabled = True
         MyTextBox4.Enabled = True
         MyTextBox5.Enabled = True
-        CommandLink1.Note = "更改"
+        CommandLink1.Description = "更改"
         Dim failed As Boolean = responds = "再获取一个试试"
         If failed Then
             Dim errorForm As New App.TitleBar.BorderlessForm("再获取一个试试", "")

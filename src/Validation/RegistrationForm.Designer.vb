@@ -153,11 +153,11 @@ Partial Friend Class RegistrationForm
         'CommandLink1
         '
         Me.CommandLink1.BackColor = System.Drawing.Color.LightSkyBlue
-        Me.CommandLink1.acor = True
-        Me.CommandLink1.acos = ""
+        Me.CommandLink1.TextBold = True
+        Me.CommandLink1.Caption = ""
         Me.CommandLink1.Font = New System.Drawing.Font("宋体", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.CommandLink1.acoq = ib.StringTable.acbo(50992)
-        Me.CommandLink1.acot = Nothing
+        Me.CommandLink1.Description = ib.StringTable.acbo(50992)
+        Me.CommandLink1.LinkImage = Nothing
         Me.CommandLink1.Location = New System.Drawing.Point(121, 278)
         Me.CommandLink1.Name = "CommandLink1"
         Me.CommandLink1.Size = New System.Drawing.Size(243, 39)
@@ -216,7 +216,7 @@ Partial Friend Class RegistrationForm
         Me.Controls.Add(Me.MyTextBox3)
         Me.Name = "用户注册"
         Me.ShowIcon = False
-        Me.aclo = False
+        Me.CanResize = False
         Me.Text = "用户注册"
         Me.Controls.SetChildIndex(Me.MyTextBox3, 0)
         Me.Controls.SetChildIndex(Me.MyTextBox4, 0)

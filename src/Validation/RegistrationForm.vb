@@ -6,7 +6,7 @@ Partial Friend Class RegistrationForm
     Public Shared CaptchaText As Object = ""
 
     Private Sub RegistrationForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Me.acln = Windows.Forms.FormBorderStyle.FixedSingle '固定窗体大小
+        Me.FormBorderStyle = Windows.Forms.FormBorderStyle.FixedSingle '固定窗体大小
         CaptchaText = CreateCaptcha(4)
         DrawCaptcha(CStr(CaptchaText))
     End Sub

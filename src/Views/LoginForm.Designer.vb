@@ -80,12 +80,12 @@ Partial Class LoginForm
         'CrystalButton1
         '
         Me.CrystalButton1.BackColor = System.Drawing.Color.Transparent
-        Me.CrystalButton1.SetAccentColor(System.Drawing.Color.FromArgb(CType(CType(126, Byte), Integer), CType(CType(216, Byte), Integer), CType(CType(218, Byte), Integer)))
-        Me.CrystalButton1.SetCaptionText(Localization.StringTable.GetString(14284))
-        Me.CrystalButton1.SetTopLevel(192)
-        Me.CrystalButton1.SetMaxLevel(255)
-        Me.CrystalButton1.SetForeAlpha(255)
-        Me.CrystalButton1.SetForeColor(System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(60, Byte), Integer)))
+        Me.CrystalButton1.AccentColor = System.Drawing.Color.FromArgb(CType(CType(126, Byte), Integer), CType(CType(216, Byte), Integer), CType(CType(218, Byte), Integer))
+        Me.CrystalButton1.CaptionText = Localization.StringTable.GetString(14284)
+        Me.CrystalButton1.TopLevel = 192
+        Me.CrystalButton1.MaxLevel = 255
+        Me.CrystalButton1.ForeAlpha = 255
+        Me.CrystalButton1.ForeColor = System.Drawing.Color.FromArgb(CType(CType(60, Byte), Integer), CType(CType(60, Byte), Integer), CType(CType(60, Byte), Integer))
         Me.CrystalButton1.Font = New System.Drawing.Font(Localization.StringTable.GetString(5008), 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
         Me.CrystalButton1.Location = New System.Drawing.Point(364, 274)
         Me.CrystalButton1.Margin = New System.Windows.Forms.Padding(5, 6, 5, 6)

@@ -10,7 +10,7 @@ Friend Class LoginForm
     Private _loginConnected As Boolean
     Private _expectedFileHash As String
     Private _machineIdPointer As IntPtr
-    Private _connectionManager As DataAccess2.ConnectionManager
+    Private _connectionManager As New DataAccess2.ConnectionManager(fv.JobCatalog.JobMode.MySql)
     ''' <summary>
     ''' This field is Shared, so all instances of the form share one captcha.
     ''' </summary>
@@ -330,7 +330,7 @@ Friend Class LoginForm
     End Sub
 
     Private Sub LinkLabel1_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
-        Dim aboutDialog As New bg.AboutForm
+        Dim aboutDialog As New BillingDialogs.AboutForm
         aboutDialog.TopMost = True
         aboutDialog.ShowDialog()
     End Sub
@@ -385,7 +385,7 @@ Friend Class LoginForm
                 If record.YouXiang.Trim() <> "" Then
                     aj.AppContext.ContactAddress = record.YouXiang.Trim()
                 Else
-                    aj.AppContext.ContactAddress = My.Settings.ServiceAK
+                    aj.AppContext.ContactAddress = My.Settings.ServiceSK
                 End If
 
                 If record.ZhangHao <> "" And record.Password = aj.AppContext.PasswordHash Then

@@ -275,12 +275,12 @@ Partial Class DashboardForm
         'CommandLink2
         '
         Me.CommandLink2.BackColor = System.Drawing.Color.FromArgb(235, 250, 250)
-        Me.CommandLink2.ShowShield = False
-        Me.CommandLink2.HeaderText = "累计上车"
+        Me.CommandLink2.TextBold = False
+        Me.CommandLink2.Caption = "累计上车"
         Me.CommandLink2.Dock = System.Windows.Forms.DockStyle.Fill
         Me.CommandLink2.Font = New System.Drawing.Font("微软雅黑", 14.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.CommandLink2.NoteText = ""
-        Me.CommandLink2.CommandImage = Global.Properties.Resources2.GetImage772()
+        Me.CommandLink2.Description = ""
+        Me.CommandLink2.LinkImage = Global.Properties.Resources2.GetImage772()
         Me.CommandLink2.ImageSize = New System.Drawing.Size(32, 32)
         Me.CommandLink2.Location = New System.Drawing.Point(0, 0)
         Me.CommandLink2.Name = "CommandLink2"
@@ -299,12 +299,12 @@ Partial Class DashboardForm
         'CommandLink1
         '
         Me.CommandLink1.BackColor = System.Drawing.Color.FromArgb(240, 250, 250)
-        Me.CommandLink1.ShowShield = False
-        Me.CommandLink1.HeaderText = "上车数量"
+        Me.CommandLink1.TextBold = False
+        Me.CommandLink1.Caption = "上车数量"
         Me.CommandLink1.Dock = System.Windows.Forms.DockStyle.Fill
         Me.CommandLink1.Font = New System.Drawing.Font("微软雅黑", 14.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.CommandLink1.NoteText = ""
-        Me.CommandLink1.CommandImage = Global.Properties.Resources2.GetImage114()
+        Me.CommandLink1.Description = ""
+        Me.CommandLink1.LinkImage = Global.Properties.Resources2.GetImage114()
         Me.CommandLink1.ImageSize = New System.Drawing.Size(32, 32)
         Me.CommandLink1.Location = New System.Drawing.Point(0, 0)
         Me.CommandLink1.Name = "CommandLink1"
@@ -377,12 +377,12 @@ Partial Class DashboardForm
         'CommandLink4
         '
         Me.CommandLink4.BackColor = System.Drawing.Color.FromArgb(250, 250, 235)
-        Me.CommandLink4.ShowShield = False
-        Me.CommandLink4.HeaderText = "累计上车"
+        Me.CommandLink4.TextBold = False
+        Me.CommandLink4.Caption = "累计上车"
         Me.CommandLink4.Dock = System.Windows.Forms.DockStyle.Fill
         Me.CommandLink4.Font = New System.Drawing.Font("微软雅黑", 14.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.CommandLink4.NoteText = ""
-        Me.CommandLink4.CommandImage = Global.Properties.Resources2.GetImage772()
+        Me.CommandLink4.Description = ""
+        Me.CommandLink4.LinkImage = Global.Properties.Resources2.GetImage772()
         Me.CommandLink4.ImageSize = New System.Drawing.Size(32, 32)
         Me.CommandLink4.Location = New System.Drawing.Point(0, 0)
         Me.CommandLink4.Name = "CommandLink4"
@@ -401,12 +401,12 @@ Partial Class DashboardForm
         'CommandLink3
         '
         Me.CommandLink3.BackColor = System.Drawing.Color.FromArgb(250, 250, 240)
-        Me.CommandLink3.ShowShield = False
-        Me.CommandLink3.HeaderText = "上车数量"
+        Me.CommandLink3.TextBold = False
+        Me.CommandLink3.Caption = "上车数量"
         Me.CommandLink3.Dock = System.Windows.Forms.DockStyle.Fill
         Me.CommandLink3.Font = New System.Drawing.Font("微软雅黑", 14.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.CommandLink3.NoteText = ""
-        Me.CommandLink3.CommandImage = Global.Properties.Resources2.GetImage114()
+        Me.CommandLink3.Description = ""
+        Me.CommandLink3.LinkImage = Global.Properties.Resources2.GetImage114()
         Me.CommandLink3.ImageSize = New System.Drawing.Size(32, 32)
         Me.CommandLink3.Location = New System.Drawing.Point(0, 0)
         Me.CommandLink3.Name = "CommandLink3"

@@ -126,10 +126,10 @@ Partial Class DashboardForm
             Chart2.Series.Item("上车数量").Points.Item(Chart2.Series.Item("上车数量").Points.Count - 1).AxisLabel = startDate.Day.ToString() & ""
         Next
         ''标记标题
-        CommandLink3.NoteText = "" & weekTotals(1).Count.ToString() & ""
-        CommandLink4.NoteText = "" & weekTotals(2).Value.ToString() & ""
-        CommandLink1.NoteText = "" & periodTotals(1).Count.ToString() & ""
-        CommandLink2.NoteText = "" & periodTotals(2).Count.ToString() & ""
+        CommandLink3.Description = "" & weekTotals(1).Count.ToString() & ""
+        CommandLink4.Description = "" & weekTotals(2).Value.ToString() & ""
+        CommandLink1.Description = "" & periodTotals(1).Count.ToString() & ""
+        CommandLink2.Description = "" & periodTotals(2).Count.ToString() & ""
         ''监控控件是否可用
         LinkLabel2.Enabled = True
         LoadingCircle1.Active = False

@@ -63,12 +63,12 @@ Partial Class MainForm
         Me.PngButton1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.PngButton1.BackColor = System.Drawing.Color.Transparent
         Me.PngButton1.BackgroundImage = Global.Properties.Resources2.GetImage1564()
-        Me.PngButton1.rey(Global.Properties.Resources2.GetImage1632())
-        Me.PngButton1.rfa("")
-        Me.PngButton1.rew(Global.Properties.Resources2.GetImage1598())
-        Me.PngButton1.rfe(255)
-        Me.PngButton1.rfc(System.Drawing.Color.White)
-        Me.PngButton1.reu(Global.Properties.Resources2.GetImage1564())
+        Me.PngButton1.SetImage(Global.Properties.Resources2.GetImage1632())
+        Me.PngButton1.SetPath("")
+        Me.PngButton1.SetBackImage(Global.Properties.Resources2.GetImage1598())
+        Me.PngButton1.SetOpacity(255)
+        Me.PngButton1.SetTint(System.Drawing.Color.White)
+        Me.PngButton1.SetPressedImage(Global.Properties.Resources2.GetImage1564())
         Me.PngButton1.Location = New System.Drawing.Point(512, 0)
         Me.PngButton1.Name = "PngButton1"
         Me.PngButton1.Size = New System.Drawing.Size(43, 23)
