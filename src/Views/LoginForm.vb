@@ -423,7 +423,7 @@ Friend Class LoginForm
                     End If
                     ' The main window is shown before this form closes.
                     Ams.CheckConnectionState()
-                    My.Forms.BSForm.Show()
+                    My.Forms.App_Forms3_MainForm.Show()
                     Me.Close()
                 Else
                     ShowPopup(Localization.StringTable.GetString(15126))
