@@ -1,0 +1,28 @@
+Namespace cd
+    ''' <summary>
+    ''' A geographic point: longitude and latitude in degrees.
+    ''' </summary>
+    Friend Class GeoPoint
+        Private ReadOnly _lng As Double
+        Private ReadOnly _lat As Double
+
+        Public Sub New(ByVal lng As Double, ByVal lat As Double)
+            _lng = lng
+            _lat = lat
+        End Sub
+
+        ''' <summary>
+        ''' Longitude (the map's X).
+        ''' </summary>
+        Public Function ixa() As Double
+            Return _lng
+        End Function
+
+        ''' <summary>
+        ''' Latitude (the map's Y).
+        ''' </summary>
+        Public Function ixc() As Double
+            Return _lat
+        End Function
+    End Class
+End Namespace
