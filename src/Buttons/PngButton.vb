@@ -22,7 +22,7 @@ Namespace Buttons
         Public Sub New()
             SetStyle(ControlStyles.SupportsTransparentBackColor Or ControlStyles.UserPaint Or ControlStyles.AllPaintingInWmPaint Or ControlStyles.OptimizedDoubleBuffer Or ControlStyles.ResizeRedraw, True)
             BackColor = Color.Transparent
-            BackgroundImageLayout = ImageLayout.Stretch
+            BackgroundImageLayout = Global.System.Windows.Forms.ImageLayout.Stretch
         End Sub
 
         Public Sub SetImage(ByVal value As Image)

@@ -138,7 +138,7 @@ Class PreviewBrowser
                 ' Paths that resolve outside the root get the same 404 as missing files.
                 If Not IsInsideRoot(respot) OrElse Not File.Exists(respot) Then
                     response.StatusCode = 404
-                    response.StatusDescription = response.StatusCode + StringTable.GetString(59550)
+                    response.StatusDescription = response.StatusCode & StringTable.GetString(59550)
                     response.ContentType = "text/html"
                     response.ContentEncoding = System.Text.Encoding.UTF8
                     i = System.Text.Encoding.UTF8.GetBytes(StringTable.GetString(59574))
@@ -156,7 +156,7 @@ Class PreviewBrowser
                 Catch ex As Exception
                     Debug.WriteLine(String.Concat(StringTable.GetString(59656), respot, StringTable.GetString(26924), ex.ToString()))
                     response.StatusCode = 500
-                    response.StatusDescription = response.StatusCode + StringTable.GetString(59708)
+                    response.StatusDescription = response.StatusCode & StringTable.GetString(59708)
                     response.ContentType = "text/html"
                     response.ContentEncoding = System.Text.Encoding.UTF8
                     i = System.Text.Encoding.UTF8.GetBytes(StringTable.GetString(59756))

@@ -122,7 +122,7 @@ Partial Friend Class HoverLabelButton
         RemoveHandler Tapped, value
     End Sub
 
-    Private Sub TScrollBar_Style(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub TScrollBar_Style(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
         SetStyle(ControlStyles.AllPaintingInWmPaint, True)
         SetStyle(ControlStyles.OptimizedDoubleBuffer, True)
         SetStyle(ControlStyles.UserPaint, True)

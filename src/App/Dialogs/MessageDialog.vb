@@ -222,6 +222,8 @@ Friend Class MessageDialog 'MsgBox
         ' This must come before the measuring below, because MeasureDialogBounds draws on
         ' WinMsg.CreateGraphics and needs the new form to exist.
         Instance = New MessageDialog()
+        ' A dialog closed without a button (Alt+F4) answers Cancel, not the previous call's result.
+        PressedResult = DialogResult.Cancel
         MessageText = CStr(strMessage)
         TitleText = CStr(DialogTitle)
 
