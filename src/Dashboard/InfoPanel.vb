@@ -1,4 +1,6 @@
 Imports Newtonsoft.Json.Linq
+Imports cg
+Imports cy
 Namespace Dashboard
 Friend Class InfoPanel
 

@@ -30,6 +30,9 @@ Friend Class PlacesPanel
         Set(value As JToken)
             _data = value
             If Me._data IsNot Nothing Then
+                ' A new list replaces the rows and the height of the previous one.
+                flpPlaces.Controls.Clear()
+                _tmp_count = 0
                 Dim index As Integer = 0
                 ' Every element must be a JObject; any other token type throws
                 ' InvalidCastException.
@@ -38,8 +41,8 @@ Friend Class PlacesPanel
                     section.Type = Me.Type
                     ' Interlocked.Increment returns the new value and index - 1 is the old one, so
                     ' the Max yields 1, 2, 3… for successive entries.
-                    section.SetLevel(Math.Max(System.Threading.Interlocked.Increment(index), index - 1))
-                    section.SetPayload(dd)
+                    section.Level = Math.Max(System.Threading.Interlocked.Increment(index), index - 1)
+                    section.Payload = dd
                     section.Width = flpPlaces.Width
                     flpPlaces.Controls.Add(section)
                     ' Zero margins keep the summed child heights equal to the space the flow panel

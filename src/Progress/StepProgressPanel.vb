@@ -59,11 +59,11 @@ Friend Class StepProgressPanel
             ' Each step must be a JSON object; any other token fails the cast.
             For Each stepData As JObject In CType(Items_.GetRoute()(Localization.StringTable.acbo(9174)), IEnumerable(Of JToken))
                 Dim stepPanel As New StepWizard2.StepInfoPanel()
-                stepPanel.SetSettings(stepData)
+                stepPanel.Settings = stepData
                 stepPanel.Width = Me.flpSteps.Width - 17
                 Me.flpSteps.Controls.Add(stepPanel)
                 stepPanel.Margin = New Padding(0)
-                AddHandler stepPanel.StepHandler, AddressOf StepPanel_StepChanged
+                AddHandler stepPanel.StepChanged, AddressOf StepPanel_StepChanged
             Next
 
             If Session IsNot Nothing Then

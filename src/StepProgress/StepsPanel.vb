@@ -47,12 +47,14 @@ Partial Class StepsPanel
     End Function
     Public Sub SetStepSource(e As ImageLinkPanel)
         btnLast = e
+        AddHandler btnLast.ItemSelected, AddressOf fnInvokeLastButtonClick
     End Sub
     Public Function GetStepTarget() As ImageLinkPanel
         Return btnNext
     End Function
     Public Sub SetStepTarget(e As ImageLinkPanel)
         btnNext = e
+        AddHandler btnNext.ItemSelected, AddressOf fnInvokeNextButtonClick
     End Sub
 
 

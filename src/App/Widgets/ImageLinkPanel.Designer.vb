@@ -38,6 +38,7 @@ Partial Class ImageLinkPanel
         Me.Cursor = System.Windows.Forms.Cursors.Hand
         Me.Name = "dach_info_title"
         Me.Size = New System.Drawing.Size(298, 36)
+        Me.ResumeLayout(False)
 
     End Sub
 
