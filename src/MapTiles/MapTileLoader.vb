@@ -59,7 +59,8 @@ Namespace MapTiles
                     ' SaveCachedTile.
                     Dim tilePath As String = cachePath & "\" & endPoint.ToString & "\" & zoom.ToString & "/" & x.ToString & "/" & y.ToString & ".png"
                     If IO.File.Exists(tilePath) Then
-                        result = New System.Drawing.Bitmap(tilePath)
+                        ' Read through a stream, so the file is not held open while the tile is shown.
+                        result = New System.Drawing.Bitmap(New MemoryStream(IO.File.ReadAllBytes(tilePath)))
                     Else
                         result = Nothing
                     End If
@@ -115,7 +116,9 @@ Namespace MapTiles
                 End If
                 ' Keep this path identical to the one read in LoadCachedTile, or cached tiles are
                 ' never found.
-                tile.Save(cachePath & "\" & endPoint.ToString & "\" & zoom.ToString & "/" & x.ToString & "/" & y.ToString & ".png")
+                Using file As IO.FileStream = IO.File.Create(cachePath & "\" & endPoint.ToString & "\" & zoom.ToString & "/" & x.ToString & "/" & y.ToString & ".png")
+                    tile.Save(file, Imaging.ImageFormat.Png)
+                End Using
             Catch ex As Exception
             End Try
         End Sub
