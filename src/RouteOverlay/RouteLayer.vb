@@ -104,7 +104,7 @@ Namespace RouteOverlay
                                 For Each arg As JObject In LngLatList
                                     kj = kj + arg.Item("MainRider").Item("Lookadd").ToString + ";"
                                 Next
-                                kj = kj.TrimEnd("/"c)
+                                kj = kj.TrimEnd(";"c)
 
                                 '确认坐标点,获得线段开始坐标和结尾坐标
                                 Dim ArgumentStr As String() = LngLatList(0).Item("LngLatArray").ToString.Split(";") '点串

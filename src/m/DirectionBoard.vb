@@ -1,8 +1,9 @@
 Namespace m
     ''' <summary>
-    ''' The route panel above the freight-query form. It is tied to the map it shows routes on and
-    ''' keeps the route's start (CachedRoute), its end (SelectedItem) and the last figure found
-    ''' (LastResult), which the screen copies into its origin, destination and quantity boxes.
+    ''' The route panel above the freight-query form, tied to the map it shows routes on. It keeps
+    ''' the route's cached text, the selected item and the last result, which the screen's
+    ''' RefreshViews copies into its text boxes 2, 4 and 5. The route query that fills them is not
+    ''' in the source, so they stay empty.
     ''' </summary>
     Friend Class DirectionBoard
         Inherits UserControl
