@@ -8,6 +8,13 @@ Class RegistrationForm
     Private registerDate As String
     Private _ownerForm As Form
 
+    Public Sub New(ByVal ownerForm As Form, ByVal mobile As String, ByVal regDate As String)
+        InitializeComponent()
+        _ownerForm = ownerForm
+        registerMobile = mobile
+        registerDate = regDate
+    End Sub
+
     Private Sub RegistrationForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         FormBorderStyle = FormBorderStyle.FixedSingle
 

@@ -43,7 +43,7 @@ Partial Friend Class RegistrationForm
         'validator1
         '
         Me.validator1.SetComparedControl(Me.MyTextBox4, Me.MyTextBox3)
-        Me.validator1.SetCompareMessage(Me.MyTextBox4, ib.StringTable.acbo(21346))
+        Me.validator1.SetCompareMessage(Me.MyTextBox4, Localization.StringTable.acbo(21346))
         Me.validator1.SetCompareOperator(Me.MyTextBox4, Itboy.Components.ValidationCompareOperator.Equal)
         '
         'MyTextBox4
@@ -54,7 +54,7 @@ Partial Friend Class RegistrationForm
         Me.MyTextBox4.MaxLength = 15
         Me.MyTextBox4.Name = "MyTextBox4"
         Me.MyTextBox4.PasswordChar = Global.Microsoft.VisualBasic.ChrW(9679)
-        Me.validator1.SetRequiredMessage(Me.MyTextBox4, ib.StringTable.acbo(21390))
+        Me.validator1.SetRequiredMessage(Me.MyTextBox4, Localization.StringTable.acbo(21390))
         Me.MyTextBox4.HintText = ""
         Me.MyTextBox4.ShowCustomContextMenu = True
         Me.MyTextBox4.Size = New System.Drawing.Size(243, 33)
@@ -69,9 +69,9 @@ Partial Friend Class RegistrationForm
         Me.MyTextBox3.MaxLength = 15
         Me.MyTextBox3.Name = "MyTextBox3"
         Me.MyTextBox3.PasswordChar = Global.Microsoft.VisualBasic.ChrW(9679)
-        Me.validator1.SetRegularExpression(Me.MyTextBox3, ib.StringTable.acbo(14358))
-        Me.validator1.SetRegularExpressionMessage(Me.MyTextBox3, ib.StringTable.acbo(14422))
-        Me.validator1.SetRequiredMessage(Me.MyTextBox3, ib.StringTable.acbo(14468))
+        Me.validator1.SetRegularExpression(Me.MyTextBox3, Localization.StringTable.acbo(14358))
+        Me.validator1.SetRegularExpressionMessage(Me.MyTextBox3, Localization.StringTable.acbo(14422))
+        Me.validator1.SetRequiredMessage(Me.MyTextBox3, Localization.StringTable.acbo(14468))
         Me.MyTextBox3.HintText = ""
         Me.MyTextBox3.ShowCustomContextMenu = True
         Me.MyTextBox3.Size = New System.Drawing.Size(243, 33)
@@ -86,9 +86,9 @@ Partial Friend Class RegistrationForm
         Me.MyTextBox1.MaxLength = 15
         Me.MyTextBox1.Name = "MyTextBox1"
         Me.MyTextBox1.PasswordChar = Global.Microsoft.VisualBasic.ChrW(9679)
-        Me.validator1.SetRegularExpression(Me.MyTextBox1, ib.StringTable.acbo(14358))
-        Me.validator1.SetRegularExpressionMessage(Me.MyTextBox1, ib.StringTable.acbo(14422))
-        Me.validator1.SetRequiredMessage(Me.MyTextBox1, ib.StringTable.acbo(14468))
+        Me.validator1.SetRegularExpression(Me.MyTextBox1, Localization.StringTable.acbo(14358))
+        Me.validator1.SetRegularExpressionMessage(Me.MyTextBox1, Localization.StringTable.acbo(14422))
+        Me.validator1.SetRequiredMessage(Me.MyTextBox1, Localization.StringTable.acbo(14468))
         Me.MyTextBox1.HintText = ""
         Me.MyTextBox1.ShowCustomContextMenu = True
         Me.MyTextBox1.Size = New System.Drawing.Size(243, 33)
@@ -104,7 +104,7 @@ Partial Friend Class RegistrationForm
         Me.Label8.Name = "Label8"
         Me.Label8.Size = New System.Drawing.Size(233, 12)
         Me.Label8.TabIndex = 106
-        Me.Label8.Text = ib.StringTable.acbo(14422)
+        Me.Label8.Text = Localization.StringTable.acbo(14422)
         '
         'Label4
         '
@@ -148,7 +148,7 @@ Partial Friend Class RegistrationForm
         Me.Label2.Name = "Label2"
         Me.Label2.Size = New System.Drawing.Size(233, 12)
         Me.Label2.TabIndex = 109
-        Me.Label2.Text = ib.StringTable.acbo(14422)
+        Me.Label2.Text = Localization.StringTable.acbo(14422)
         '
         'CommandLink1
         '
@@ -156,7 +156,7 @@ Partial Friend Class RegistrationForm
         Me.CommandLink1.TextBold = True
         Me.CommandLink1.Caption = ""
         Me.CommandLink1.Font = New System.Drawing.Font("宋体", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.CommandLink1.Description = ib.StringTable.acbo(50992)
+        Me.CommandLink1.Description = Localization.StringTable.acbo(50992)
         Me.CommandLink1.LinkImage = Nothing
         Me.CommandLink1.Location = New System.Drawing.Point(121, 278)
         Me.CommandLink1.Name = "CommandLink1"

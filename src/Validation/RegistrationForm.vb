@@ -95,6 +95,7 @@ Partial Friend Class RegistrationForm
 
     Private Sub CommandLink1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CommandLink1.Click
         Dim strReg As String
+        Dim replied As Boolean
         Dim resultForm As App.TitleBar.BorderlessForm
         Dim captchaForm As App.TitleBar.BorderlessForm
         Dim invalidForm As App.TitleBar.BorderlessForm
@@ -104,17 +105,19 @@ Partial Friend Class RegistrationForm
             ' The captcha check ignores case and surrounding spaces in the typed text.
             If CStr(CaptchaText).ToLower = MyTextBox5.Text.Trim.ToLower Then
                 strReg = ""
+                replied = False
                 Try
-                    strReg = Servicephp.BSService.Module1.ws.add(aj.AppContext.AccountInput & ib.StringTable.acbo(21230) & aj.AppContext.fqj & ib.StringTable.acbo(21230) & MyTextBox1.Text.Trim & ib.StringTable.acbo(21230) & MyTextBox3.Text.Trim & ib.StringTable.acbo(21230) & aj.AppContext.CombineValues(MyTextBox1.Text.Trim, MyTextBox1.Text.Trim) & ib.StringTable.acbo(21230) & aj.AppContext.CombineValues(MyTextBox3.Text.Trim, MyTextBox3.Text.Trim) & ib.StringTable.acbo(51034) & aj.AppContext.fql, ib.StringTable.acbo(51056))
+                    strReg = Servicephp.BSService.Module1.ws.add(aj.AppContext.AccountInput & Localization.StringTable.acbo(21230) & aj.AppContext.fqj & Localization.StringTable.acbo(21230) & MyTextBox1.Text.Trim & Localization.StringTable.acbo(21230) & MyTextBox3.Text.Trim & Localization.StringTable.acbo(21230) & aj.AppContext.CombineValues(MyTextBox1.Text.Trim, MyTextBox1.Text.Trim) & Localization.StringTable.acbo(21230) & aj.AppContext.CombineValues(MyTextBox3.Text.Trim, MyTextBox3.Text.Trim) & Localization.StringTable.acbo(51034) & aj.AppContext.fql, Localization.StringTable.acbo(51056))
+                    replied = True
                 Catch myerror As Exception
                     ' Any service exception becomes a fixed message shown to the user.
-                    strReg = ib.StringTable.acbo(51084)
+                    strReg = Localization.StringTable.acbo(51084)
                 End Try
-                resultForm = New App.TitleBar.BorderlessForm(strReg, ib.StringTable.acbo(6344))
+                resultForm = New App.TitleBar.BorderlessForm(strReg, Localization.StringTable.acbo(6344))
                 resultForm.ShowDialog()
                 ' Login data is saved and the form closes only on an exact match with the success
-                ' reply.
-                If strReg = ib.StringTable.acbo(51096) Then
+                ' reply from the service, never on the fixed failure message.
+                If replied AndAlso strReg = Localization.StringTable.acbo(51096) Then
                     aj.AppContext.UserConnectionArgs.SetCredentials(aj.AppContext.NormalizeText(aj.AppContext.AccountInput), aj.AppContext.NormalizeText(MyTextBox3.Text.Trim))
                     Me.Close()
                 End If
@@ -123,13 +126,13 @@ Partial Friend Class RegistrationForm
                 CaptchaText = CreateCaptcha(4)
                 DrawCaptcha(CStr(CaptchaText))
             Else
-                captchaForm = New App.TitleBar.BorderlessForm(ib.StringTable.acbo(51108), ib.StringTable.acbo(6344))
+                captchaForm = New App.TitleBar.BorderlessForm(Localization.StringTable.acbo(51108), Localization.StringTable.acbo(6344))
                 captchaForm.ShowDialog()
                 CaptchaText = CreateCaptcha(4)
                 DrawCaptcha(CStr(CaptchaText))
             End If
         Else
-            invalidForm = New App.TitleBar.BorderlessForm(ib.StringTable.acbo(51122), ib.StringTable.acbo(6344))
+            invalidForm = New App.TitleBar.BorderlessForm(Localization.StringTable.acbo(51122), Localization.StringTable.acbo(6344))
             invalidForm.ShowDialog()
             CaptchaText = CreateCaptcha(4)
             DrawCaptcha(CStr(CaptchaText))

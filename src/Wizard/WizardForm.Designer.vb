@@ -153,7 +153,7 @@ Partial Class WizardForm
         Me.CommandLink6.Caption = ""
         Me.CommandLink6.Dock = System.Windows.Forms.DockStyle.Top
         Me.CommandLink6.Font = New System.Drawing.Font("微软雅黑", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.CommandLink6.Description = Global.ib.StringTable.GetString(51226)
+        Me.CommandLink6.Description = Global.Localization.StringTable.GetString(51226)
         Me.CommandLink6.LinkImage = Global.Properties.Resources2.GetImage4422()
         Me.CommandLink6.Location = New System.Drawing.Point(0, 255)
         Me.CommandLink6.Name = "CommandLink6"
@@ -174,10 +174,10 @@ Partial Class WizardForm
         '
         Me.CommandLink5.BackColor = System.Drawing.Color.Transparent
         Me.CommandLink5.TextBold = True
-        Me.CommandLink5.Caption = Global.ib.StringTable.GetString(51266)
+        Me.CommandLink5.Caption = Global.Localization.StringTable.GetString(51266)
         Me.CommandLink5.Dock = System.Windows.Forms.DockStyle.Top
         Me.CommandLink5.Font = New System.Drawing.Font("微软雅黑", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.CommandLink5.Description = Global.ib.StringTable.GetString(51286)
+        Me.CommandLink5.Description = Global.Localization.StringTable.GetString(51286)
         Me.CommandLink5.LinkImage = Global.Properties.Resources2.GetImage4254()
         Me.CommandLink5.Location = New System.Drawing.Point(0, 204)
         Me.CommandLink5.Name = "CommandLink5"
@@ -198,10 +198,10 @@ Partial Class WizardForm
         '
         Me.CommandLink4.BackColor = System.Drawing.Color.Transparent
         Me.CommandLink4.TextBold = True
-        Me.CommandLink4.Caption = Global.ib.StringTable.GetString(51326)
+        Me.CommandLink4.Caption = Global.Localization.StringTable.GetString(51326)
         Me.CommandLink4.Dock = System.Windows.Forms.DockStyle.Top
         Me.CommandLink4.Font = New System.Drawing.Font("微软雅黑", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.CommandLink4.Description = Global.ib.StringTable.GetString(51338)
+        Me.CommandLink4.Description = Global.Localization.StringTable.GetString(51338)
         Me.CommandLink4.LinkImage = Global.Properties.Resources2.GetImage4352()
         Me.CommandLink4.Location = New System.Drawing.Point(0, 153)
         Me.CommandLink4.Name = "CommandLink4"
@@ -222,10 +222,10 @@ Partial Class WizardForm
         '
         Me.CommandLink3.BackColor = System.Drawing.Color.Transparent
         Me.CommandLink3.TextBold = True
-        Me.CommandLink3.Caption = Global.ib.StringTable.GetString(51326)
+        Me.CommandLink3.Caption = Global.Localization.StringTable.GetString(51326)
         Me.CommandLink3.Dock = System.Windows.Forms.DockStyle.Top
         Me.CommandLink3.Font = New System.Drawing.Font("微软雅黑", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.CommandLink3.Description = Global.ib.StringTable.GetString(51346)
+        Me.CommandLink3.Description = Global.Localization.StringTable.GetString(51346)
         Me.CommandLink3.LinkImage = Global.Properties.Resources2.GetImage4352()
         Me.CommandLink3.Location = New System.Drawing.Point(0, 102)
         Me.CommandLink3.Name = "CommandLink3"
@@ -246,10 +246,10 @@ Partial Class WizardForm
         '
         Me.CommandLink2.BackColor = System.Drawing.Color.Transparent
         Me.CommandLink2.TextBold = True
-        Me.CommandLink2.Caption = Global.ib.StringTable.GetString(51354)
+        Me.CommandLink2.Caption = Global.Localization.StringTable.GetString(51354)
         Me.CommandLink2.Dock = System.Windows.Forms.DockStyle.Top
         Me.CommandLink2.Font = New System.Drawing.Font("微软雅黑", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.CommandLink2.Description = Global.ib.StringTable.GetString(50244)
+        Me.CommandLink2.Description = Global.Localization.StringTable.GetString(50244)
         Me.CommandLink2.LinkImage = Global.Properties.Resources2.GetImage4216()
         Me.CommandLink2.Location = New System.Drawing.Point(0, 51)
         Me.CommandLink2.Name = "CommandLink2"
@@ -270,10 +270,10 @@ Partial Class WizardForm
         '
         Me.CommandLink1.BackColor = System.Drawing.Color.Transparent
         Me.CommandLink1.TextBold = True
-        Me.CommandLink1.Caption = Global.ib.StringTable.GetString(51372)
+        Me.CommandLink1.Caption = Global.Localization.StringTable.GetString(51372)
         Me.CommandLink1.Dock = System.Windows.Forms.DockStyle.Top
         Me.CommandLink1.Font = New System.Drawing.Font("微软雅黑", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.CommandLink1.Description = Global.ib.StringTable.GetString(50252)
+        Me.CommandLink1.Description = Global.Localization.StringTable.GetString(50252)
         Me.CommandLink1.LinkImage = Global.Properties.Resources2.GetImage4460()
         Me.CommandLink1.Location = New System.Drawing.Point(0, 0)
         Me.CommandLink1.Name = "CommandLink1"

@@ -1,0 +1,9 @@
+Namespace hd
+    ''' <summary>
+    ''' A page of the help wizard, shown in its tab area. Its content is not in the source: the
+    ''' page is empty.
+    ''' </summary>
+    Friend Class HoverStateStyle
+        Inherits Form
+    End Class
+End Namespace
