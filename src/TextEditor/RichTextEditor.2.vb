@@ -610,6 +610,117 @@ Namespace TextEditor
             DirectCast(editor, RichTextBox).SelectionIndent = indent
         End Sub
 
+        ''' <summary>
+        ''' The editor's parts, read from the control the helpers are given. CreateFontDialog hands
+        ''' back the one FontDialog1, so settings made on it before ShowDialog are the ones read after.
+        ''' </summary>
+        Friend Shared Function GetEditorTextBox(owner As Object) As RichTextBox
+            Return DirectCast(owner, RichTextEditor).Editor
+        End Function
+
+        Friend Shared Function GetToolStrip(owner As Object) As ToolStrip
+            Return DirectCast(owner, RichTextEditor).ToolStrip1
+        End Function
+
+        Friend Shared Function GetFontNameToolStripComboBox(owner As Object) As ToolStripComboBox
+            Return DirectCast(owner, RichTextEditor).FontNameToolStripComboBox
+        End Function
+
+        Friend Shared Function GetFontSizeToolStripComboBox(owner As Object) As ToolStripComboBox
+            Return DirectCast(owner, RichTextEditor).FontSizeToolStripComboBox
+        End Function
+
+        Friend Shared Function GetBoldToolStripButton(owner As Object) As ToolStripButton
+            Return DirectCast(owner, RichTextEditor).BoldToolStripButton
+        End Function
+
+        Friend Shared Function GetItalicToolStripButton(owner As Object) As ToolStripButton
+            Return DirectCast(owner, RichTextEditor).ItalicToolStripButton
+        End Function
+
+        Friend Shared Function GetUnderlineToolStripButton(owner As Object) As ToolStripButton
+            Return DirectCast(owner, RichTextEditor).UnderlineToolStripButton
+        End Function
+
+        Friend Shared Function GetLeftToolStripButton(owner As Object) As ToolStripButton
+            Return DirectCast(owner, RichTextEditor).LeftToolStripButton
+        End Function
+
+        Friend Shared Function GetCenterToolStripButton(owner As Object) As ToolStripButton
+            Return DirectCast(owner, RichTextEditor).CenterToolStripButton
+        End Function
+
+        Friend Shared Function GetRightToolStripButton(owner As Object) As ToolStripButton
+            Return DirectCast(owner, RichTextEditor).RightToolStripButton
+        End Function
+
+        Friend Shared Function GetBulletsToolStripButton(owner As Object) As ToolStripButton
+            Return DirectCast(owner, RichTextEditor).BulletsToolStripButton
+        End Function
+
+        Friend Shared Function GetFindToolStripButton(owner As Object) As ToolStripButton
+            Return DirectCast(owner, RichTextEditor).FindToolStripButton
+        End Function
+
+        Friend Shared Function GetFindNextToolStripButton(owner As Object) As ToolStripButton
+            Return DirectCast(owner, RichTextEditor).FindNextToolStripButton
+        End Function
+
+        Friend Shared Function GetSearchMenuItem(owner As Object) As ToolStripMenuItem
+            Return DirectCast(owner, RichTextEditor).SearchToolStripMenuItem
+        End Function
+
+        Friend Shared Function GetFindMenuItem(owner As Object) As ToolStripMenuItem
+            Return DirectCast(owner, RichTextEditor).FindToolStripMenuItem
+        End Function
+
+        Friend Shared Function GetFindNextMenuItem(owner As Object) As ToolStripMenuItem
+            Return DirectCast(owner, RichTextEditor).FindNextToolStripMenuItem
+        End Function
+
+        Friend Shared Function CreateFontDialog(owner As Object) As FontDialog
+            Return DirectCast(owner, RichTextEditor).FontDialog1
+        End Function
+
+        Friend Function GetColorDialog() As ColorDialog
+            Return ColorDialog1
+        End Function
+
+        Friend Shared Function GetComboItems(combo As Object) As ComboBox.ObjectCollection
+            Return DirectCast(combo, ToolStripComboBox).Items
+        End Function
+
+        Friend Shared Sub SetControlHostText(host As Object, value As Object)
+            DirectCast(host, ToolStripControlHost).Text = CStr(value)
+        End Sub
+
+        Friend Shared Sub SetMenuEnabled(item As Object, enabled As Boolean)
+            DirectCast(item, ToolStripMenuItem).Enabled = enabled
+        End Sub
+
+        Friend Shared Sub SetToolStripItemEnabled(item As Object, enabled As Boolean)
+            DirectCast(item, ToolStripItem).Enabled = enabled
+        End Sub
+
+        ''' <summary>
+        ''' Pair with ResumeControlLayout.
+        ''' </summary>
+        Friend Shared Sub SuspendControlLayout(target As Object)
+            DirectCast(target, Control).SuspendLayout()
+        End Sub
+
+        Friend Shared Sub PlayBeep()
+            Beep()
+        End Sub
+
+        Friend Shared Sub SetFontDialogShowColor(dialog As Object, show As Boolean)
+            DirectCast(dialog, FontDialog).ShowColor = show
+        End Sub
+
+        Friend Shared Sub SetFileDialogDefaultExt(dialog As Object, extension As Object)
+            DirectCast(dialog, FileDialog).DefaultExt = CStr(extension)
+        End Sub
+
         Friend Delegate Sub EditorEventHandler(sender As Object, e As fn.EditorEventArgs)
     End Class
 End Namespace

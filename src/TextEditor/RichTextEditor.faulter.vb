@@ -4,7 +4,8 @@ Namespace TextEditor
 
         Private _findOptions As RichTextBoxFinds
         Private _isUpdating As Boolean
-        Private _maxFontSize As Single
+        ' The largest point size a rich-text box takes.
+        Private _maxFontSize As Single = 1638
         Private _fileFilter As Object
 
         Private Sub ApplyAutoFontSize(ByVal sender As Object, ByVal e As EventArgs)

@@ -4,7 +4,7 @@ Namespace TextEditor
     Partial Friend Class RichTextEditor
         Inherits System.Windows.Forms.UserControl
 
-        Private _cachedItems As Object
+        Private _cachedItems As Object = String.Empty
         Private _updatingFontSize As Boolean
         Private _autoApply As Boolean
         Private _autoApplyFormat As Boolean
@@ -127,10 +127,11 @@ Namespace TextEditor
             If GetSelectionFont(GetEditorTextBox(Me)) IsNot Nothing Then
                 selectionFont = GetSelectionFont(GetEditorTextBox(Me))
                 SetControlHostText(GetFontNameToolStripComboBox(Me), GetFontName(selectionFont))
-                ' _updatingFontSize is true only while the size box is written from the selection.
-                _updatingFontSize = True
+                ' _isUpdating is true while the size box is written from the selection, so the
+                ' box's change handler does not apply that size back to the selection.
+                _isUpdating = True
                 SetControlHostText(GetFontSizeToolStripComboBox(Me), FloatToString(GetFontSizeInPoints(selectionFont)))
-                _updatingFontSize = False
+                _isUpdating = False
                 SetButtonChecked(GetBoldToolStripButton(Me), IsFontBold(selectionFont))
                 SetButtonChecked(GetItalicToolStripButton(Me), IsFontItalic(selectionFont))
                 SetButtonChecked(GetUnderlineToolStripButton(Me), IsFontUnderlined(selectionFont))

@@ -6,21 +6,21 @@ Partial Friend Class RichTextEditor
     Private _hyphenationEnabled As Boolean
 
     Private Function ResolveColor() As Color
-        Dim selectedColor As Color = RichTextBox1.SelectionColor
+        Dim selectedColor As Color = Editor.SelectionColor
         ' SelectionColor is Color.Empty when the selection spans more than one colour, so the
         ' fallback reads the colour at the selection start instead.
         Dim isEmpty As Boolean = (selectedColor = Color.Empty)
         If isEmpty Then
             ' Layout is suspended so the brief collapse and restore of the selection does not
             ' trigger a relayout in between; every path that suspends also resumes.
-            RichTextBox1.SuspendLayout()
-            Dim selectionLength As Integer = RichTextBox1.SelectionLength
+            Editor.SuspendLayout()
+            Dim selectionLength As Integer = Editor.SelectionLength
             ' With length 0 the colour comes from the caret position; the original length is
             ' restored right after, so the user's selection is unchanged.
-            RichTextBox1.SelectionLength = 0
-            selectedColor = RichTextBox1.SelectionColor
-            RichTextBox1.SelectionLength = selectionLength
-            RichTextBox1.ResumeLayout()
+            Editor.SelectionLength = 0
+            selectedColor = Editor.SelectionColor
+            Editor.SelectionLength = selectionLength
+            Editor.ResumeLayout()
         End If
         Return selectedColor
     End Function
@@ -28,25 +28,25 @@ Partial Friend Class RichTextEditor
     Private Function ResolveAltColor() As Color
         ' Same fallback as ResolveColor, for the background colour: a mixed selection yields the
         ' start-of-selection back colour.
-        Dim selectedColor As Color = RichTextBox1.SelectionBackColor
+        Dim selectedColor As Color = Editor.SelectionBackColor
         Dim isEmpty As Boolean = (selectedColor = Color.Empty)
         If isEmpty Then
-            RichTextBox1.SuspendLayout()
-            Dim selectionLength As Integer = RichTextBox1.SelectionLength
-            RichTextBox1.SelectionLength = 0
-            selectedColor = RichTextBox1.SelectionBackColor
-            RichTextBox1.SelectionLength = selectionLength
-            RichTextBox1.ResumeLayout()
+            Editor.SuspendLayout()
+            Dim selectionLength As Integer = Editor.SelectionLength
+            Editor.SelectionLength = 0
+            selectedColor = Editor.SelectionBackColor
+            Editor.SelectionLength = selectionLength
+            Editor.ResumeLayout()
         End If
         Return selectedColor
     End Function
 
     Private Sub UpdateSelection()
-        Dim notActive As Boolean = Not (Me.ActiveControl Is RichTextBox1)
+        Dim notActive As Boolean = Not (Me.ActiveControl Is Editor)
         If notActive Then
             ' Focusing the rich-text box first makes the following selection edits apply to it
             ' rather than to a toolbar item that holds focus.
-            RichTextBox1.Focus()
+            Editor.Focus()
         End If
     End Sub
 
@@ -93,8 +93,8 @@ Partial Friend Class RichTextEditor
             ' The button and the menu item are switched together, so bullets cannot stay reachable
             ' from one after being turned off in the other.
             BulletsToolStripButton.Visible = _alignmentSet
-            BulletsToolStripMenuItem.Visible = _alignmentSet
-            BulletsToolStripMenuItem.Enabled = _alignmentSet
+            ToggleBulletToolStripMenuItem.Visible = _alignmentSet
+            ToggleBulletToolStripMenuItem.Enabled = _alignmentSet
         End Set
     End Property
 
@@ -106,8 +106,8 @@ Partial Friend Class RichTextEditor
         Set(ByVal value As Boolean)
             _insertPicturesEnabled = value
             InsertPictureToolStripButton.Visible = _insertPicturesEnabled
-            PictureToolStripMenuItem.Visible = _insertPicturesEnabled
-            PictureToolStripMenuItem.Enabled = _insertPicturesEnabled
+            InsertPictureToolStripMenuItem.Visible = _insertPicturesEnabled
+            InsertPictureToolStripMenuItem.Enabled = _insertPicturesEnabled
         End Set
     End Property
 
@@ -124,20 +124,20 @@ Partial Friend Class RichTextEditor
     <System.ComponentModel.Category("Data"), System.ComponentModel.Browsable(True), System.ComponentModel.Description("Get or set plain text of rich-text box")> _
     Public Overrides Property Text() As String
         Get
-            Return RichTextBox1.Text
+            Return Editor.Text
         End Get
         Set(ByVal value As String)
-            RichTextBox1.Text = value
+            Editor.Text = value
         End Set
     End Property
 
     <System.ComponentModel.Category("Data"), System.ComponentModel.Browsable(True), System.ComponentModel.Description("Get or set RTF text of rich-text box")> _
     Public Property RtfText() As String
         Get
-            Return RichTextBox1.Rtf
+            Return Editor.Rtf
         End Get
         Set(ByVal value As String)
-            RichTextBox1.Rtf = value
+            Editor.Rtf = value
         End Set
     End Property
 
@@ -173,7 +173,7 @@ Partial Friend Class RichTextEditor
             ' The text is parsed as Double in the current culture, then rounded by CInt, e.g.
             ' "12.5" gives 12 and "13.5" gives 14; empty or non-numeric text throws, is caught,
             ' and leaves the indent unchanged.
-            RichTextBox1.SelectionIndent = CInt(CDbl(ToolStripTextBox1.Text))
+            Editor.SelectionIndent = CInt(CDbl(ToolStripTextBox1.Text))
         Catch ex As Exception
         End Try
     End Sub

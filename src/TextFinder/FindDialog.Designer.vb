@@ -52,7 +52,7 @@ Partial Class FindDialog
         Me.btnFind.Name = "btnFind"
         Me.btnFind.Size = New System.Drawing.Size(75, 21)
         Me.btnFind.TabIndex = 14
-        Me.btnFind.Text = "查找上一个(&F)"
+        Me.btnFind.Text = "查找下一个(&F)"
         Me.btnFind.UseVisualStyleBackColor = True
         '
         'rdoSearchDown
