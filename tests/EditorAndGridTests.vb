@@ -27,4 +27,100 @@ Public Class EditorAndGridTests
             Assert.Equal(20.0F, ed.Editor.SelectionFont.Size)
         End Using
     End Sub
+    Private Shared Function Invoke(target As Object, name As String, ParamArray args As Object()) As Object
+        Return target.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(target, args)
+    End Function
+
+    Private Shared Function GroupedGrid(group As el.rf) As ek.GridControl
+        Dim grid As New ek.GridControl()
+        grid.Columns.Add("Name", "Name")
+        grid.Columns.Add("City", "City")
+        Dim header As New GridRows.DataItemRow(group, True)
+        header.CreateCells(grid, "", "")
+        grid.Rows.Add(header)
+        For Each pair In {({"b", "Beijing"}), ({"a", "Shanghai"}), ({"c", "Anshan"})}
+            Dim row As New GridRows.DataItemRow(group)
+            row.CreateCells(grid, pair(0), pair(1))
+            grid.Rows.Add(row)
+        Next
+        Return grid
+    End Function
+
+    <Fact>
+    Public Sub GridGlyphClickCollapsesAndOpensTheGroup()
+        Dim group As New el.rf With {.Text = "Group"}
+        Dim grid = GroupedGrid(group)
+        Using f = Host(grid)
+            Dim h = grid.GetRowDisplayRectangle(0, False).Height
+            Dim click = New DataGridViewCellMouseEventArgs(0, 0, 10, h - 10, New MouseEventArgs(MouseButtons.Left, 1, 10, h - 10, 0))
+            Invoke(grid, "OnCellMouseDown", click)
+            Assert.True(group.Collapsed)
+            Assert.False(grid.Rows(1).Visible)
+            Assert.True(grid.Rows(0).Visible)
+            Invoke(grid, "OnCellMouseDown", click)
+            Assert.False(group.Collapsed)
+            Assert.True(grid.Rows(2).Visible)
+            ' A click beside the glyph changes nothing.
+            Invoke(grid, "OnCellMouseDown", New DataGridViewCellMouseEventArgs(0, 0, 40, h - 10, New MouseEventArgs(MouseButtons.Left, 1, 40, h - 10, 0)))
+            Assert.False(group.Collapsed)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub BinderFlattensAGridAndSortsItsRows()
+        Dim grid = GroupedGrid(New el.rf With {.Text = "Group"})
+        Using f = Host(grid)
+            Dim binder As New Binding.Sources.DataBinder(grid, "")
+            Assert.Equal({"Name", "City"}, DirectCast(binder.ColumnNames, ArrayList).Cast(Of String)())
+            Dim rows = DirectCast(binder.Rows, ArrayList)
+            Assert.Equal(3, rows.Count)
+            binder.Sort2(New GridRowSorting.RowCellComparer(1, System.ComponentModel.ListSortDirection.Descending))
+            Assert.Equal({"Shanghai", "Beijing", "Anshan"}, rows.Cast(Of Binding.Rows.RowCollection)().Select(Function(r) CStr(r(1))))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub BinderReadsADataSetTableAndAListOfEntries()
+        Dim ds As New DataSet()
+        Dim t = ds.Tables.Add("t")
+        t.Columns.Add("k")
+        t.Columns.Add("v")
+        t.Rows.Add("2", "b")
+        t.Rows.Add("10", "a")
+        Dim binder As New Binding.Sources.DataBinder(ds, "t")
+        binder.Sort2(New DataRowSorting.DataRowComparer(1, System.ComponentModel.ListSortDirection.Ascending))
+        Assert.Equal({"a", "b"}, DirectCast(binder.Rows, ArrayList).Cast(Of Binding.Rows.RowCollection)().Select(Function(r) CStr(r(1))))
+        ' A bare DataTable is not a DataSet: the binder reads nothing instead of failing.
+        Assert.Null(New Binding.Sources.DataBinder(t, "t").Rows)
+
+        Dim entries As New List(Of App.Models.SortEntry) From {New App.Models.SortEntry("9", "x"), New App.Models.SortEntry("10", "y")}
+        Dim listBinder As New Binding.Sources.DataBinder(entries, "")
+        Assert.Equal({"Key", "Value"}, DirectCast(listBinder.ColumnNames, ArrayList).Cast(Of String)())
+        ' Column 0 sorts keys as numbers, so 10 comes after 9.
+        listBinder.Sort2(New App.Sorting.RowComparer(0, System.ComponentModel.ListSortDirection.Descending))
+        Assert.Equal({"10", "9"}, DirectCast(listBinder.Rows, ArrayList).Cast(Of Binding.Rows.RowCollection)().Select(Function(r) CStr(r(0))))
+    End Sub
+
+    <Fact>
+    Public Sub RecordComboDrawsThumbnailAndText()
+        Dim combo As New Controls.RecordComboBox()
+        Dim thumb As New Bitmap(8, 8)
+        Using g = Graphics.FromImage(thumb)
+            g.Clear(Color.Red)
+        End Using
+        Using f = Host(combo)
+            combo.Records.AddRecord(New Models.Record("Tokyo", thumb))
+            Assert.Equal(1, combo.Items.Count)
+            Assert.Equal("Tokyo", combo.Records(0).Value)
+            Using canvas As New Bitmap(120, combo.ItemHeight), g = Graphics.FromImage(canvas)
+                g.Clear(Color.White)
+                Dim args As New DrawItemEventArgs(g, combo.Font, New Rectangle(0, 0, 120, combo.ItemHeight), 0, DrawItemState.None, Color.Black, Color.White)
+                Invoke(combo, "Me_DrawItem", combo, args)
+                Assert.Equal(Color.Red.ToArgb(), canvas.GetPixel(2, 2).ToArgb())
+                ' The text is drawn right of the thumbnail.
+                Dim inked = Enumerable.Range(combo.ItemHeight, 120 - combo.ItemHeight).Any(Function(x) Enumerable.Range(0, combo.ItemHeight).Any(Function(y) canvas.GetPixel(x, y).R < 128))
+                Assert.True(inked)
+            End Using
+        End Using
+    End Sub
 End Class

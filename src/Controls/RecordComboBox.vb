@@ -22,14 +22,15 @@ Class RecordComboBox
         Me.DrawMode = Windows.Forms.DrawMode.OwnerDrawVariable
         AddHandler Me.DrawItem, AddressOf Me_DrawItem
         AddHandler Me.MeasureItem, AddressOf Me_MeasureItem
-    End Sub
-    Protected Overrides Function CreateControlsInstance() As System.Windows.Forms.Control.ControlCollection
-        ' Records exists only after this runs. It wraps this control's Items, so both always hold
+        ' Records is made here, once the ComboBox's Items exist (a base constructor can create the
+        ' control collection before them). It wraps this control's Items, so both always hold
         ' the same entries.
         Records = New Lists.RecordList(Of Models.Record)
 
         Records.SetItems(Me.Items)
         Records.AddItemsChangedHandler(New EventHandler(AddressOf ItemChanged))
+    End Sub
+    Protected Overrides Function CreateControlsInstance() As System.Windows.Forms.Control.ControlCollection
         Return MyBase.CreateControlsInstance()
     End Function
     Private Sub ItemChanged(ByVal sender As Object, ByVal e As System.EventArgs)

@@ -35,10 +35,12 @@ Class RecordList(Of T)
         End Get
         Set(ByVal value As Models.Record)
             Me.Items()(idx) = value
+            itemsChangedHandler?.Invoke(Me, EventArgs.Empty)
         End Set
     End Property
     Public Function AddRecord(ByVal value As Models.Record) As Integer
         AddRecord = Me.Items().Add(value)
+        itemsChangedHandler?.Invoke(Me, EventArgs.Empty)
     End Function
 
     ''' <summary>
@@ -51,12 +53,15 @@ Class RecordList(Of T)
 
     Public Sub InsertRecord(ByVal idx As Integer, ByVal value As Models.Record)
         Me.Items().Insert(idx, value)
+        itemsChangedHandler?.Invoke(Me, EventArgs.Empty)
     End Sub
     Public Sub RemoveRecord(ByVal value As Models.Record)
         Me.Items().Remove(value)
+        itemsChangedHandler?.Invoke(Me, EventArgs.Empty)
     End Sub
     Public Sub ClearRecords()
         Me.Items().Clear()
+        itemsChangedHandler?.Invoke(Me, EventArgs.Empty)
     End Sub
     Public Function GetItemCount() As Integer
         Return Me.Items().Count

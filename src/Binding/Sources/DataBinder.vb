@@ -50,7 +50,7 @@ Namespace Binding.Sources
         ''' <remarks></remarks>
         Private Sub ObtainDataInfo()
             'DataSet
-            If TypeOf Me._root Is IListSource Then
+            If TypeOf Me._root Is DataSet Then
                 ObtainDataView()
             End If
             '集合
