@@ -1,4 +1,5 @@
 Imports System.Reflection
+Imports MySql.Data.MySqlClient
 
 Public Class EditorAndGridTests
 
@@ -120,6 +121,85 @@ Public Class EditorAndGridTests
                 ' The text is drawn right of the thumbnail.
                 Dim inked = Enumerable.Range(combo.ItemHeight, 120 - combo.ItemHeight).Any(Function(x) Enumerable.Range(0, combo.ItemHeight).Any(Function(y) canvas.GetPixel(x, y).R < 128))
                 Assert.True(inked)
+            End Using
+        End Using
+    End Sub
+    Private Shared Sub PumpUntil(condition As Func(Of Boolean))
+        Dim watch = System.Diagnostics.Stopwatch.StartNew()
+        While Not condition() AndAlso watch.ElapsedMilliseconds < 10000
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        End While
+        Assert.True(condition())
+    End Sub
+
+    Private Shared Function OpenTestDb() As MySqlConnection
+        Dim conn As New MySqlConnection(Environment.GetEnvironmentVariable("APP_TEST_DB"))
+        conn.Open()
+        Return conn
+    End Function
+
+    <Fact>
+    Public Sub BrowserLoadsAPageAndStepsThroughPages()
+        Using conn = OpenTestDb()
+            Dim browser As New App.DataBrowser.DataBrowserControl()
+            Using f = Host(browser)
+                Dim loads = 0
+                AddHandler browser.LoadState, Sub() loads += 1
+                browser.SetConnection(conn)
+                browser.isPage = True
+                browser.LoadRecords()
+                Assert.True(browser.Panel5.Visible)
+                PumpUntil(Function() loads = 1)
+                ' The page query is a hidden string, so the page comes back empty: no page to go to.
+                Assert.IsType(Of DataTable)(browser.DataGridView1.DataSource)
+                Dim nav = {browser.Button1, browser.Button2, browser.Button3, browser.Button4, browser.Button5, browser.Button6}
+                Assert.All(nav, Sub(b) Assert.False(b.Enabled))
+                PumpUntil(Function() Not browser.Panel5.Visible)
+                Assert.Equal(ConnectionState.Closed, conn.State)
+
+                ' With 25 rows in 3 pages on page 1, only the forward buttons work.
+                Dim t = browser.GetType()
+                t.GetField("_rowCount", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(browser, 3)
+                t.GetField("_currentPage", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(browser, 25)
+                Invoke(browser, "OnQueryCompleted", Nothing, Nothing)
+                Assert.Equal({True, True, True, False, False, False}, nav.Select(Function(b) b.Enabled))
+                browser.Button1.PerformClick()
+                PumpUntil(Function() loads = 3)
+                Assert.True(nav.All(Function(b) b.Enabled))
+                browser.Button3.PerformClick()
+                PumpUntil(Function() loads = 4)
+                Assert.Equal({False, False, False, True, True, True}, nav.Select(Function(b) b.Enabled))
+                browser.Button6.PerformClick()
+                PumpUntil(Function() loads = 5)
+                Assert.Equal({True, True, True, False, False, False}, nav.Select(Function(b) b.Enabled))
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub BrowserFillsTablesOverMySqlAndLoadsWithoutPaging()
+        Using conn = OpenTestDb()
+            Using cmd As New MySqlCommand("DROP TABLE IF EXISTS browse_items; CREATE TABLE browse_items (id INT PRIMARY KEY, name VARCHAR(20)); INSERT INTO browse_items VALUES (1,'a'),(2,'b'),(3,'c');", conn)
+                cmd.ExecuteNonQuery()
+            End Using
+            Dim browser As New App.DataBrowser.DataBrowserControl()
+            Using f = Host(browser)
+                Dim table = browser.FillDataTable("SELECT id, name FROM browse_items ORDER BY id", "browse_items", conn)
+                Assert.Equal({"a", "b", "c"}, table.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("name"))))
+                ' A failing query gives an empty table instead of an error.
+                Assert.Equal(0, browser.FillDataTable("SELECT nope FROM browse_items", "browse_items", conn).Rows.Count)
+
+                Dim loads = 0
+                AddHandler browser.LoadState, Sub() loads += 1
+                browser.SetConnection(conn)
+                browser.isPage = False
+                browser.tableName = "browse_items"
+                browser.LoadRecords()
+                PumpUntil(Function() loads = 1)
+                ' The view query is a hidden string: the grid stays empty and the count says so.
+                Assert.EndsWith("0", browser.Label7.Text)
+                PumpUntil(Function() Not browser.Panel5.Visible)
             End Using
         End Using
     End Sub

@@ -3,6 +3,7 @@ Imports System.Drawing.Drawing2D
 Imports System.Drawing.Text
 Imports MySql.Data.MySqlClient
 Imports Localization
+Imports SortDirection = System.Web.UI.WebControls.SortDirection
 
 Namespace App.DataBrowser
     Partial Friend Class DataBrowserControl
@@ -11,7 +12,7 @@ Namespace App.DataBrowser
         Private _connection As MySqlConnection
         Public Event LoadState As Callback
 
-        Private Sub DrawBackground(sender As Object, e As PaintEventArgs)
+        Private Sub DrawBackground(sender As Object, e As PaintEventArgs) Handles Panel2.Paint
             Dim source As Graphics
             Dim borderPen As Pen
             Dim rect As Rectangle
@@ -21,7 +22,7 @@ Namespace App.DataBrowser
             source = e.Graphics
             borderPen = New Pen(_hoverColor, 1)
             rect = New Rectangle(0, -1, Panel2.Width - 1, Panel2.Height)
-            brush = New LinearGradientBrush(rect, GradientStartColor, GradientEndColor, LinearGradientMode.Horizontal)
+            brush = New LinearGradientBrush(rect, ColorButtomLeft, ColorButtomRight, LinearGradientMode.Horizontal)
             g = source
             With g
                 .Clear(Color.FromArgb(250, 250, 250))
@@ -115,12 +116,12 @@ Namespace App.DataBrowser
         End Property
 #End Region
 
-        Private Sub RunBackgroundQuery(sender As Object, e As DoWorkEventArgs)
-            _pageSize = CInt(PageSize)
-            Invoke(New EventHandler(AddressOf HandleTableChanged), New Object() {QueryPage(_selectStatement, _displayColumns, _primaryKey, _sortOrder, _columnIndex, _pageSize, _rowCount, _currentPage, _filterCondition)})
+        Private Sub RunBackgroundQuery(sender As Object, e As DoWorkEventArgs) Handles BackgroundWorker1.DoWork
+            _pageSize = CInt(pagenum)
+            Invoke(New EventHandler(AddressOf BindGrid), New Object() {QueryPage(_selectStatement, _displayColumns, _primaryKey, _sortOrder, _columnIndex, _pageSize, _rowCount, _currentPage, _filterCondition), EventArgs.Empty})
         End Sub
 
-        Private Sub OnQueryCompleted(sender As Object, e As RunWorkerCompletedEventArgs)
+        Private Sub OnQueryCompleted(sender As Object, e As RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
             Dim pageText As String
             Dim countText As String
 
@@ -171,7 +172,7 @@ Namespace App.DataBrowser
             DataGridView1.DataSource = data
         End Sub
 
-        Private Sub OnRowsAdded(sender As Object, e As DataGridViewRowsAddedEventArgs)
+        Private Sub OnRowsAdded(sender As Object, e As DataGridViewRowsAddedEventArgs) Handles DataGridView1.RowsAdded
             Dim lastIndex As Integer
             Dim number As Integer
 
@@ -184,7 +185,7 @@ Namespace App.DataBrowser
             End If
         End Sub
 
-        Private Sub OnRowsRemoved(sender As Object, e As DataGridViewRowsRemovedEventArgs)
+        Private Sub OnRowsRemoved(sender As Object, e As DataGridViewRowsRemovedEventArgs) Handles DataGridView1.RowsRemoved
             Dim lastIndex As Integer
             Dim number As Integer
 
@@ -245,6 +246,8 @@ Namespace App.DataBrowser
             End If
 
             connection = _connection
+            ' Each finished load closes the connection, so the next page opens it again.
+            If connection.State <> ConnectionState.Open Then connection.Open()
             source = String.Format(StringTable.GetString(38348), table)
             countCommand = New MySqlCommand(String.Format(StringTable.GetString(38384), source, condition), connection)
             total = CInt(countCommand.ExecuteScalar())
@@ -293,6 +296,7 @@ Namespace App.DataBrowser
                 End While
             End Using
 
+            If result = String.Empty Then Return result
             Return result.Substring(1)
         End Function
 

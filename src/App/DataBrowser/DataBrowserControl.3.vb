@@ -9,19 +9,19 @@ Partial Friend Class DataBrowserControl
     Friend Event PositionChanged As EventHandler
     Friend Event ColumnChanged As EventHandler
 
-    Private Sub RaiseNavigating(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub RaiseNavigating(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles DataGridView1.MouseClick
         RaiseEvent Navigating(sender, e)
     End Sub
 
-    Private Sub RaiseNavigated(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub RaiseNavigated(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles DataGridView1.MouseDoubleClick
         RaiseEvent Navigated(sender, e)
     End Sub
 
-    Private Sub RaisePositionChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub RaisePositionChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles DataGridView1.MouseUp
         RaiseEvent PositionChanged(sender, e)
     End Sub
 
-    Private Sub RaiseColumnChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewColumnEventArgs)
+    Private Sub RaiseColumnChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewColumnEventArgs) Handles DataGridView1.ColumnWidthChanged
         RaiseEvent ColumnChanged(sender, e)
     End Sub
 
@@ -30,7 +30,7 @@ Partial Friend Class DataBrowserControl
     ''' BackgroundWorker2 and leaves the position counters as they are.
     ''' </summary>
     Public Sub RefreshNavigation()
-        If IsPagedMode Then
+        If isPage Then
             ' ReportProgress and CancelAsync throw InvalidOperationException unless these flags
             ' are on, so they are set before every run.
             BackgroundWorker1.WorkerReportsProgress = True
@@ -67,7 +67,7 @@ Partial Friend Class DataBrowserControl
         Catch ex As Exception
         End Try
 
-        If IsPagedMode Then
+        If isPage Then
             BackgroundWorker1.WorkerReportsProgress = True
             BackgroundWorker1.WorkerSupportsCancellation = True
             If Not BackgroundWorker1.IsBusy Then
@@ -114,7 +114,7 @@ Partial Friend Class DataBrowserControl
     End Sub
 
     '下一页
-    Private Sub OnNextClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnNextClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button1.Click
         ' The position changes before the busy check, so a click during a load still moves it
         ' without starting a new load.
         _columnIndex += 1
@@ -129,7 +129,7 @@ Partial Friend Class DataBrowserControl
     End Sub
 
     '上一页
-    Private Sub OnPreviousClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnPreviousClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button4.Click
         _columnIndex -= 1
         BackgroundWorker1.WorkerReportsProgress = True
         BackgroundWorker1.WorkerSupportsCancellation = True
@@ -141,7 +141,7 @@ Partial Friend Class DataBrowserControl
         End If
     End Sub
 
-    Private Sub OnFirstClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnFirstClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button6.Click
         _columnIndex = 1
         BackgroundWorker1.WorkerReportsProgress = True
         BackgroundWorker1.WorkerSupportsCancellation = True
@@ -153,7 +153,7 @@ Partial Friend Class DataBrowserControl
         End If
     End Sub
 
-    Private Sub OnLastClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnLastClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button3.Click
         ' First uses 1 and Last uses _rowCount, so _columnIndex counts from 1 up to _rowCount.
         _columnIndex = _rowCount
         BackgroundWorker1.WorkerReportsProgress = True
@@ -166,7 +166,7 @@ Partial Friend Class DataBrowserControl
         End If
     End Sub
 
-    Private Sub OnFastRewindClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnFastRewindClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button5.Click
         ' Clamped at 1, for example 5 goes to 2 and 3 goes to 1. IIf returns Object, which is why
         ' CInt is needed.
         _columnIndex = CInt(IIf(_columnIndex - 3 >= 1, _columnIndex - 3, 1))
@@ -180,7 +180,7 @@ Partial Friend Class DataBrowserControl
         End If
     End Sub
 
-    Private Sub OnFastForwardClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnFastForwardClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button2.Click
         ' Clamped at _rowCount, for example 5 with _rowCount 7 goes to 7 and 2 with _rowCount 10
         ' goes to 5.
         _columnIndex = CInt(IIf(_columnIndex + 3 > _rowCount, _rowCount, _columnIndex + 3))

@@ -1,6 +1,7 @@
 Imports System.ComponentModel
 Imports System.Drawing.Text
 Imports System.Drawing.Drawing2D
+Imports SortDirection = System.Web.UI.WebControls.SortDirection
 Namespace App.DataBrowser
 Partial Friend Class DataBrowserControl
     Inherits System.Windows.Forms.UserControl
@@ -262,7 +263,7 @@ Partial Friend Class DataBrowserControl
 #End Region
 
 #Region "函数"
-    Private Sub NavTop_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
+    Private Sub NavTop_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles NavTop.Paint
         Dim NewGrph As Graphics
         Dim pen1 As Pen
         Dim rectangle1 As Rectangle
