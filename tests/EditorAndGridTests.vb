@@ -28,6 +28,56 @@ Public Class EditorAndGridTests
             Assert.Equal(20.0F, ed.Editor.SelectionFont.Size)
         End Using
     End Sub
+    <Fact>
+    Public Sub EditorSearchesWithTheFindDialog()
+        Dim ed As New TextEditor.RichTextEditor()
+        Using f = Host(ed)
+            Assert.False(ed.FindToolStripButton.Enabled)
+            ed.Text = "one two one two"
+            Assert.True(ed.FindToolStripButton.Enabled)
+            Assert.False(ed.FindNextToolStripButton.Enabled)
+            ed.Editor.Select(15, 0)
+            Dim shownText As String = Nothing, shownUp As Boolean
+            Dim answer As New Timer With {.Interval = 50}
+            AddHandler answer.Tick, Sub()
+                                        Dim dialog = Application.OpenForms.OfType(Of TextFinder.FindDialog)().FirstOrDefault()
+                                        If dialog Is Nothing Then Return
+                                        answer.Stop()
+                                        shownText = dialog.txtSearchText.Text
+                                        shownUp = dialog.rdoSearchUp.Checked
+                                        dialog.txtSearchText.Text = "two"
+                                        dialog.rdoSearchUp.Checked = True
+                                        dialog.btnFind.PerformClick()
+                                    End Sub
+            answer.Start()
+            ed.FindToolStripButton.PerformClick()
+            Assert.Equal("", shownText)
+            Assert.False(shownUp)
+            Assert.True(ed.FindNextToolStripButton.Enabled)
+            ' The next search opens with the last term and direction.
+            answer.Start()
+            ed.FindToolStripButton.PerformClick()
+            Assert.Equal("two", shownText)
+            Assert.True(shownUp)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub EditorInsertsTheSnippetOfACurrentStateHandler()
+        Dim ed As New TextEditor.RichTextEditor()
+        Using f = Host(ed)
+            ed.Text = "ab"
+            ed.Editor.Select(1, 0)
+            AddHandler ed.CurrentState, Sub(sender, e)
+                                            If e.KeyArgs.KeyCode = Keys.F2 Then e.Snippet = "XYZ"
+                                        End Sub
+            Dim key As New KeyEventArgs(Keys.F2)
+            GetType(Control).GetMethod("OnKeyDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(ed.Editor, {key})
+            Assert.Equal("aXYZb", ed.Text)
+            Assert.True(key.SuppressKeyPress)
+        End Using
+    End Sub
+
     Private Shared Function Invoke(target As Object, name As String, ParamArray args As Object()) As Object
         Return target.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(target, args)
     End Function
