@@ -253,4 +253,44 @@ Public Class EditorAndGridTests
             End Using
         End Using
     End Sub
+    Private Shared Function Typed(box As Selectors.SearchComboBox, ch As Char) As Boolean
+        Dim e As New KeyPressEventArgs(ch)
+        GetType(Control).GetMethod("OnKeyPress", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(box, {e})
+        Return Not e.Handled
+    End Function
+
+    <Fact>
+    Public Sub SearchComboShowsItsPromptUntilFocused()
+        Dim box As New Selectors.SearchComboBox() With {.ShowPromptText = True, .PromptText = "city"}
+        Using f = Host(box)
+            Invoke(box, "OnLostFocus", EventArgs.Empty)
+            Assert.Equal("city", box.Text)
+            Assert.Equal(Color.Silver, box.ForeColor)
+            Invoke(box, "OnGotFocus", EventArgs.Empty)
+            Assert.Equal("", box.Text)
+            ' Text typed before leaving stays when the box is entered again.
+            box.Text = "Wuhan"
+            Invoke(box, "OnLostFocus", EventArgs.Empty)
+            Invoke(box, "OnGotFocus", EventArgs.Empty)
+            Assert.Equal("Wuhan", box.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SearchComboFiltersKeysByItsDataType()
+        Dim box As New Selectors.SearchComboBox() With {.TextKind = Inputs.MenuTextBox.TextDataType.Int}
+        Using f = Host(box)
+            Assert.True(Typed(box, "7"c))
+            Assert.True(Typed(box, ChrW(8)))
+            Assert.False(Typed(box, "x"c))
+            ' An address part may not pass 255.
+            box.TextKind = Inputs.MenuTextBox.TextDataType.Emial
+            box.Text = "192.168.1.25"
+            Assert.True(Typed(box, "5"c))
+            Assert.False(Typed(box, "6"c))
+            Assert.False(Typed(box, "x"c))
+            box.TextKind = Inputs.MenuTextBox.TextDataType.Text
+            Assert.True(Typed(box, "x"c))
+        End Using
+    End Sub
 End Class

@@ -1,5 +1,6 @@
 Imports System.ComponentModel
 Imports Localization
+Imports TextDataType = Inputs.MenuTextBox.TextDataType
 
 Namespace Selectors
     Partial Friend Class SearchComboBox
@@ -13,7 +14,7 @@ Namespace Selectors
         ''' </summary>
         <Description("提示文本.")>
         <Category("MyCustomize")>
-        <DefaultValue(0)>
+        <DefaultValue("")>
         Public Property PromptText As String
             Get
                 Return promptTextValue
@@ -63,7 +64,7 @@ Namespace Selectors
         ''' Set on focus loss and read on focus gain to tell real input from the displayed hint.
         ''' </summary>
         Private hasUserText As Boolean = False
-        Private textKindValue As TextDataType = TextDataType.Normal
+        Private textKindValue As TextDataType = TextDataType.Text
 
 
 #End Region
@@ -216,9 +217,9 @@ Namespace Selectors
         Private Sub SearchComboBox_KeyPress(sender As Object, e As KeyPressEventArgs) Handles Me.KeyPress
             Dim value As String
 
-            ' TextDataType.Normal has no case here, so every key passes unfiltered.
+            ' TextDataType.Text has no case here, so every key passes unfiltered.
             Select Case Me.TextKind
-                Case TextDataType.IntegerNumber
+                Case TextDataType.Int
                     ' Handled = True drops the key. Backspace (Chr(8)) and digits always pass
                     ' here, and the StringTable.acbo(15102) character passes only while the box is
                     ' empty, so it can appear only in first position.
@@ -244,7 +245,7 @@ Namespace Selectors
                         e.Handled = True
                     End If
 
-                Case TextDataType.DecimalNumber
+                Case TextDataType.Money
                     ' Same rules as the integer case, with the StringTable.acbo(32374) character
                     ' also accepted: at most once, and never as the first character.
                     If Char.IsDigit(e.KeyChar) Or e.KeyChar = Chr(8) Or CStr(e.KeyChar) = StringTable.acbo(32374) Or CStr(e.KeyChar) = StringTable.acbo(15102) Then
@@ -269,7 +270,7 @@ Namespace Selectors
                         e.Handled = True
                     End If
 
-                Case TextDataType.IPAddress
+                Case TextDataType.Emial
                     ' The candidate text is the current text with the key appended at the end, so
                     ' the check assumes the caret is at the end.
                     value = Me.Text
