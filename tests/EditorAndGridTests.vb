@@ -28,6 +28,7 @@ Public Class EditorAndGridTests
             Assert.Equal(20.0F, ed.Editor.SelectionFont.Size)
         End Using
     End Sub
+
     <Fact>
     Public Sub EditorSearchesWithTheFindDialog()
         Dim ed As New TextEditor.RichTextEditor()
