@@ -72,3 +72,20 @@ CREATE TABLE TransOffice_Route_Rule (TransOfficeID BIGINT, GColID BIGINT);
 CREATE TABLE Receipt_Merchants (ID BIGINT PRIMARY KEY);
 CREATE TABLE Merchant (Get_Prize_ps VARCHAR(255));
 CREATE TABLE sys (CK_CY_DefaultValueChange VARCHAR(255));
+
+-- The rate table: one row per App.State2.FormState, its columns in the order of that record's
+-- fields. Store.Data.DataAccess5 lists it by page, reads a row by its six text keys and finds the
+-- rate that a screen's condition picks.
+CREATE TABLE rate (
+  Number BIGINT AUTO_INCREMENT PRIMARY KEY,
+  Title VARCHAR(255) NOT NULL DEFAULT '',
+  Owner VARCHAR(255) NOT NULL DEFAULT '',
+  Rating DOUBLE NOT NULL DEFAULT 0,
+  Note VARCHAR(255) NOT NULL DEFAULT '',
+  Label VARCHAR(255) NOT NULL DEFAULT '',
+  Source VARCHAR(255) NOT NULL DEFAULT '',
+  Description VARCHAR(255) NOT NULL DEFAULT '',
+  Weight DOUBLE NOT NULL DEFAULT 0,
+  Width DOUBLE NOT NULL DEFAULT 0,
+  Height DOUBLE NOT NULL DEFAULT 0
+);
