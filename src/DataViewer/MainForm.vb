@@ -7,6 +7,11 @@ Friend Class MainForm
     Public Declare Function ReleaseCapture Lib "user32.dll" () As Boolean
     Public Declare Function SendMessage Lib "user32.dll" (ByVal hWnd As IntPtr, ByVal wMsg As Integer, ByVal wParam As Integer, ByVal lParam As Integer) As Integer
 
+    Public Sub New(ByVal text As String)
+        InitializeComponent()
+        initialText = text
+    End Sub
+
     Private Sub MyPanel1_MouseDown(sender As Object, e As MouseEventArgs) Handles MyPanel1.MouseDown, Label6.MouseDown
         Dim bl = e.Button = Windows.Forms.MouseButtons.Left And Me.WindowState <> FormWindowState.Maximized
         If bl = False Then
@@ -149,7 +154,7 @@ Friend Class MainForm
         d.MySqlClient.BuildConnectionString(aj.AppContext.UserConnectionArgs)
         Dim connected As Boolean = d.TestConnection()
         If connected Then
-            Me.Invoke(New EventHandler(AddressOf ShowTable), New Object() {App.Data2.DataAccess5.QueryTableWithKey(queryKey, d.GetMySqlConnection())})
+            Me.Invoke(New EventHandler(AddressOf ShowTable), New Object() {App.Data2.DataAccess5.QueryTableWithKey(queryKey, d.GetMySqlConnection()), EventArgs.Empty})
         End If
         d.CheckConnectionState()
     End Sub

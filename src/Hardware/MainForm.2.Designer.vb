@@ -402,7 +402,7 @@ Partial Friend Class MainForm
         SetSettingFlag(Me.MyTextBox10, True)
         Me.MyTextBox10.Size = New System.Drawing.Size(119, 21)
         Me.MyTextBox10.TabIndex = 90
-        SetSettingMode(Me.MyTextBox10, Inputs.MenuTextBox.TextDataType.Number)
+        SetSettingMode(Me.MyTextBox10, Inputs.MenuTextBox.TextDataType.Money)
         '
         'Label14
         '
@@ -422,7 +422,7 @@ Partial Friend Class MainForm
         SetSettingFlag(Me.MyTextBox9, True)
         Me.MyTextBox9.Size = New System.Drawing.Size(119, 21)
         Me.MyTextBox9.TabIndex = 89
-        SetSettingMode(Me.MyTextBox9, Inputs.MenuTextBox.TextDataType.Number)
+        SetSettingMode(Me.MyTextBox9, Inputs.MenuTextBox.TextDataType.Money)
         '
         'Label13
         '
@@ -442,7 +442,7 @@ Partial Friend Class MainForm
         SetSettingFlag(Me.MyTextBox8, True)
         Me.MyTextBox8.Size = New System.Drawing.Size(119, 21)
         Me.MyTextBox8.TabIndex = 88
-        SetSettingMode(Me.MyTextBox8, Inputs.MenuTextBox.TextDataType.Number)
+        SetSettingMode(Me.MyTextBox8, Inputs.MenuTextBox.TextDataType.Money)
         '
         'Label12
         '
@@ -462,7 +462,7 @@ Partial Friend Class MainForm
         SetSettingFlag(Me.MyTextBox7, True)
         Me.MyTextBox7.Size = New System.Drawing.Size(119, 21)
         Me.MyTextBox7.TabIndex = 87
-        SetSettingMode(Me.MyTextBox7, Inputs.MenuTextBox.TextDataType.Number)
+        SetSettingMode(Me.MyTextBox7, Inputs.MenuTextBox.TextDataType.Money)
         '
         'Label11
         '
@@ -587,7 +587,7 @@ Partial Friend Class MainForm
         SetSettingFlag(Me.MyTextBox6, True)
         Me.MyTextBox6.Size = New System.Drawing.Size(142, 21)
         Me.MyTextBox6.TabIndex = 85
-        SetSettingMode(Me.MyTextBox6, Inputs.MenuTextBox.TextDataType.Number)
+        SetSettingMode(Me.MyTextBox6, Inputs.MenuTextBox.TextDataType.Money)
         '
         'MyTextBox1
         '
@@ -598,7 +598,7 @@ Partial Friend Class MainForm
         SetSettingFlag(Me.MyTextBox1, True)
         Me.MyTextBox1.Size = New System.Drawing.Size(142, 21)
         Me.MyTextBox1.TabIndex = 84
-        SetSettingMode(Me.MyTextBox1, Inputs.MenuTextBox.TextDataType.Number)
+        SetSettingMode(Me.MyTextBox1, Inputs.MenuTextBox.TextDataType.Money)
         '
         'MyTextBox3
         '
@@ -609,7 +609,7 @@ Partial Friend Class MainForm
         SetSettingFlag(Me.MyTextBox3, True)
         Me.MyTextBox3.Size = New System.Drawing.Size(142, 21)
         Me.MyTextBox3.TabIndex = 83
-        SetSettingMode(Me.MyTextBox3, Inputs.MenuTextBox.TextDataType.Number)
+        SetSettingMode(Me.MyTextBox3, Inputs.MenuTextBox.TextDataType.Money)
         '
         'Label10
         '
@@ -650,7 +650,7 @@ Partial Friend Class MainForm
         SetSettingFlag(Me.MyTextBox5, True)
         Me.MyTextBox5.Size = New System.Drawing.Size(173, 21)
         Me.MyTextBox5.TabIndex = 80
-        SetSettingMode(Me.MyTextBox5, Inputs.MenuTextBox.TextDataType.Number)
+        SetSettingMode(Me.MyTextBox5, Inputs.MenuTextBox.TextDataType.Money)
         '
         'Label5
         '

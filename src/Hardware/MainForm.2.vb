@@ -2,28 +2,26 @@ Namespace Hardware
 Partial Class MainForm
     Inherits System.Windows.Forms.Form
 
-    Private _savedFilterEnd As Object
-
     ''' <summary>
     ''' Clears the main form's BodyViewReady flag when this screen closes.
     ''' </summary>
-    Private Sub HandleFormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
-        CType(GetBsForm(GetSharedState()), App.Forms3.MainForm).BodyViewReady = False
+    Private Sub HandleFormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        My.Forms.App_Forms3_MainForm.BodyViewReady = False
     End Sub
 
-    Private Sub HandleFormLoad(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub HandleFormLoad(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Dim firstDay As Date
         ' Both filter bounds come from this one date, so it must be read from _savedFilter before
         ' the next line overwrites that same property.
         firstDay = ToDateValue(FormatText(GetObjectValueCopy(LateGetValue(_savedFilter, Nothing, Localization.StringTable.GetText(42496), New Object() {}, Nothing, Nothing, Nothing)), Localization.StringTable.GetText(5832)))
         SetLateProperty(_savedFilter, Nothing, Localization.StringTable.GetText(42496), New Object() {ConcatStrings(DateToText(firstDay), Localization.StringTable.GetText(5856))}, Nothing, Nothing)
-        SetLateProperty(_savedFilterEnd, Nothing, Localization.StringTable.GetText(42496), New Object() {ConcatStrings(DateToText(firstDay), Localization.StringTable.GetText(5878))}, Nothing, Nothing)
+        SetLateProperty(aacr, Nothing, Localization.StringTable.GetText(42496), New Object() {ConcatStrings(DateToText(firstDay), Localization.StringTable.GetText(5878))}, Nothing, Nothing)
         SetWorkerValue(ReadProgress1(Me), GetPanel2(Me))
         ApplyColumnCaptions()
         EnableControlsForMode()
     End Sub
 
-    Private Sub HandleCalculateClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub HandleCalculateClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Label16.Click
         Calculate()
     End Sub
 
@@ -62,7 +60,7 @@ Partial Class MainForm
     ''' Works the other way: the typed total gives the unit costs and then the rate for the checked
     ''' option.
     ''' </summary>
-    Private Sub HandleKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub HandleKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyTextBox8.KeyUp
         If ParseNumber(GetTextBoxText(GetMyTextBox7(Me))) = 0 Then
             SetTextBoxText(GetMyTextBox9(Me), Localization.StringTable.GetText(8756))
         Else

@@ -8,7 +8,6 @@ Namespace Hardware
 Partial Friend Class MainForm
     Inherits Form
 
-    Private aaco As Object = New hr.BoardRecord()
     Private _savedFilter As Object = New DateTimePicker()
     Private aacr As Object = New DateTimePicker()
     Private _dataLoaded As Boolean = False
@@ -29,7 +28,7 @@ Partial Friend Class MainForm
         InsertToolStripItem(GetToolStripItems(GetToolStrip1(Me)), 3, New ToolStripControlHost(CType(aacr, Control)))
     End Sub
 
-    Private Sub HandleKeyDownCalculate(sender As Object, e As KeyEventArgs)
+    Private Sub HandleKeyDownCalculate(sender As Object, e As KeyEventArgs) Handles MyTextBox9.KeyUp
         If ParseNumber(GetTextBoxText(GetMyTextBox7(Me))) <> 0 Then
             ' Total = quantity × unit price, for example 2 × 12.5 = 25 before RoundValue. Nothing
             ' is recalculated while the quantity parses to zero.
@@ -55,7 +54,7 @@ Partial Friend Class MainForm
         End If
     End Sub
 
-    Private Sub HandleKeyDownRecalculate(sender As Object, e As KeyEventArgs)
+    Private Sub HandleKeyDownRecalculate(sender As Object, e As KeyEventArgs) Handles MyTextBox10.KeyUp
         If ParseNumber(GetTextBoxText(ReadTextBox5(Me))) <> 0 Then
             ' This is the reverse of HandleKeyDownCalculate. The total comes from rating × rate,
             ' for example 4 × 6.25 = 25, and the unit price is total / quantity, 25 / 2 = 12.5.
@@ -78,11 +77,11 @@ Partial Friend Class MainForm
         End If
     End Sub
 
-    Private Sub HandleKeyUpRefresh(sender As Object, e As KeyEventArgs)
+    Private Sub HandleKeyUpRefresh(sender As Object, e As KeyEventArgs) Handles MyTextBox5.KeyUp, MyTextBox7.KeyUp, MyTextBox3.KeyUp, MyTextBox1.KeyUp, MyTextBox6.KeyUp
         Calculate()
     End Sub
 
-    Private Sub OnFormShownValidate(sender As Object, e As EventArgs)
+    Private Sub OnFormShownValidate(sender As Object, e As EventArgs) Handles RadioButton1.CheckedChanged
         If GetRadioChecked(GetRadioButton1(Me)) Then
             ' The label changes only while this button is checked. Calculate runs either way.
             SetLabelText(GetLabel18(Me), StringTable.acbo(53444))
@@ -90,52 +89,52 @@ Partial Friend Class MainForm
         Calculate()
     End Sub
 
-    Private Sub OnValidateRange(sender As Object, e As EventArgs)
+    Private Sub OnValidateRange(sender As Object, e As EventArgs) Handles RadioButton2.CheckedChanged
         If GetRadioChecked(GetRadioButton2(Me)) Then
             SetLabelText(GetLabel18(Me), StringTable.acbo(58640))
         End If
         Calculate()
     End Sub
 
-    Private Sub OnValidateSelection(sender As Object, e As EventArgs)
+    Private Sub OnValidateSelection(sender As Object, e As EventArgs) Handles RadioButton3.CheckedChanged
         If GetRadioChecked(GetRadioButton3(Me)) Then
             SetLabelText(GetLabel18(Me), StringTable.acbo(27034))
         End If
         Calculate()
     End Sub
 
-    Private Sub ApplyLightThemeToStart(sender As Object, e As EventArgs)
+    Private Sub ApplyLightThemeToStart(sender As Object, e As EventArgs) Handles Label16.MouseEnter
         SetControlForeColor(GetLabel16(Me), GetWhiteColor())
         SetControlBackColor(GetLabel16(Me), CreateColor(81, 163, 255))
     End Sub
 
-    Private Sub ApplyDarkThemeToStart(sender As Object, e As EventArgs)
+    Private Sub ApplyDarkThemeToStart(sender As Object, e As EventArgs) Handles Label16.MouseLeave
         SetControlForeColor(GetLabel16(Me), GetWhiteColor())
         SetControlBackColor(GetLabel16(Me), CreateColor(51, 133, 255))
     End Sub
 
-    Private Sub ApplyLightThemeToEnd(sender As Object, e As EventArgs)
+    Private Sub ApplyLightThemeToEnd(sender As Object, e As EventArgs) Handles lblSearch.MouseEnter
         SetControlForeColor(GetLblSearch(Me), GetWhiteColor())
         SetControlBackColor(GetLblSearch(Me), CreateColor(81, 163, 255))
     End Sub
 
-    Private Sub ApplyDarkThemeToEnd(sender As Object, e As EventArgs)
+    Private Sub ApplyDarkThemeToEnd(sender As Object, e As EventArgs) Handles lblSearch.MouseLeave
         SetControlForeColor(GetLblSearch(Me), GetWhiteColor())
         SetControlBackColor(GetLblSearch(Me), CreateColor(51, 133, 255))
     End Sub
 
-    Private Sub OnExportRequested(sender As Object, e As EventArgs)
+    Private Sub OnExportRequested(sender As Object, e As EventArgs) Handles ToolStripButton5.Click
         Dim dialog As hb.DialogForm = New hb.DialogForm()
         If ShowModal(dialog) = DialogResult.OK Then
-            ' The fields change only on OK. CType throws if frb holds something other than a
-            ' FormState.
+            ' The fields change only on OK. CType throws if CurrentState holds something other
+            ' than a FormState.
             SetTextBoxText(ReadTextBox2(Me), CType(aj.AppContext.CurrentState, FormState).Title)
             SetTextBoxText(ReadTextBox4(Me), CType(aj.AppContext.CurrentState, FormState).Owner)
             SetTextBoxText(ReadTextBox5(Me), FormatNumber(CType(aj.AppContext.CurrentState, FormState).Rating))
         End If
     End Sub
 
-    Private Sub BuildFilterQuery(sender As Object, e As EventArgs)
+    Private Sub BuildFilterQuery(sender As Object, e As EventArgs) Handles lblSearch.Click
         Dim connection As ConnectionManager = New ConnectionManager(fv.JobCatalog.JobMode.Query)
         ApplyDocument(connection.MySqlClient, aj.AppContext.UserConnectionArgs)
         If CheckEntryValid(connection) Then
@@ -211,18 +210,18 @@ Partial Friend Class MainForm
         CanProceed(connection)
     End Sub
 
-    Private Sub OnLoadDataWork(sender As Object, e As DoWorkEventArgs)
+    Private Sub OnLoadDataWork(sender As Object, e As DoWorkEventArgs) Handles BackgroundWorker1.DoWork
         Dim connection As ConnectionManager = New ConnectionManager(fv.JobCatalog.JobMode.Query)
         ApplyDocument(connection.MySqlClient, aj.AppContext.UserConnectionArgs)
         If CheckEntryValid(connection) Then
-            ' The table is built on the worker thread and handed to OnTableChanged through
+            ' The table is built on the worker thread and handed to OnDataTableChanged through
             ' InvokeOnControl, not bound to the grid here.
-            InvokeOnControl(Me, New EventHandler(AddressOf OnTableChanged), New Object() {LookupValue(CType(_savedFilter, DateTimePicker), CType(aacr, DateTimePicker), GetEntryValue(connection))})
+            InvokeOnControl(Me, New EventHandler(AddressOf OnDataTableChanged), New Object() {LookupValue(CType(_savedFilter, DateTimePicker), CType(aacr, DateTimePicker), GetEntryValue(connection)), EventArgs.Empty})
         End If
         CanProceed(connection)
     End Sub
 
-    Private Sub OnLoadDataCompleted(sender As Object, e As RunWorkerCompletedEventArgs)
+    Private Sub OnLoadDataCompleted(sender As Object, e As RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
         ' This runs even when the work threw or the entry check failed, so the flag only means the
         ' load finished, not that rows arrived.
         _dataLoaded = True

@@ -7,7 +7,7 @@ Namespace Hardware
 Partial Friend Class MainForm
     Inherits Form
 
-    Private _currentRecord As Object
+    Private _currentRecord As Object = New hr.BoardRecord()
 
     '''<summary>
     '''让最后一行填满表格剩余的高度
@@ -50,7 +50,7 @@ Partial Friend Class MainForm
         End Try
     End Sub
 
-    Private Sub NumberAddedRows(sender As Object, e As DataGridViewRowsAddedEventArgs)
+    Private Sub NumberAddedRows(sender As Object, e As DataGridViewRowsAddedEventArgs) Handles DataGridView1.RowsAdded
         ' Count - 2 leaves the last (filler) row unnumbered. Five rows are numbered 1 to 4.
         Dim lastIndex As Integer = DataGridView1.Rows.Count - 2
         For i As Integer = 0 To lastIndex
@@ -58,14 +58,14 @@ Partial Friend Class MainForm
         Next
     End Sub
 
-    Private Sub RenumberRemovedRows(sender As Object, e As DataGridViewRowsRemovedEventArgs)
+    Private Sub RenumberRemovedRows(sender As Object, e As DataGridViewRowsRemovedEventArgs) Handles DataGridView1.RowsRemoved
         Dim lastIndex As Integer = DataGridView1.Rows.Count - 2
         For i As Integer = 0 To lastIndex
             DataGridView1.Rows(i).HeaderCell.Value = (i + 1).ToString()
         Next
     End Sub
 
-    Private Sub ValidateSelection(sender As Object, e As EventArgs)
+    Private Sub ValidateSelection(sender As Object, e As EventArgs) Handles DataGridView1.SelectionChanged
         Try
             ' Throws when nothing is selected; that is ignored. Selecting the filler row just
             ' clears the selection.
@@ -76,16 +76,16 @@ Partial Friend Class MainForm
         End Try
     End Sub
 
-    Private Sub UpdateToolbarState(sender As Object, e As EventArgs)
+    Private Sub UpdateToolbarState(sender As Object, e As EventArgs) Handles ToolStripButton4.Click
         BackgroundWorker1.WorkerReportsProgress = True
         BackgroundWorker1.WorkerSupportsCancellation = True
         ' RunWorkerAsync throws if the worker is already running, so a second click while busy
         ' does nothing.
         If Not BackgroundWorker1.IsBusy Then
-            SetLongValue(Progress1, 0L)
-            SetStringValueB(Progress1, StringTable.GetString(53296))
-            StartWork(Progress1)
-            SetBusyFlag(Progress1, True)
+            SetLongValue(MyProgress1, 0L)
+            SetStringValueB(MyProgress1, StringTable.GetString(53296))
+            StartWork(MyProgress1)
+            SetBusyFlag(MyProgress1, True)
             BackgroundWorker1.RunWorkerAsync()
         End If
     End Sub
@@ -95,10 +95,10 @@ Partial Friend Class MainForm
     ''' </summary>
     Private Sub EnableControlsForMode()
         MyTextBox1.ReadOnly = True
-        TextBox2.ReadOnly = True
+        MyTextBox2.ReadOnly = True
         MyTextBox3.ReadOnly = True
-        TextBox4.ReadOnly = True
-        TextBox5.ReadOnly = True
+        MyTextBox4.ReadOnly = True
+        MyTextBox5.ReadOnly = True
         MyTextBox6.ReadOnly = True
         MyTextBox7.ReadOnly = True
         MyTextBox8.ReadOnly = True
@@ -122,10 +122,10 @@ Partial Friend Class MainForm
     ''' </summary>
     Private Sub DisableControlsForMode()
         MyTextBox1.ReadOnly = False
-        TextBox2.ReadOnly = False
+        MyTextBox2.ReadOnly = False
         MyTextBox3.ReadOnly = False
-        TextBox4.ReadOnly = False
-        TextBox5.ReadOnly = False
+        MyTextBox4.ReadOnly = False
+        MyTextBox5.ReadOnly = False
         MyTextBox6.ReadOnly = False
         MyTextBox7.ReadOnly = False
         MyTextBox8.ReadOnly = False
@@ -146,8 +146,7 @@ Partial Friend Class MainForm
 
     Private Function BuildRecordFromControls() As hr.BoardRecord
         Dim record As New hr.BoardRecord()
-        ' _currentRecord must hold an hr.BoardRecord; Nothing makes .Label throw. An unchanged
-        ' entry number keeps the original date; otherwise today's date is used. Both pass through
+        ' An unchanged entry number keeps the original date; otherwise today's date is used. Both pass through
         ' the string-table format, so only what that format keeps survives.
         If CType(_currentRecord, hr.BoardRecord).Label = MyTextBox14.Text Then
             record.Timestamp = CDate(Format(CType(_currentRecord, hr.BoardRecord).Timestamp, StringTable.GetString(6240)))
@@ -155,9 +154,9 @@ Partial Friend Class MainForm
             record.Timestamp = CDate(Format(aj.AppContext.CurrentTime, StringTable.GetString(6240)))
         End If
         record.Label = MyTextBox14.Text
-        record.Title = TextBox2.Text
-        record.Notes = TextBox4.Text
-        record.Rate = ParseNumber(TextBox5.Text)
+        record.Title = MyTextBox2.Text
+        record.Notes = MyTextBox4.Text
+        record.Rate = ParseNumber(MyTextBox5.Text)
         record.Source = MyComboBox1.Text
         record.Target = MyComboBox2.Text
         record.Owner = MyComboBox3.Text
@@ -186,9 +185,9 @@ Partial Friend Class MainForm
 
     Private Sub ShowRecordInControls(record As hr.BoardRecord)
         MyTextBox14.Text = record.Label
-        TextBox2.Text = record.Title
-        TextBox4.Text = record.Notes
-        TextBox5.Text = FormatNumber(record.Rate)
+        MyTextBox2.Text = record.Title
+        MyTextBox4.Text = record.Notes
+        MyTextBox5.Text = FormatNumber(record.Rate)
         MyComboBox1.Text = record.Source
         MyComboBox2.Text = record.Target
         MyComboBox3.Text = record.Owner
@@ -213,7 +212,7 @@ Partial Friend Class MainForm
         MyTextBox13.Text = record.Comment
     End Sub
 
-    Private Sub HandleSaveClick(sender As Object, e As EventArgs)
+    Private Sub HandleSaveClick(sender As Object, e As EventArgs) Handles ToolStripButton2.Click
         Dim record As hr.BoardRecord = BuildRecordFromControls()
         ' An empty entry number does nothing: no dialog, no save.
         If record.Label <> "" Then
@@ -247,7 +246,7 @@ Partial Friend Class MainForm
         End If
     End Sub
 
-    Private Sub HandleEditChanged(sender As Object, e As EventArgs)
+    Private Sub HandleEditChanged(sender As Object, e As EventArgs) Handles ToolStripLabel2.Click
         Dim record As hr.BoardRecord = BuildRecordFromControls()
         If record.Label <> "" Then
             _isLoaded = False
@@ -260,7 +259,7 @@ Partial Friend Class MainForm
         End If
     End Sub
 
-    Private Sub InitializeControlStates(sender As Object, e As EventArgs)
+    Private Sub InitializeControlStates(sender As Object, e As EventArgs) Handles ToolStripButton3.Click
         EnableControlsForMode()
         ToolStripLabel1.Enabled = True
         ToolStripLabel2.Enabled = True

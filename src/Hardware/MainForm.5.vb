@@ -16,7 +16,7 @@ Namespace Hardware
         ''' Puts the form into entry mode. Label1, Label2 and Button2 are disabled while Button1 and
         ''' Button3 are enabled. OnSaveClicked and OnMouseSelect reverse this.
         ''' </summary>
-        Private Sub OnAddClicked(ByVal sender As Object, ByVal e As EventArgs)
+        Private Sub OnAddClicked(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripLabel1.Click
             _isLoaded = True
             DisableControlsForMode()
             SetToolStripItemEnabled(GetToolStripLabel1(Me), False)
@@ -44,7 +44,7 @@ Namespace Hardware
         ''' Both save branches hinge on _isLoaded: True sends the record to the insert path, False
         ''' to the edit path. CanProceed below runs whether or not the entry check passed.
         ''' </summary>
-        Private Sub OnSaveClicked(ByVal sender As Object, ByVal e As EventArgs)
+        Private Sub OnSaveClicked(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton1.Click
             Dim connection As New ConnectionManager(JobCatalog.JobMode.Hardware)
             ApplyDocument(connection.MySqlClient, aj.AppContext.UserConnectionArgs)
             Dim ok As Boolean = CheckEntryValid(connection)
@@ -84,8 +84,8 @@ Namespace Hardware
                 Else
                     Dim record As New BoardRecord()
                     record = BuildRecordFromControls()
-                    ' This path needs _currentRecord to hold a BoardRecord. With Nothing, reading
-                    ' Label throws outside any Try.
+                    ' The edited record keeps the grid row it was opened from.
+                    record.Sequence = DirectCast(_currentRecord, BoardRecord).Sequence
                     If TestRelationWithOption(record, DirectCast(_currentRecord, BoardRecord).Label, GetEntryValue(connection)) Then
                         ' The grid cells are written only after TestRelationWithOption succeeds,
                         ' so a rejected edit leaves the row as it was.
@@ -113,7 +113,7 @@ Namespace Hardware
 
 #Region "单行选择事件"
 
-        Private Sub OnMouseSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        Private Sub OnMouseSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles DataGridView1.CellMouseClick
             Try
                 Dim connection As New ConnectionManager(JobCatalog.JobMode.Hardware)
                 ApplyDocument(connection.MySqlClient, aj.AppContext.UserConnectionArgs)
@@ -242,7 +242,7 @@ Namespace Hardware
             Calculate()
         End Sub
 
-        Private Sub OnFormLoaded(ByVal sender As Object, ByVal e As EventArgs)
+        Private Sub OnFormLoaded(ByVal sender As Object, ByVal e As EventArgs) Handles Label19.Click
             ' The box text is passed to the viewer, and the result is read from the shared
             ' AppContext.CurrentSession once the modal window closes.
             Dim viewer As New DataViewer.MainForm(DirectCast(GetTextBoxText(GetMyTextBox11(Me)), String))
@@ -254,7 +254,7 @@ Namespace Hardware
             End If
         End Sub
 
-        Private Sub OnDetailsLoaded(ByVal sender As Object, ByVal e As EventArgs)
+        Private Sub OnDetailsLoaded(ByVal sender As Object, ByVal e As EventArgs) Handles Label20.Click
             Dim details As New App.Views.MainForm(DirectCast(GetTextBoxText(GetMyTextBox12(Me)), String))
             ShowModal(details)
             ' The result comes back through AppContext.CurrentConfig, not from the form. An empty FirstValue

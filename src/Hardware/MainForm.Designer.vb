@@ -10,7 +10,7 @@ Partial Class MainForm
                 DisposeObject(_cachedValue)
             End If
         Finally
-            DisposeForm(Me, disposing)
+            MyBase.Dispose(disposing)
         End Try
     End Sub
 

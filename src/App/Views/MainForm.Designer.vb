@@ -1,7 +1,7 @@
 Namespace App.Views
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class MainForm
-    Inherits BaseForm
+    Inherits ab.BaseForm
 
     'Form 重写 Dispose，以清理组件列表。
     <System.Diagnostics.DebuggerNonUserCode()> _
@@ -28,8 +28,8 @@ Partial Class MainForm
         Dim DataGridViewCellStyle2 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
         Dim DataGridViewCellStyle3 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
         Dim DataGridViewCellStyle4 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
-        Me.MyPanel1 = New CustomPanel()
-        Me.PngButton1 = New PngButton()
+        Me.MyPanel1 = New fh.CustomPanel()
+        Me.PngButton1 = New Buttons.PngButton()
         Me.Label6 = New System.Windows.Forms.Label()
         Me.BackgroundWorker1 = New System.ComponentModel.BackgroundWorker()
         Me.Panel1 = New System.Windows.Forms.Panel()
@@ -260,8 +260,8 @@ Partial Class MainForm
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents MyPanel1 As CustomPanel
-    Friend WithEvents PngButton1 As PngButton
+    Friend WithEvents MyPanel1 As fh.CustomPanel
+    Friend WithEvents PngButton1 As Buttons.PngButton
     Friend WithEvents Label6 As System.Windows.Forms.Label
     Friend WithEvents BackgroundWorker1 As System.ComponentModel.BackgroundWorker
     Friend WithEvents Panel1 As System.Windows.Forms.Panel

@@ -27,6 +27,11 @@ Partial Friend Class MainForm
     ''' </summary>
     Dim searchFocused As Boolean
 
+    Public Sub New(ByVal text As String)
+        InitializeComponent()
+        SearchText = text
+    End Sub
+
     Private Sub MainForm_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyPanel1.MouseDown, Label6.MouseDown
         ' A maximized window is not dragged.
         If e.Button = Windows.Forms.MouseButtons.Left And Me.WindowState <> FormWindowState.Maximized Then
@@ -240,9 +245,10 @@ Partial Friend Class MainForm
         client.MySqlClient.BuildConnectionString(aj.AppContext.UserConnectionArgs)
         If (client.TestConnection()) Then
             ' DoWork runs off the UI thread, so the table is bound through Invoke. SetGridRows
-            ' takes the EventHandler shape and receives the table as sender. If the connection
-            ' test fails, nothing is bound and the grid keeps its old rows.
-            Me.Invoke(New System.EventHandler(AddressOf SetGridRows), New Object() {App.Data3.SqlDataGateway.LoadTableByName(QuerySql, client.GetMySqlConnection())})
+            ' takes the EventHandler shape and receives the table as sender. QuerySql is a whole
+            ' statement, so it is run as it is. If the connection test fails, nothing is bound
+            ' and the grid keeps its old rows.
+            Me.Invoke(New System.EventHandler(AddressOf SetGridRows), New Object() {App.Data3.SqlDataGateway.FillTable(QuerySql, "product", client.GetMySqlConnection()), EventArgs.Empty})
         End If
         client.CheckConnectionState()
     End Sub

@@ -11,6 +11,9 @@ Namespace Store.Data
 Friend Class DataAccess5
 
     Private Const Columns As String = "Number,Title,Owner,Rating,Note,Label,Source,Description,Weight,Width,Height"
+    ' The table's alias is written out, so a condition that does not start with its keyword (where)
+    ' is no valid SQL rather than an alias that picks every row.
+    Private Const FromRate As String = " from rate as rate "
 
     ''' <summary>
     ''' One page of the rate table. The filter is a condition tail ("where ...", or "" for every
@@ -22,12 +25,12 @@ Friend Class DataAccess5
         rowCount = 0
         pageCount = 0
         Try
-            rowCount = CInt(New MySqlCommand("select count(*) from rate " & filter, CType(conn, MySqlConnection)).ExecuteScalar())
+            rowCount = CInt(New MySqlCommand("select count(*)" & FromRate & filter, CType(conn, MySqlConnection)).ExecuteScalar())
             If pageSize < 1 Then pageSize = 1
             pageCount = CInt(Math.Ceiling(rowCount / pageSize))
             If page > pageCount Then page = pageCount
             If page < 1 Then page = 1
-            Dim cmd As New MySqlCommand("select " & Columns & " from rate " & filter & " order by Number limit ?start,?size", CType(conn, MySqlConnection))
+            Dim cmd As New MySqlCommand("select " & Columns & FromRate & filter & " order by Number limit ?start,?size", CType(conn, MySqlConnection))
             cmd.Parameters.AddWithValue("?start", (page - 1) * pageSize)
             cmd.Parameters.AddWithValue("?size", pageSize)
             Dim adapter As New MySqlDataAdapter(cmd)
@@ -59,7 +62,7 @@ Friend Class DataAccess5
     ''' </summary>
     Public Shared Function FindEntry(ByVal condition As Object, ByVal conn As Object) As FormState
         Try
-            Return ReadState(New MySqlCommand("select " & Columns & " from rate " & condition & " order by Number limit 1", CType(conn, MySqlConnection)))
+            Return ReadState(New MySqlCommand("select " & Columns & FromRate & condition & " order by Number limit 1", CType(conn, MySqlConnection)))
         Catch ex As Exception
             Return New FormState()
         End Try
