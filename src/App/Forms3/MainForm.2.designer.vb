@@ -4,7 +4,7 @@ Partial Class MainForm
 
     Friend WithEvents MtSplitter1 As Splitters.ThreeDSplitter
     Friend WithEvents TabControl1 As i.ContentTabControl
-    Friend WithEvents RefreshTimer As System.Windows.Forms.Timer
+    Friend RefreshTimer As System.Windows.Forms.Timer
     Friend WithEvents ToolStripStatusLabel1 As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents 系统设置ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents 帮助ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
@@ -18,6 +18,6 @@ Partial Class MainForm
     Friend WithEvents 关于ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents 购买续费ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents 修改密码ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolTip As System.Windows.Forms.ToolTip
+    Friend ToolTip As System.Windows.Forms.ToolTip
 End Class
 End Namespace

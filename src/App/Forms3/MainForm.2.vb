@@ -6,7 +6,7 @@ Namespace App.Forms3
         ''' Runs when the background work ends. A normal end restarts the worker; a cancelled end
         ''' runs the machine-code and expiry checks instead.
         ''' </summary>
-        Private Sub HandleWorkCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+        Private Sub HandleWorkCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker2.RunWorkerCompleted
             If Not _isCancelled Then
                 SetItemText(GetStatusLabel2(Me), ib.StringTable.GetString(6282))
                 SetWorkerReportsProgress(ReadCacheValue(Me), True)

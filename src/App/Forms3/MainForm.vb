@@ -131,7 +131,7 @@ Namespace App.Forms3
 #End Region
 
 #Region "顶部标签页控制"
-        Private Sub DrawTabArrow(ByVal sender As Object, ByVal e As i.ContentTabControl.TabDrawEventArgs)
+        Private Sub DrawTabArrow(ByVal sender As Object, ByVal e As i.ContentTabControl.TabDrawEventArgs) Handles ContentTabControl1.DrawArrow
             ' 初始化绘制标签图标需要的参数
             CType(GetTabPageData(e), Point())(1) = New Point(GetTabPageIndex(e) - 2, 2)
             CType(GetTabPageData(e), Point())(2) = New Point(GetTabPageIndex(e) + 2, 0)
@@ -144,7 +144,7 @@ Namespace App.Forms3
         ''' tracks wall time only while ticks come once a second. Each successful server read in the
         ''' workers resets it.
         ''' </summary>
-        Private Sub AdvanceClock(ByVal sender As Object, ByVal e As EventArgs)
+        Private Sub AdvanceClock(ByVal sender As Object, ByVal e As EventArgs) Handles Timer1.Tick
             aj.AppContext.CurrentTime = aj.AppContext.CurrentTime.AddSeconds(1)
             SetItemText(GetStatusLabel1(Me), ConcatText(Localization.StringTable.GetString(6150), aj.AppContext.CurrentTime.ToString()))
         End Sub
@@ -158,14 +158,15 @@ Namespace App.Forms3
         Private Function LoadFreightData(ByRef 时间 As Date, ByVal 数据库连接 As MySqlConnection) As Boolean
             Try
                 Dim msg As String = Localization.StringTable.GetString(6164)
-                Dim Sqlcmd As New MySql.Data.MySqlClient.MySqlCommand(msg, 数据库连接)
-                Dim SqlDr As MySql.Data.MySqlClient.MySqlDataReader
+                Dim Sqlcmd As New Global.MySql.Data.MySqlClient.MySqlCommand(msg, 数据库连接)
+                Dim SqlDr As Global.MySql.Data.MySqlClient.MySqlDataReader
                 SqlDr = Sqlcmd.ExecuteReader
                 If SqlDr.Read Then
                     时间 = SqlDr.GetDateTime(0)
                     SqlDr.Close()
                     Return True
                 End If
+                SqlDr.Close()
                 Return False
             Catch ex As Exception
                 Return False
@@ -174,7 +175,7 @@ Namespace App.Forms3
 #End Region
 
 #Region "后台线程"
-        Private Sub RunBackgroundLoad(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+        Private Sub RunBackgroundLoad(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
             ' Exceptions are swallowed, so _isConnected keeps the value it had when the failure
             ' happened, and the completion handler branches on that.
             Try
@@ -190,7 +191,7 @@ Namespace App.Forms3
             End Try
         End Sub
 
-        Private Sub OnBackgroundLoadCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+        Private Sub OnBackgroundLoadCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
             If _isConnected Then
                 SetItemText(GetStatusLabel2(Me), Localization.StringTable.GetString(6212))
                 SetTimerEnabled(ReadStartupValue(Me), True)
@@ -227,7 +228,7 @@ Namespace App.Forms3
             End If
         End Sub
 
-        Private Sub RefreshStatus(ByVal sender As Object, ByVal e As EventArgs)
+        Private Sub RefreshStatus(ByVal sender As Object, ByVal e As EventArgs) Handles Timer2.Tick
             ' Failures are swallowed so that a failed start never escapes this handler.
             Try
                 SetWorkerReportsProgress(GetSavedState(Me), True)
@@ -243,7 +244,7 @@ Namespace App.Forms3
         ''' Nothing here catches exceptions; a BackgroundWorker hands any exception to its
         ''' completion event instead of throwing it on the UI thread.
         ''' </summary>
-        Private Sub RunSaveWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+        Private Sub RunSaveWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker2.DoWork
             _isCancelled = LoadFreightData(aj.AppContext.CurrentTime, CType(GetCurrentRow(_connection), MySqlConnection))
             ' Account data and the licence record are refreshed only after the server time has
             ' been read.

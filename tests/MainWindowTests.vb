@@ -1,0 +1,175 @@
+Imports System.Reflection
+Imports System.Threading
+Imports App.Forms3
+
+' The main window as the login leaves it (created here directly) and its dashboard tab. The
+' program's own connection string is hidden, so the window reaches no database: its load worker
+' finds no connection and its poll reads no server time.
+Public Class MainWindowTests
+    Implements IDisposable
+
+    Private ReadOnly _previousContext As SynchronizationContext = SynchronizationContext.Current
+    Private ReadOnly _forms As New List(Of Form)
+
+    Public Sub New()
+        ' Worker completions come back to this thread, as they do to the program's UI thread.
+        SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
+        aj.AppContext.CurrentTime = #5/10/2024#
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each f As Form In _forms
+            If TypeOf f Is MainForm Then
+                DirectCast(f, MainForm).Timer1.Enabled = False
+                DirectCast(f, MainForm).Timer2.Enabled = False
+            End If
+            f.Dispose()
+        Next
+        SynchronizationContext.SetSynchronizationContext(_previousContext)
+    End Sub
+
+    Private Function NewWindow() As MainForm
+        Dim window As New MainForm()
+        _forms.Add(window)
+        Return window
+    End Function
+
+    Private Shared Sub Pump(ByVal done As Func(Of Boolean), Optional ByVal timeoutMs As Integer = 10000)
+        Dim watch As Stopwatch = Stopwatch.StartNew()
+        While Not done() AndAlso watch.ElapsedMilliseconds < timeoutMs
+            Application.DoEvents()
+            Thread.Sleep(10)
+        End While
+    End Sub
+
+    Private Shared Function Field(ByVal target As Object, ByVal name As String) As FieldInfo
+        Return target.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance)
+    End Function
+
+    Private Shared Sub Invoke(ByVal target As Object, ByVal name As String, ParamArray args() As Object)
+        target.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, args)
+    End Sub
+
+    ' Closes the modal dialog of the given type as soon as it is open.
+    Private Shared Function Dismisser(Of T As Form)(ByVal seen As List(Of T)) As Windows.Forms.Timer
+        Dim closer As New Windows.Forms.Timer()
+        closer.Interval = 50
+        AddHandler closer.Tick, Sub()
+                                    For Each open As T In Application.OpenForms.OfType(Of T)().ToList()
+                                        seen.Add(open)
+                                        open.Close()
+                                    Next
+                                End Sub
+        closer.Start()
+        Return closer
+    End Function
+
+    <Fact>
+    Public Sub OpensWithTheDashboardTabAndATickingClock()
+        Dim window As MainForm = NewWindow()
+        window.Show()
+
+        Dim first As k.DataTableView = Assert.IsType(Of k.DataTableView)(window.ContentTabControl1.TabPages(0))
+        Assert.IsType(Of WeeklyChart.DashboardForm)(first.Content)
+        Assert.Same(first, window.ContentTabControl1.SelectedTab)
+        Assert.True(first.Content.Visible)
+        Assert.Equal(#5/10/2024#.ToString(), window.StatusLabel1.Text)
+        Assert.True(window.Timer1.Enabled)
+
+        ' Timer1 adds one second per tick and shows the new time.
+        Pump(Function() aj.AppContext.CurrentTime >= #5/10/2024 12:00:01 AM#, 5000)
+        Assert.True(aj.AppContext.CurrentTime >= #5/10/2024 12:00:01 AM#)
+        Pump(Function() window.StatusLabel1.Text = aj.AppContext.CurrentTime.ToString(), 2000)
+        Assert.Equal(aj.AppContext.CurrentTime.ToString(), window.StatusLabel1.Text)
+    End Sub
+
+    <Fact>
+    Public Sub ASecondLoadBringsBackTheStoredDashboardTab()
+        Dim window As MainForm = NewWindow()
+        window.Show()
+        Dim dashboard As Object = window._queryResult
+        Dim other As New Form()
+        _forms.Add(other)
+        window.ContentTabControl1.TabBinder.AddPage(other)
+        Assert.NotSame(dashboard, window.ContentTabControl1.SelectedTab)
+
+        Invoke(window, "OnFormLoad", window, EventArgs.Empty)
+
+        Assert.Same(dashboard, window._queryResult)
+        Assert.Same(dashboard, window.ContentTabControl1.SelectedTab)
+        Assert.Equal(2, window.ContentTabControl1.TabCount)
+    End Sub
+
+    <Fact>
+    Public Sub WithoutAConnectionTheLoadIsRetriedAndThePollStaysOff()
+        Dim window As MainForm = NewWindow()
+        Field(window, "_isConnected").SetValue(window, False)
+
+        Invoke(window, "OnBackgroundLoadCompleted", window, Nothing)
+
+        Assert.True(window.BackgroundWorker1.IsBusy)
+        Assert.False(window.Timer2.Enabled)
+        Pump(Function() Not window.BackgroundWorker1.IsBusy)
+    End Sub
+
+    <Fact>
+    Public Sub AfterLoadOnlyAnExpiryStrictlyBeforeTheServerTimeOpensTheRenewal()
+        Dim seen As New List(Of dw.DetailDialog)
+        Dim closer As Windows.Forms.Timer = Dismisser(seen)
+        Try
+            For Each expiry As String In {#5/10/2024#.ToString(), #5/9/2024 11:59:59 PM#.ToString()}
+                Dim window As MainForm = NewWindow()
+                Dim licence As New Licensing.LicenseRecord()
+                licence.ExpireDate = expiry
+                Field(window, "_connectionInfo").SetValue(window, licence)
+                Field(window, "_isConnected").SetValue(window, True)
+                Invoke(window, "OnBackgroundLoadCompleted", window, Nothing)
+                ' Connected: the ten-second poll starts either way.
+                Assert.True(window.Timer2.Enabled)
+                Assert.Equal(10110, window.Timer2.Interval)
+                Pump(Function() Not window.BackgroundWorker2.IsBusy)
+            Next
+        Finally
+            closer.Dispose()
+        End Try
+        ' The equal expiry passed; the one a second earlier opened the renewal once and marked
+        ' the session as running on an expired licence.
+        Assert.Single(seen)
+        Assert.False(CBool(Field(_forms(0), "_isRunning").GetValue(_forms(0))))
+        Assert.True(CBool(Field(_forms(1), "_isRunning").GetValue(_forms(1))))
+    End Sub
+
+    <Fact>
+    Public Sub APollThatReadsNoServerTimeRefreshesNoLicenceData()
+        Dim window As MainForm = NewWindow()
+        Dim profile As Object = Field(window, "_dataSet").GetValue(window)
+        Dim licence As Object = Field(window, "_connectionInfo").GetValue(window)
+        Field(window, "_isCancelled").SetValue(window, True)
+        window.Timer2.Interval = 50
+        window.Timer2.Enabled = True
+
+        Pump(Function() Not CBool(Field(window, "_isCancelled").GetValue(window)))
+        window.Timer2.Enabled = False
+
+        Assert.False(CBool(Field(window, "_isCancelled").GetValue(window)))
+        Assert.Same(profile, Field(window, "_dataSet").GetValue(window))
+        Assert.Same(licence, Field(window, "_connectionInfo").GetValue(window))
+    End Sub
+
+    <Fact>
+    Public Sub TheDashboardDrawsTheSevenDaysEndingAtTheWorkDate()
+        Dim dashboard As New WeeklyChart.DashboardForm()
+        _forms.Add(dashboard)
+        dashboard.Show()
+        Pump(Function() dashboard.LinkLabel2.Enabled)
+
+        Dim counts = dashboard.Chart2.Series("上车数量").Points
+        Dim values = dashboard.Chart2.Series("累计上车").Points
+        Assert.Equal({"4", "5", "6", "7", "8", "9", "10"}, counts.Select(Function(p) p.AxisLabel).ToArray())
+        Assert.Equal(7, values.Count)
+        ' No database: every day and every tile reads zero.
+        Assert.All(counts.Concat(values), Sub(p) Assert.Equal(0.0, p.YValue))
+        Assert.Equal("0", dashboard.CommandLink1.Description)
+        Assert.False(dashboard.LoadingCircle1.Active)
+    End Sub
+End Class
