@@ -56,20 +56,10 @@ Partial Class WizardForm
         'TabControl1
         '
         Me.TabControl1.BackColor = System.Drawing.Color.White
-        Me.TabControl1.PanelBorderColor = System.Drawing.Color.White
-        Me.TabControl1.PanelBackColor = System.Drawing.Color.White
-        Me.TabControl1.PanelLineColor = System.Drawing.Color.White
-        Me.TabControl1.TabSelectedBorderColor = System.Drawing.Color.White
         Me.TabControl1.HeaderBackColor = System.Drawing.Color.White
-        Me.TabControl1.HeaderBorderColor = System.Drawing.Color.White
-        Me.TabControl1.HeaderLineColor = System.Drawing.Color.White
-        Me.TabControl1.HeaderShadowColor = System.Drawing.Color.White
         Me.TabControl1.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.TabControl1.ShowBorder = False
         Me.TabControl1.ForeColor = System.Drawing.Color.Black
-        Me.TabControl1.TabForeColor = System.Drawing.Color.Black
-        Me.TabControl1.ShowCloseButtons = False
-        Me.TabControl1.ShowMenu = False
+        Me.TabControl1.CloseOnDoubleClick = False
         Me.TabControl1.Location = New System.Drawing.Point(0, 0)
         Me.TabControl1.MenuRenderer = Nothing
         Me.TabControl1.Name = "TabControl1"
@@ -77,30 +67,19 @@ Partial Class WizardForm
         Me.TabControl1.ContentBorderColor = System.Drawing.Color.White
         Me.TabControl1.TabBorderColor = System.Drawing.Color.White
         Me.TabControl1.ContentBackColor = System.Drawing.Color.White
-        Me.TabControl1.TabHoverBorderColor = System.Drawing.Color.White
-        Me.TabControl1.Style = i.ContentTabControl.TabControlStyle.Flat
-        Me.TabControl1.HeaderColor1 = System.Drawing.Color.White
-        Me.TabControl1.HoverColor1 = System.Drawing.Color.White
-        Me.TabControl1.SelectedColor1 = System.Drawing.Color.White
-        Me.TabControl1.HeaderColor2 = System.Drawing.Color.White
-        Me.TabControl1.HoverColor2 = System.Drawing.Color.White
-        Me.TabControl1.SelectedColor2 = System.Drawing.Color.White
-        Me.TabControl1.HeaderColor3 = System.Drawing.Color.White
-        Me.TabControl1.HoverColor3 = System.Drawing.Color.White
-        Me.TabControl1.SelectedColor3 = System.Drawing.Color.White
+        Me.TabControl1.TabColor = System.Drawing.Color.White
+        Me.TabControl1.HoverTabColor = System.Drawing.Color.White
+        Me.TabControl1.SelectedTabColor = System.Drawing.Color.White
         Me.TabControl1.HeaderImage = Nothing
         Me.TabControl1.SelectedImage = Nothing
         Me.TabControl1.HoverImage = Nothing
-        Me.TabControl1.HeaderImageVisible = False
         Me.TabControl1.BorderWidth = 1
         Me.TabControl1.HeaderImageSize = New System.Drawing.Size(0, 0)
         Me.TabControl1.TabIndex = 0
         Me.TabControl1.TabWidth = 180
         Me.TabControl1.TabHeight = 80
-        Me.TabControl1.TabOffset = -2
         Me.TabControl1.TabSpacing = 15
         Me.TabControl1.TabStop = False
-        Me.TabControl1.ContentPadding = 1
         Me.TabControl1.ShowFocusRectangle = False
         '
         'MyPanel2
