@@ -423,7 +423,7 @@ Friend Class LoginForm
                     End If
                     ' The main window is shown before this form closes.
                     Ams.CheckConnectionState()
-                    My.Forms.App_Forms3_MainForm.Show()
+                    Global.App.Forms3.MainForm.Show()
                     Me.Close()
                 Else
                     ShowPopup(Localization.StringTable.GetString(15126))
