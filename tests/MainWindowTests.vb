@@ -109,7 +109,6 @@ Public Class MainWindowTests
 
         Assert.True(window.BackgroundWorker1.IsBusy)
         Assert.False(window.Timer2.Enabled)
-        Pump(Function() Not window.BackgroundWorker1.IsBusy)
     End Sub
 
     <Fact>

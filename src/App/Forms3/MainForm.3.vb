@@ -284,7 +284,7 @@ Namespace App.Forms3
         End Sub
 
         Friend Shared Sub SetTertiaryColor(ByVal target As Object, ByVal value As Color)
-            DirectCast(target, i.ContentTabControl).SelectedTabColor = value
+            DirectCast(target, i.ContentTabControl).TabBorderColor = value
         End Sub
 
         Friend Shared Sub SetAccentColor(ByVal target As Object, ByVal value As Color)
@@ -292,7 +292,7 @@ Namespace App.Forms3
         End Sub
 
         Friend Shared Sub SetOutlineColor(ByVal target As Object, ByVal value As Color)
-            DirectCast(target, i.ContentTabControl).TabBorderColor = value
+            DirectCast(target, i.ContentTabControl).ContentBackColor = value
         End Sub
 
         Friend Shared Sub SetShadowColor(ByVal target As Object, ByVal value As Color)
@@ -300,7 +300,7 @@ Namespace App.Forms3
         End Sub
 
         Friend Shared Sub SetHighlightColor(ByVal target As Object, ByVal value As Color)
-            DirectCast(target, i.ContentTabControl).ContentBackColor = value
+            DirectCast(target, i.ContentTabControl).SelectedTabColor = value
         End Sub
 
         Friend Shared Sub SetBorderColor(ByVal target As Object, ByVal value As Color)
