@@ -1,4 +1,5 @@
 Imports System.Reflection
+Imports MySql.Data.MySqlClient
 Imports System.Threading
 Imports App.Forms3
 
@@ -20,8 +21,10 @@ Public Class MainWindowTests
     Public Sub Dispose() Implements IDisposable.Dispose
         For Each f As Form In _forms
             If TypeOf f Is MainForm Then
+                ' Stops the clock, the poll and the load worker's retries of this window.
                 DirectCast(f, MainForm).Timer1.Enabled = False
                 DirectCast(f, MainForm).Timer2.Enabled = False
+                DirectCast(f, MainForm).BackgroundWorker1 = Nothing
             End If
             f.Dispose()
         Next
@@ -170,5 +173,34 @@ Public Class MainWindowTests
         Assert.All(counts.Concat(values), Sub(p) Assert.Equal(0.0, p.YValue))
         Assert.Equal("0", dashboard.CommandLink1.Description)
         Assert.False(dashboard.LoadingCircle1.Active)
+    End Sub
+
+    <Fact>
+    Public Sub TheDashboardPlotsEachDaysFiguresFromTheExpenseTable()
+        Dim dashboard As New WeeklyChart.DashboardForm()
+        _forms.Add(dashboard)
+        Dim readings = DirectCast(Field(dashboard, "dailyReadings").GetValue(dashboard), WeeklyChart.DashboardForm.DailyReading())
+        ' The week's figures as the dashboard's worker reads them, one day at a time, here through
+        ' the test's own connection.
+        Using conn As New MySqlConnection(Environment.GetEnvironmentVariable("APP_TEST_DB"))
+            conn.Open()
+            Call New MySqlCommand("delete from 支出流水 where ID=1", conn).ExecuteNonQuery()
+            Call New MySqlCommand("insert into 支出流水(ID, 日期, 索取费用, 现金支付) values (1, '2024-05-08 09:30:00', 100, 300)", conn).ExecuteNonQuery()
+            For d As Integer = 0 To 6
+                Dim s As App.Metrics.MetricsSnapshot = App.Data4.DataAccess5.ReadSummaryByDateRange(#5/4/2024#.AddDays(d), #5/4/2024 11:59:59 PM#.AddDays(d), conn)
+                readings(d).Count = s.Counter
+                readings(d).Value = s.Ratio
+            Next
+            Call New MySqlCommand("delete from 支出流水 where ID=1", conn).ExecuteNonQuery()
+        End Using
+        ' The worker leaves its range on the day before the work date.
+        Field(dashboard, "startDate").SetValue(dashboard, #5/9/2024#)
+
+        Invoke(dashboard, "BackgroundWorker1_RunWorkerCompleted", dashboard, Nothing)
+
+        Dim counts = dashboard.Chart2.Series("上车数量").Points
+        Assert.Equal({0.0, 0, 0, 0, 1, 0, 0}, counts.Select(Function(p) p.YValue).ToArray())
+        Assert.Equal({0.0, 0, 0, 0, 200, 0, 0}, dashboard.Chart2.Series("累计上车").Points.Select(Function(p) p.YValue).ToArray())
+        Assert.Equal("8", counts(4).AxisLabel)
     End Sub
 End Class
