@@ -50,34 +50,44 @@ Public Class StartAndLoginTests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub TheCaptchaCompareIgnoresCaseAndSpacesAndStartsTheLogin()
+    ' Runs an action with the holding context in place. Creating a form installs its own context
+    ' under Mono, so this goes after the form is made.
+    Private Shared Sub Held(ByVal action As Action)
         Dim previous As SynchronizationContext = SynchronizationContext.Current
         SynchronizationContext.SetSynchronizationContext(New HoldingContext())
         Try
-        Using form As New Views.LoginForm()
-            Views.LoginForm._captchaText = "aB3x"
-            Field(Of TextBox)(form, "ImagedComboBox1").Text = "user"
-            Field(Of TextBox)(form, "MyTextBox1").Text = "secret"
-            Field(Of TextBox)(form, "MyTextBox2").Text = " Ab3X "
-            Invoke(form, "Button_dl")
-            Assert.False(Field(Of Control)(form, "CrystalButton1").Enabled)
-            Dim worker = Field(Of ComponentModel.BackgroundWorker)(form, "BackgroundWorker2")
-            Assert.True(worker.IsBusy)
-        End Using
+            action()
         Finally
             SynchronizationContext.SetSynchronizationContext(previous)
         End Try
     End Sub
 
     <Fact>
+    Public Sub TheCaptchaCompareIgnoresCaseAndSpacesAndStartsTheLogin()
+        Using form As New Views.LoginForm()
+            Views.LoginForm._captchaText = "aB3x"
+            Field(Of TextBox)(form, "ImagedComboBox1").Text = "user"
+            Field(Of TextBox)(form, "MyTextBox1").Text = "secret"
+            Field(Of TextBox)(form, "MyTextBox2").Text = " Ab3X "
+            Held(Sub() Invoke(form, "Button_dl"))
+            Assert.False(Field(Of Control)(form, "CrystalButton1").Enabled)
+            Assert.True(Field(Of ComponentModel.BackgroundWorker)(form, "BackgroundWorker2").IsBusy)
+            ' The worker signs in to the database with the typed account and password.
+            Dim args As fs.CommandArgs = aj.AppContext.UserConnectionArgs
+            Dim watch As Stopwatch = Stopwatch.StartNew()
+            While args.tay <> "user" AndAlso watch.ElapsedMilliseconds < 5000
+                Thread.Sleep(10)
+            End While
+            Assert.Equal({"user", "secret"}, {args.tay, args.taz})
+            args.SetCredentials("", "")
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TheStartUpChecksStoreAMachineCodeAndReuseIt()
-        Dim previous As SynchronizationContext = SynchronizationContext.Current
-        SynchronizationContext.SetSynchronizationContext(New HoldingContext())
-        Try
         Using form As New Views.LoginForm()
             ' The hardware-ID DLL is not on this machine, so the stored code stands in for it.
-            Invoke(form, "Timer1_Tick", form, EventArgs.Empty)
+            Held(Sub() Invoke(form, "Timer1_Tick", form, EventArgs.Empty))
             Dim first As String = aj.AppContext.MachineId
             Assert.NotEqual("", first)
             Assert.Equal(first, aj.AppContext.ReadStoredValue())
@@ -85,12 +95,9 @@ Public Class StartAndLoginTests
         End Using
         aj.AppContext.RefreshSession()
         Using form As New Views.LoginForm()
-            Invoke(form, "Timer1_Tick", form, EventArgs.Empty)
+            Held(Sub() Invoke(form, "Timer1_Tick", form, EventArgs.Empty))
             Assert.Equal(aj.AppContext.ReadStoredValue(), aj.AppContext.MachineId)
         End Using
-        Finally
-            SynchronizationContext.SetSynchronizationContext(previous)
-        End Try
     End Sub
 
     <Fact>
