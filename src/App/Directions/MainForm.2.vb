@@ -1,11 +1,12 @@
 Imports DataAccess2
 Imports App.State2
+Imports Localization
 
 Namespace App.Directions
 Partial Class MainForm
     Inherits System.Windows.Forms.Form
 
-    Private Sub ValidateInput(ByVal e As Object, ByVal o As System.EventArgs)
+    Private Sub ValidateInput(ByVal e As Object, ByVal o As System.EventArgs) Handles lblSearch.Click
         Dim client As ConnectionManager
         Dim query As String
         Dim state As FormState
@@ -75,7 +76,7 @@ Partial Class MainForm
         HasValue(client)
     End Sub
 
-    Private Sub ClearFields(ByVal e As Object, ByVal o As System.EventArgs)
+    Private Sub ClearFields(ByVal e As Object, ByVal o As System.EventArgs) Handles Label17.Click
         SetTextBoxText(ReadMyTextBox1(Me), "")
         SetTextBoxText(ReadMyTextBox2(Me), "")
         SetTextBoxText(ReadMyTextBox3(Me), "")
@@ -92,7 +93,7 @@ Partial Class MainForm
         SetComboBoxText(ReadMyComboBox4(Me), "")
     End Sub
 
-    Private Sub OnCalculateClick(ByVal e As Object, ByVal o As System.EventArgs)
+    Private Sub OnCalculateClick(ByVal e As Object, ByVal o As System.EventArgs) Handles Label16.Click
         CalculateResult()
     End Sub
 
@@ -119,7 +120,7 @@ Partial Class MainForm
         End If
     End Sub
 
-    Private Sub OnInputKeyDown(ByVal e As Object, ByVal o As System.Windows.Forms.KeyEventArgs)
+    Private Sub OnInputKeyDown(ByVal e As Object, ByVal o As System.Windows.Forms.KeyEventArgs) Handles MyTextBox8.KeyUp
         If ParseValue(GetTextBoxText(ReadMyTextBox7(Me))) = 0 Then
             SetTextBoxText(ReadMyTextBox9(Me), StringTable.GetString(8756))
         Else
@@ -141,7 +142,7 @@ Partial Class MainForm
         End If
     End Sub
 
-    Private Sub OnOperandKeyDown(ByVal e As Object, ByVal o As System.Windows.Forms.KeyEventArgs)
+    Private Sub OnOperandKeyDown(ByVal e As Object, ByVal o As System.Windows.Forms.KeyEventArgs) Handles MyTextBox9.KeyUp
         If Not (Not (ParseValue(GetTextBoxText(ReadMyTextBox7(Me))) = 0)) Then Exit Sub
         SetTextBoxText(ReadMyTextBox8(Me), ToText(RoundValue(ParseValue(GetTextBoxText(ReadMyTextBox7(Me))) * ParseValue(GetTextBoxText(ReadMyTextBox9(Me))))))
         If ParseValue(GetTextBoxText(ReadMyTextBox5(Me))) = 0 Then
@@ -160,7 +161,7 @@ Partial Class MainForm
         End If
     End Sub
 
-    Private Sub OnResultKeyDown(ByVal e As Object, ByVal o As System.Windows.Forms.KeyEventArgs)
+    Private Sub OnResultKeyDown(ByVal e As Object, ByVal o As System.Windows.Forms.KeyEventArgs) Handles MyTextBox10.KeyUp
         If Not (Not (ParseValue(GetTextBoxText(ReadMyTextBox5(Me))) = 0)) Then Exit Sub
         SetTextBoxText(ReadMyTextBox8(Me), ToText(RoundValue(ParseValue(GetTextBoxText(ReadMyTextBox5(Me))) * ParseValue(GetTextBoxText(ReadMyTextBox10(Me))))))
         If ParseValue(GetTextBoxText(ReadMyTextBox7(Me))) = 0 Then
@@ -179,33 +180,33 @@ Partial Class MainForm
         End If
     End Sub
 
-    Private Sub OnKeyUpRecalculate(ByVal e As Object, ByVal o As System.Windows.Forms.KeyEventArgs)
+    Private Sub OnKeyUpRecalculate(ByVal e As Object, ByVal o As System.Windows.Forms.KeyEventArgs) Handles MyTextBox5.KeyUp, MyTextBox7.KeyUp, MyTextBox3.KeyUp, MyTextBox1.KeyUp, MyTextBox6.KeyUp
         CalculateResult()
     End Sub
 
-    Private Sub OnTextChangedUpdate(ByVal e As Object, ByVal o As System.EventArgs)
+    Private Sub OnTextChangedUpdate(ByVal e As Object, ByVal o As System.EventArgs) Handles RadioButton1.CheckedChanged
         If IsChecked(ReadRadioButton1(Me)) Then
             AssignLabelText(ReadLabel18(Me), StringTable.GetString(53444))
         End If
         CalculateResult()
     End Sub
 
-    Private Sub OnValidatedCheck(ByVal e As Object, ByVal o As System.EventArgs)
+    Private Sub OnValidatedCheck(ByVal e As Object, ByVal o As System.EventArgs) Handles RadioButton2.CheckedChanged
         If IsChecked(ReadRadioButton2(Me)) Then
             AssignLabelText(ReadLabel18(Me), StringTable.GetString(58640))
         End If
         CalculateResult()
     End Sub
 
-    Private Sub OnEnterFocus(ByVal e As Object, ByVal o As System.EventArgs)
+    Private Sub OnEnterFocus(ByVal e As Object, ByVal o As System.EventArgs) Handles RadioButton3.CheckedChanged
         If IsChecked(ReadRadioButton3(Me)) Then
             AssignLabelText(ReadLabel18(Me), StringTable.GetString(27034))
         End If
         CalculateResult()
     End Sub
 
-    Private Sub OnFormLoad(ByVal e As Object, ByVal o As System.EventArgs)
-        ProcessResult(GetBSForm(GetHostInstance()), BuildReport())
+    Private Sub OnFormLoad(ByVal e As Object, ByVal o As System.EventArgs) Handles Label15.Click
+        ProcessResult(Global.App.Forms3.MainForm, BuildReport())
     End Sub
 
 End Class

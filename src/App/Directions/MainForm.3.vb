@@ -6,12 +6,12 @@ Namespace App.Directions
         ''' Builds a new record from the controls' current state on every call. Text boxes go
         ''' through ParseValue, while combo boxes are stored as their text.
         ''' </summary>
-        Private Function BuildReport() As BoardRecord
-            Dim record As New BoardRecord()
+        Private Function BuildReport() As hr.BoardRecord
+            Dim record As New hr.BoardRecord()
             ' Timestamp does not come straight from the current time. The time is first written
             ' out with the table's format string and then read back, so the record keeps only what
             ' that format string preserves.
-            record.Timestamp = ToDateValue(FormatValue(aj.AppContext.CurrentTime, StringTable.GetString(6240)))
+            record.Timestamp = ToDateValue(FormatValue(aj.AppContext.CurrentTime, Localization.StringTable.GetString(6240)))
             record.Title = GetTextBoxText(Me.MyTextBox2)
             record.Notes = GetTextBoxText(Me.MyTextBox4)
             record.Rate = ParseValue(GetTextBoxText(Me.MyTextBox5))
@@ -28,13 +28,13 @@ Namespace App.Directions
             ' including when no button is checked at all.
             Dim firstChecked As Boolean = IsChecked(Me.RadioButton1)
             If firstChecked Then
-                record.Kind = StringTable.GetString(53444)
+                record.Kind = Localization.StringTable.GetString(53444)
             Else
                 Dim secondChecked As Boolean = IsChecked(Me.RadioButton2)
                 If secondChecked Then
-                    record.Kind = StringTable.GetString(58640)
+                    record.Kind = Localization.StringTable.GetString(58640)
                 Else
-                    record.Kind = StringTable.GetString(27034)
+                    record.Kind = Localization.StringTable.GetString(27034)
                 End If
             End If
             record.Margin = ParseValue(GetTextBoxText(Me.MyTextBox8))
@@ -44,7 +44,7 @@ Namespace App.Directions
         End Function
 
         Friend Shared Sub InitializeApplication()
-            Bootstrapper.Initialize()
+            Runtime2.Bootstrapper.Initialize()
         End Sub
 
         ''' <summary>
@@ -260,20 +260,20 @@ Namespace App.Directions
             DirectCast(target, MainForm).Label2 = DirectCast(value, Label)
         End Sub
 
-        Friend Shared Sub AssignCyrivoDirectionBoard1(target As Object, value As Object)
-            DirectCast(target, MainForm).CyrivoDirectionBoard1 = DirectCast(value, DirectionBoard)
+        Friend Shared Sub AssignBsbDirectionBoard1(target As Object, value As Object)
+            DirectCast(target, MainForm).BsbDirectionBoard1 = DirectCast(value, m.DirectionBoard)
         End Sub
 
         Friend Shared Sub AssignMtSplitter1(target As Object, value As Object)
-            DirectCast(target, MainForm).MtSplitter1 = DirectCast(value, ThreeDSplitter)
+            DirectCast(target, MainForm).MtSplitter1 = DirectCast(value, Splitters.ThreeDSplitter)
         End Sub
 
         Friend Shared Sub AssignPanel2(target As Object, value As Object)
             DirectCast(target, MainForm).Panel2 = DirectCast(value, Panel)
         End Sub
 
-        Friend Shared Sub AssignCyrivoMapControl1(target As Object, value As Object)
-            DirectCast(target, MainForm).CyrivoMapControl1 = DirectCast(value, InfoBox)
+        Friend Shared Sub AssignBsbMapControl1(target As Object, value As Object)
+            DirectCast(target, MainForm).BsbMapControl1 = DirectCast(value, q.InfoBox)
         End Sub
 
         ''' <summary>
@@ -469,8 +469,8 @@ Namespace App.Directions
             Return DirectCast(target, MainForm).Label2
         End Function
 
-        Friend Shared Function ReadCyrivoDirectionBoard1(target As Object) As Object
-            Return DirectCast(target, MainForm).CyrivoDirectionBoard1
+        Friend Shared Function ReadBsbDirectionBoard1(target As Object) As Object
+            Return DirectCast(target, MainForm).BsbDirectionBoard1
         End Function
 
         Friend Shared Sub AssignDock(target As Object, value As DockStyle)
@@ -632,11 +632,245 @@ Namespace App.Directions
         ''' The value must be a PlacesBoard and the target a DirectionBoard, or the cast throws.
         ''' </summary>
         Friend Shared Sub AssignBPlacesBoard(target As Object, value As Object)
-            DirectCast(target, DirectionBoard).BPlacesBoard = DirectCast(value, PlacesBoard)
+            DirectCast(target, m.DirectionBoard).BPlacesBoard = DirectCast(value, m.PlacesBoard)
         End Sub
 
-        Friend Shared Function ReadCyrivoMapControl1(target As Object) As Object
-            Return DirectCast(target, MainForm).CyrivoMapControl1
+        Friend Shared Function ReadBsbMapControl1(target As Object) As Object
+            Return DirectCast(target, MainForm).BsbMapControl1
         End Function
+
+        Private Sub SetBackgroundWorker(value As System.ComponentModel.BackgroundWorker)
+            BackgroundWorker1 = value
+        End Sub
+
+        Friend Shared Function GetDesignerInstance(target As Object) As Object
+            Return DirectCast(target, MainForm).BackgroundWorker1
+        End Function
+
+        Friend Shared Sub SetWorkerReportsProgress(target As Object, value As Boolean)
+            DirectCast(target, System.ComponentModel.BackgroundWorker).WorkerReportsProgress = value
+        End Sub
+
+        Friend Shared Sub SetWorkerSupportsCancellation(target As Object, value As Boolean)
+            DirectCast(target, System.ComponentModel.BackgroundWorker).WorkerSupportsCancellation = value
+        End Sub
+
+        Friend Shared Function IsWorkerBusy(target As Object) As Boolean
+            Return DirectCast(target, System.ComponentModel.BackgroundWorker).IsBusy
+        End Function
+
+        Friend Shared Sub RunWorker(target As Object)
+            DirectCast(target, System.ComponentModel.BackgroundWorker).RunWorkerAsync()
+        End Sub
+
+        ''' <summary>
+        ''' Hands the quote to the main window, whose UpdateBody opens the add-inquiry screen with
+        ''' it. UpdateBody is in App/Forms3/MainForm.2.vb, so the call is late-bound.
+        ''' </summary>
+        Friend Shared Sub ProcessResult(host As Object, record As hr.BoardRecord)
+            host.UpdateBody(record)
+        End Sub
+
+        Friend Shared Function GetCachedRoute(board As Object) As String
+            Return DirectCast(board, m.DirectionBoard).CachedRoute
+        End Function
+
+        Friend Shared Function GetSelectedItem(board As Object) As String
+            Return DirectCast(board, m.DirectionBoard).SelectedItem
+        End Function
+
+        Friend Shared Function GetLastResult(board As Object) As String
+            Return DirectCast(board, m.DirectionBoard).LastResult
+        End Function
+
+        Friend Shared Function GetTextBoxText(target As Object) As String
+            Return DirectCast(target, TextBox).Text
+        End Function
+
+        Friend Shared Sub SetTextBoxText(target As Object, value As String)
+            DirectCast(target, TextBox).Text = value
+        End Sub
+
+        Friend Shared Function GetComboBoxText(target As Object) As String
+            Return DirectCast(target, ComboBox).Text
+        End Function
+
+        Friend Shared Sub SetComboBoxText(target As Object, value As String)
+            DirectCast(target, ComboBox).Text = value
+        End Sub
+
+        Friend Shared Function TrimText(value As String) As String
+            Return Trim(value)
+        End Function
+
+        Friend Shared Function CompareStrings(left As String, right As String, textCompare As Boolean) As Integer
+            Return StrComp(left, right, If(textCompare, CompareMethod.Text, CompareMethod.Binary))
+        End Function
+
+        Friend Shared Function ConcatTwo(first As String, second As String) As String
+            Return first & second
+        End Function
+
+        Friend Shared Function ConcatThree(first As String, second As String, third As String) As String
+            Return first & second & third
+        End Function
+
+        Friend Shared Function ConcatFour(first As String, second As String, third As String, fourth As String) As String
+            Return first & second & third & fourth
+        End Function
+
+        Friend Shared Function IsChecked(target As Object) As Boolean
+            Return DirectCast(target, RadioButton).Checked
+        End Function
+
+        ''' <summary>
+        ''' Val reads the leading number and gives 0 for empty or non-numeric text, so it never throws.
+        ''' </summary>
+        Friend Shared Function ParseValue(value As String) As Double
+            Return Val(value)
+        End Function
+
+        Friend Shared Function ToText(value As Double) As String
+            Return CStr(value)
+        End Function
+
+        Friend Shared Function RoundToDigits(value As Double, digits As Integer) As Double
+            Return Math.Round(value, digits)
+        End Function
+
+        Friend Shared Function RoundValue(value As Double) As Double
+            Return Math.Round(value)
+        End Function
+
+        Friend Shared Function FormatValue(value As Object, style As String) As String
+            Return Format(value, style)
+        End Function
+
+        Friend Shared Function ToDateValue(value As String) As Date
+            Return CDate(value)
+        End Function
+
+        Friend Shared Sub RunCommand(client As App.MySql.MySqlConnector, args As fs.CommandArgs)
+            client.BuildConnectionString(args)
+        End Sub
+
+        Friend Shared Function HasPendingWork(manager As DataAccess2.ConnectionManager) As Boolean
+            Return manager.TestConnection()
+        End Function
+
+        Friend Shared Function ReadNextValue(manager As DataAccess2.ConnectionManager) As Object
+            Return manager.GetMySqlConnection()
+        End Function
+
+        Friend Shared Sub HasValue(manager As DataAccess2.ConnectionManager)
+            manager.CheckConnectionState()
+        End Sub
+
+        ''' <summary>
+        ''' The rate lookup: the first rate that the condition picks, or an empty FormState.
+        ''' </summary>
+        Friend Shared Function InvokeCustom(condition As String, conn As Object) As App.State2.FormState
+            Return Store.Data.DataAccess5.FindEntry(condition, conn)
+        End Function
+
+        Friend Shared Function GetSplitter(target As Object) As Object
+            Return DirectCast(target, MainForm).MtSplitter1
+        End Function
+
+        Friend Shared Function GetSizeWECursor() As Object
+            Return Cursors.SizeWE
+        End Function
+
+        Friend Shared Function GetTransparentColor() As Color
+            Return Color.Transparent
+        End Function
+
+        Friend Shared Function GetButtonHighlightColor() As Color
+            Return SystemColors.ButtonHighlight
+        End Function
+
+        Friend Shared Sub SetAccentColor(target As Object, value As Color)
+            DirectCast(target, Splitters.ThreeDSplitter).OutlineColor = value
+        End Sub
+
+        Friend Shared Sub SetBorderColor(target As Object, value As Color)
+            DirectCast(target, Splitters.ThreeDSplitter).DarkColor = value
+        End Sub
+
+        Friend Shared Sub SetShadowColor(target As Object, value As Color)
+            DirectCast(target, Splitters.ThreeDSplitter).LightColor = value
+        End Sub
+
+        Friend Shared Sub SetLineWidth(target As Object, value As Single)
+            DirectCast(target, Splitters.ThreeDSplitter).GradientAngle = value
+        End Sub
+
+        Friend Shared Sub SetMapControl(target As Object, value As Object)
+            DirectCast(target, m.DirectionBoard).MapControl = DirectCast(value, q.InfoBox)
+        End Sub
+
+        Friend Shared Sub SetRouteTitle(target As Object, value As Object)
+            DirectCast(target, m.DirectionBoard).RouteTitle = DirectCast(value, Control)
+        End Sub
+
+        Friend Shared Sub SetPlaceBox(target As Object, value As Object)
+            DirectCast(target, q.InfoBox).PlaceBox = DirectCast(value, Control)
+        End Sub
+
+        Friend Shared Sub SetPlacesBoard(target As Object, value As Object)
+            DirectCast(target, q.InfoBox).PlacesBoard = DirectCast(value, m.PlacesBoard)
+        End Sub
+
+        Friend Shared Sub SetDirectionBoard(target As Object, value As Object)
+            DirectCast(target, q.InfoBox).DirectionBoard = DirectCast(value, m.DirectionBoard)
+        End Sub
+
+        Friend Shared Sub SetStartPoint(target As Object, value As gj.CacheMode)
+            DirectCast(target, q.InfoBox).LoadMapMode = value
+        End Sub
+
+        Friend Shared Sub SetEndPoint(target As Object, value As gk.EndPoint)
+            DirectCast(target, q.InfoBox).EndPoint = value
+        End Sub
+
+        Friend Shared Sub SetZoomLevel(target As Object, value As Integer)
+            DirectCast(target, q.InfoBox).ZoomLevel = value
+        End Sub
+
+        Friend Shared Sub SetAutoScaleMode(target As Object, value As AutoScaleMode)
+            DirectCast(target, ContainerControl).AutoScaleMode = value
+        End Sub
+
+        Friend Shared Sub SetFormBackColor(target As Object, value As Color)
+            DirectCast(target, Form).BackColor = value
+        End Sub
+
+        Friend Shared Sub SetFormClientSize(target As Object, value As Size)
+            DirectCast(target, Form).ClientSize = value
+        End Sub
+
+        Friend Shared Function GetControls(target As Object) As Object
+            Return DirectCast(target, Control).Controls
+        End Function
+
+        Friend Shared Sub SetControlName(target As Object, value As String)
+            DirectCast(target, Control).Name = value
+        End Sub
+
+        Friend Shared Sub SetFormText(target As Object, value As String)
+            DirectCast(target, Form).Text = value
+        End Sub
+
+        Friend Shared Sub ResumeControlLayout(target As Object, performLayout As Boolean)
+            DirectCast(target, Control).ResumeLayout(performLayout)
+        End Sub
+
+        Friend Shared Sub PerformControlLayout(target As Object)
+            DirectCast(target, Control).PerformLayout()
+        End Sub
+
+        Friend Shared Sub ResumeLayoutAfterInit(target As Object, performLayout As Boolean)
+            DirectCast(target, Control).ResumeLayout(performLayout)
+        End Sub
     End Class
 End Namespace

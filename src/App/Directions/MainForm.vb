@@ -8,13 +8,12 @@ Partial Class MainForm
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub HandleFormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs)
-        ' CType throws InvalidCastException if the host's form is not App.Forms3.MainForm. It
-        ' clears FooterViewReady so the host knows this window's footer view is gone.
-        CType(GetBSForm(GetHostInstance()), App.Forms3.MainForm).FooterViewReady = False
+    Private Sub HandleFormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
+        ' Clears the main window's FooterViewReady so it knows this window's footer view is gone.
+        Global.App.Forms3.MainForm.FooterViewReady = False
     End Sub
 
-    Private Sub HandleFormLoad(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub HandleFormLoad(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
         ' Each load replaces the shared FormState with a fresh one.
         aj.AppContext.CurrentState = New App.State2.FormState()
         ' Progress and cancellation are switched on before the worker is started.
@@ -33,14 +32,14 @@ Partial Class MainForm
         MyTextBox5.Text = GetLastResult(BsbDirectionBoard1)
     End Sub
 
-    Private Sub HighlightLightBlue(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub HighlightLightBlue(ByVal sender As Object, ByVal e As EventArgs) Handles lblSearch.MouseEnter
         lblSearch.ForeColor = Color.White
         ' The hover shade is the resting shade lightened by 30 on red and green: 51+30=81 and
         ' 133+30=163. Blue stays at 255.
         lblSearch.BackColor = Color.FromArgb(81, 163, 255)
     End Sub
 
-    Private Sub HighlightDarkBlue(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub HighlightDarkBlue(ByVal sender As Object, ByVal e As EventArgs) Handles lblSearch.MouseLeave
         lblSearch.ForeColor = Color.White
         lblSearch.BackColor = Color.FromArgb(51, 133, 255)
     End Sub
