@@ -6,7 +6,7 @@ Partial Class MainForm
     ''' Clears the main form's BodyViewReady flag when this screen closes.
     ''' </summary>
     Private Sub HandleFormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        My.Forms.App_Forms3_MainForm.BodyViewReady = False
+        Global.App.Forms3.MainForm.BodyViewReady = False
     End Sub
 
     Private Sub HandleFormLoad(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
