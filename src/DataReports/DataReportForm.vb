@@ -57,7 +57,7 @@ Class DataReportForm
     End Sub
 
     Private Sub Kwindow_Form_Closing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
-        DirectCast(DirectCast(d.AppHost.acha, d.AppHost.BindingFormHolder).BSForm, App.Forms3.MainForm).ChartViewReady = False
+        My.Forms.App_Forms3_MainForm.ChartViewReady = False
     End Sub
 
 
@@ -98,7 +98,7 @@ Class DataReportForm
         If upd Then
             ' DoWork runs off the UI thread, so the grid is bound through Invoke. If the
             ' connection test fails, the grid and saveparams keep their previous values.
-            Me.Invoke(New EventHandler(AddressOf MygridBind), hm.DataResolver.xnu(dates, datei, f.GetMySqlConnection))
+            Me.Invoke(New EventHandler(AddressOf MygridBind), New Object() {hm.DataResolver.xnu(dates, datei, f.GetMySqlConnection), EventArgs.Empty})
             saveparams = hm.DataResolver.xnw(dates, datei, f.GetMySqlConnection)
         End If
         f.CheckConnectionState()
@@ -185,12 +185,13 @@ Class DataReportForm
         Dim outtopkm As Integer = Me.DataGridView1.RowTemplate.Height
         Dim tooHigh As Boolean
 
-        ' DataSource is late-bound here, so it must be a table with a Rows collection.
-        Me.DataGridView1.DataSource.Rows.Add("")
-
-        Dim nums As Integer = Me.DataGridView1.RowCount - 1
+        Dim nums As Integer
 
         Try
+            ' DataSource is late-bound here, so it must be a table with a Rows collection. After a
+            ' failed load (no table, or one without columns) no filler is added.
+            Me.DataGridView1.DataSource.Rows.Add("")
+            nums = Me.DataGridView1.RowCount - 1
             For u As Integer = 0 To Me.DataGridView1.Columns.Count - 1
                 Me.DataGridView1.Columns(u).SortMode = DataGridViewColumnSortMode.NotSortable
             Next
@@ -264,7 +265,7 @@ Class DataReportForm
     End Sub
 
     Private Sub ToolStripButton2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripButton2.Click
-        Dim exported As Boolean = af.ExcelExporter.ExportWithSaveDialog(Me.DataGridView1, "")
+        Dim exported As Boolean = DataExport.ExcelExporter.ExportWithSaveDialog(Me.DataGridView1, "")
         ' The confirmation dialog appears only when the export reports success.
         If exported Then
             Dim tip As New App.TitleBar.BorderlessForm("", "")

@@ -36,16 +36,16 @@ Class ReportGridForm
 
 
     Private Sub Form_Close(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
-        My.Forms.MainForm.GridViewReady = False
+        My.Forms.App_Forms3_MainForm.GridViewReady = False
     End Sub
 
     Private Sub Form_Load(sender As Object, e As EventArgs) Handles Me.Load
         Dim startDate As Date
         '进度条
         MyProgress1.SetTarget(Panel2)
-        startDate = CDate(Format(bosDatePicker.Value, "MonthFormat"))
-        bosDatePicker.Value = CStr(startDate) & "StartSuffix"
-        eosDatePicker.Value = CStr(startDate) & "EndSuffix"
+        startDate = CDate(Format(bosDatePicker.Value, ""))
+        bosDatePicker.Value = CStr(startDate) & ""
+        eosDatePicker.Value = CStr(startDate) & ""
 
         InitDataGridView2()
 
@@ -128,12 +128,13 @@ Class ReportGridForm
         Dim headerHeight, rowHeight, lastRow As Integer
         headerHeight = DataGridView1.ColumnHeadersHeight
         rowHeight = DataGridView1.RowTemplate.Height
-        ' Appends a blank filler row that pads the grid to its full height. RowsAdded,
-        ' SelectionChanged and the height logic below all treat the last row as this filler.
-        DataGridView1.DataSource.Rows.Add("")
-        lastRow = DataGridView1.RowCount - 1
 
         Try
+            ' Appends a blank filler row that pads the grid to its full height. RowsAdded,
+            ' SelectionChanged and the height logic below all treat the last row as this filler.
+            ' After a failed load (no table, or one without columns) no filler is added.
+            DataGridView1.DataSource.Rows.Add("")
+            lastRow = DataGridView1.RowCount - 1
             ' Sorting would move the filler row away from the last position.
             For i As Integer = 0 To DataGridView1.Columns.Count - 1
                 DataGridView1.Columns.Item(i).SortMode = DataGridViewColumnSortMode.NotSortable
@@ -175,7 +176,7 @@ Class ReportGridForm
         If speedCalculator.TestConnection() Then
             ' Grid binding must happen on the UI thread, hence Invoke. The table is bound before
             ' the header record is fetched.
-            Me.Invoke(New EventHandler(AddressOf SetData), New Object() {ValueBuilder.GetDetailTable(bosDatePicker, eosDatePicker, speedCalculator.GetMySqlConnection())})
+            Me.Invoke(New EventHandler(AddressOf SetData), New Object() {ValueBuilder.GetDetailTable(bosDatePicker, eosDatePicker, speedCalculator.GetMySqlConnection()), EventArgs.Empty})
             mainTable = ValueBuilder.GetHeaderRecord(bosDatePicker, eosDatePicker, speedCalculator.GetMySqlConnection())
         End If
         speedCalculator.CheckConnectionState()

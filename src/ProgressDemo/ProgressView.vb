@@ -60,6 +60,31 @@ Class ProgressView
         Me.Control = target
     End Sub
 
+    ' The designers and the screens set the properties above through these calls.
+    Public Sub SetCaption(ByVal value As String)
+        Caption = value
+    End Sub
+
+    Public Sub SetStatusText(ByVal value As String)
+        StatusText = value
+    End Sub
+
+    Public Sub SetDuration(ByVal value As Long)
+        Duration = value
+    End Sub
+
+    Public Sub SetShowPercentage(ByVal value As Boolean)
+        ShowPercentage = value
+    End Sub
+
+    Public Sub SetPercentage(ByVal value As Single)
+        Percentage = value
+    End Sub
+
+    Public Sub SetActive(ByVal value As Boolean)
+        Active = value
+    End Sub
+
     ''' <summary>
     ''' Switching off does not hide at once. It arms a 500 ms timer whose tick stops the indicator
     ''' and hides the view. Switching on disables that timer, so a pending hide is cancelled.

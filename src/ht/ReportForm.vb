@@ -25,7 +25,7 @@ Partial Class ReportForm
 
 
     Private Sub ReportForm_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
-        CType(CType(d.AppHost.acha, d.AppHost.BindingFormHolder).BSForm, App.Forms3.MainForm).MenuViewReady = False
+        My.Forms.App_Forms3_MainForm.MenuViewReady = False
     End Sub
 
 
@@ -109,7 +109,7 @@ Partial Class ReportForm
         nowd = getd.TestConnection()
 
         If nowd = True Then
-            Me.Invoke(New EventHandler(AddressOf toulist), New Object() {App.Data4.DataAccess5.BuildDateRangeTable(pdn_dtpicker1, pdn_dtpicker2, getd.GetMySqlConnection())})
+            Me.Invoke(New EventHandler(AddressOf toulist), New Object() {App.Data4.DataAccess5.BuildDateRangeTable(pdn_dtpicker1, pdn_dtpicker2, getd.GetMySqlConnection()), EventArgs.Empty})
         End If
 
         getd.CheckConnectionState()
@@ -131,7 +131,7 @@ Partial Class ReportForm
         nowd = getd.TestConnection()
 
         If nowd = True Then
-            Me.Invoke(New EventHandler(AddressOf toulist), New Object() {App.Data4.DataAccess5.LoadFilteredTable(s1, getd.GetMySqlConnection())})
+            Me.Invoke(New EventHandler(AddressOf toulist), New Object() {App.Data4.DataAccess5.LoadFilteredTable(s1, getd.GetMySqlConnection()), EventArgs.Empty})
         End If
 
         getd.CheckConnectionState()
@@ -153,7 +153,7 @@ Partial Class ReportForm
         nowd = getd.TestConnection()
 
         If nowd = True Then
-            Me.Invoke(New EventHandler(AddressOf toulist), New Object() {App.Data4.DataAccess5.LoadTableByKey(pdn_s1, getd.GetMySqlConnection())})
+            Me.Invoke(New EventHandler(AddressOf toulist), New Object() {App.Data4.DataAccess5.LoadTableByKey(pdn_s1, getd.GetMySqlConnection()), EventArgs.Empty})
         End If
 
         getd.CheckConnectionState()
@@ -165,7 +165,7 @@ Partial Class ReportForm
     End Sub
 
     Private Sub ToolStripButton2_Click(sender As Object, e As EventArgs) Handles ToolStripButton2.Click
-        If af.ExcelExporter.ExportWithSaveDialog(DataGridView1, ib.StringTable.acbo(7042)) Then
+        If DataExport.ExcelExporter.ExportWithSaveDialog(DataGridView1, ib.StringTable.acbo(7042)) Then
             Dim msg As New App.TitleBar.BorderlessForm(ib.StringTable.acbo(53410), ib.StringTable.acbo(6344))
             msg.ShowDialog()
         End If
@@ -229,11 +229,11 @@ Partial Class ReportForm
         Dim headHeight As Integer = DataGridView1.ColumnHeadersHeight
         Dim rowHeight As Integer = DataGridView1.RowTemplate.Height
 
-        CallByName(CallByName(DataGridView1.DataSource, ib.StringTable.acbo(50558), CallType.Get), ib.StringTable.acbo(50570), CallType.Method, "")
-
-        Dim ict As Integer = DataGridView1.RowCount - 1
-
         Try
+            ' After a failed load (no table, or one without columns) no filler is added.
+            CallByName(CallByName(DataGridView1.DataSource, ib.StringTable.acbo(50558), CallType.Get), ib.StringTable.acbo(50570), CallType.Method, "")
+            Dim ict As Integer = DataGridView1.RowCount - 1
+
             If ict = 0 Then
                 DataGridView1.Rows(ict).Height = DataGridView1.Height - headHeight - (DataGridView1.RowCount - 1) * rowHeight - 2
                 DataGridView1.Rows(ict).ReadOnly = True

@@ -28,7 +28,7 @@ Friend Class ToolbarData
     End Sub
 
     Private Sub CostAreadiff_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
-        My.Forms.MainForm.ToolbarViewReady = False
+        My.Forms.App_Forms3_MainForm.ToolbarViewReady = False
     End Sub
 
     Private Sub CostAreadiff_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
@@ -55,7 +55,7 @@ Friend Class ToolbarData
         Dim conn As New ConnectionManager(Global.fv.JobCatalog.JobMode.MySql)
         conn.MySqlClient.BuildConnectionString(Global.aj.AppContext.UserConnectionArgs)
         If conn.TestConnection() Then
-            Me.Invoke(New EventHandler(AddressOf ShowData), New Object() {DataQueries.GetTableByDateRange(dtpStart, dtpEnd, conn.GetMySqlConnection())})
+            Me.Invoke(New EventHandler(AddressOf ShowData), New Object() {DataQueries.GetTableByDateRange(dtpStart, dtpEnd, conn.GetMySqlConnection()), EventArgs.Empty})
         End If
         conn.CheckConnectionState()
     End Sub
@@ -123,7 +123,7 @@ Friend Class ToolbarData
         Dim conn As New ConnectionManager(Global.fv.JobCatalog.JobMode.MySql)
         conn.MySqlClient.BuildConnectionString(Global.aj.AppContext.UserConnectionArgs)
         If conn.TestConnection() Then
-            Me.Invoke(New EventHandler(AddressOf ShowData), New Object() {DataQueries.GetTableByFilter(MySheetNewName, conn.GetMySqlConnection())})
+            Me.Invoke(New EventHandler(AddressOf ShowData), New Object() {DataQueries.GetTableByFilter(MySheetNewName, conn.GetMySqlConnection()), EventArgs.Empty})
         End If
         conn.CheckConnectionState()
     End Sub
@@ -136,9 +136,10 @@ Friend Class ToolbarData
     Private Sub MyPro()
         Dim headerHeight As Integer = DataGridView1.ColumnHeadersHeight
         Dim rowHeight As Integer = DataGridView1.RowTemplate.Height
-        DataGridView1.DataSource.Rows.Add("")
-        Dim lastRow As Integer = DataGridView1.RowCount - 1
         Try
+            ' After a failed load (no table, or one without columns) no filler is added.
+            DataGridView1.DataSource.Rows.Add("")
+            Dim lastRow As Integer = DataGridView1.RowCount - 1
             If lastRow = 0 Then
                 DataGridView1.Rows.Item(lastRow).Height = DataGridView1.Height - headerHeight - (DataGridView1.RowCount - 1) * rowHeight - 2
                 DataGridView1.Rows.Item(lastRow).ReadOnly = True
@@ -158,7 +159,7 @@ Friend Class ToolbarData
     End Sub
 
     Private Sub ToolStripButton2_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripButton2.Click
-        If Global.af.ExcelExporter.ExportWithSaveDialog(DataGridView1, "") Then
+        If Global.DataExport.ExcelExporter.ExportWithSaveDialog(DataGridView1, "") Then
             Dim msg As New BorderlessForm("", "")
             msg.ShowDialog()
         End If
@@ -201,7 +202,7 @@ Friend Class ToolbarData
         Dim conn As New ConnectionManager(Global.fv.JobCatalog.JobMode.MySql)
         conn.MySqlClient.BuildConnectionString(Global.aj.AppContext.UserConnectionArgs)
         If conn.TestConnection() Then
-            Me.Invoke(New EventHandler(AddressOf ShowData), New Object() {DataQueries.GetTableByKey(filterSql, conn.GetMySqlConnection())})
+            Me.Invoke(New EventHandler(AddressOf ShowData), New Object() {DataQueries.GetTableByKey(filterSql, conn.GetMySqlConnection()), EventArgs.Empty})
         End If
         conn.CheckConnectionState()
     End Sub
