@@ -3,7 +3,8 @@ Imports MySql.Data.MySqlClient
 ''' <summary>
 ''' The monthly payment statistics (GridReports.ReportGridForm): the 支出流水 rows of the months
 ''' chosen on the two pickers, and their totals. The detail leaves ID out, so its twenty columns line
-''' up with the footer grid's twenty, and each total stands under its own column.
+''' up with the footer grid's twenty, and each total stands under its own column. Its first column
+''' is text, as the screen's filler row puts "" there.
 ''' </summary>
 Friend Class ValueBuilder
     ''' <summary>
@@ -11,7 +12,7 @@ Friend Class ValueBuilder
     ''' On a failure an empty table comes back, as from the other readers.
     ''' </summary>
     Public Shared Function GetDetailTable(ByVal startPicker As Object, ByVal endPicker As Object, ByVal connection As MySqlConnection) As DataTable
-        Dim sqltxt As String = "select 日期,酒店编号,供应商ID,帐户ID,索取费用,重量,合计,易腐费用,配送费用,运费,其他费用,现金支付,每件金额,出库重量,国际运费,备注,领用人,开始时间,结束时间,单号 from 支出流水 where 日期>=?startMonth and 日期<?afterEndMonth order by 日期"
+        Dim sqltxt As String = "select cast(日期 as char) 日期,酒店编号,供应商ID,帐户ID,索取费用,重量,合计,易腐费用,配送费用,运费,其他费用,现金支付,每件金额,出库重量,国际运费,备注,领用人,开始时间,结束时间,单号 from 支出流水 where 日期>=?startMonth and 日期<?afterEndMonth order by 日期"
         Dim dt As New DataTable("支出流水")
         Try
             Dim cmdd As New MySqlCommand(sqltxt, connection)

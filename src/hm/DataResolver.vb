@@ -4,7 +4,8 @@ Namespace hm
     ''' <summary>
     ''' The inquiry statistics (DataReports.DataReportForm): the phy rows of the days chosen on the
     ''' two pickers, and their totals. The detail leaves phyCode out, so its twenty columns line up
-    ''' with the footer grid's twenty, and each total stands under its own column.
+    ''' with the footer grid's twenty, and each total stands under its own column. Its first column
+    ''' is text, as the screen's filler row puts "" there.
     ''' </summary>
     Friend Class DataResolver
         ''' <summary>
@@ -12,7 +13,7 @@ Namespace hm
         ''' failure an empty table comes back, as from the other readers.
         ''' </summary>
         Public Shared Function xnu(ByVal startPicker As Object, ByVal endPicker As Object, ByVal connection As MySqlConnection) As DataTable
-            Dim sqltxt As String = "select phyDateTime,city,province,country,phyOrderNo,phyBillno,YSBillNo,clientCode,subject,unit,Amount1,field1,field2,field3,field4,Amount2,ClientPrice,KLPrice,LMPrice,OtherPrice from phy where phyDateTime>=?startDay and phyDateTime<?afterEndDay order by phyDateTime"
+            Dim sqltxt As String = "select cast(phyDateTime as char) phyDateTime,city,province,country,phyOrderNo,phyBillno,YSBillNo,clientCode,subject,unit,Amount1,field1,field2,field3,field4,Amount2,ClientPrice,KLPrice,LMPrice,OtherPrice from phy where phyDateTime>=?startDay and phyDateTime<?afterEndDay order by phyDateTime"
             Dim dt As New DataTable("phy")
             Try
                 Dim cmdd As New MySqlCommand(sqltxt, connection)
