@@ -57,14 +57,14 @@ Public Class ReportsTests
         target.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, args)
     End Sub
 
-    ' Clicks a button that starts a worker and waits for it (it finds no connection), then does
-    ' what the worker's DoWork does with the test's connection: binds the table through the
-    ' screen's Invoke and lets its completion handler run.
+    ' Clicks a button that starts a worker and waits for it: it finds no connection.
     Private Shared Sub Click(ByVal f As Form, ByVal button As ToolStripItem)
         button.PerformClick()
         Pump(Function() Not Workers(f).Any(Function(w) w.IsBusy))
     End Sub
 
+    ' Does what the worker's DoWork does, with the test's connection: binds the table through the
+    ' screen's Invoke, then lets the worker's completion handler run.
     Private Shared Sub Deliver(ByVal f As Form, ByVal bind As String, ByVal completed As String, ByVal table As DataTable)
         Dim m As MethodInfo = f.GetType().GetMethod(bind, BindingFlags.NonPublic Or BindingFlags.Instance)
         f.Invoke([Delegate].CreateDelegate(GetType(Action(Of DataTable, EventArgs)), f, m), New Object() {table, EventArgs.Empty})
