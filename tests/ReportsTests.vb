@@ -364,7 +364,11 @@ Public Class ReportsTests
     End Sub
     <Fact>
     Public Sub ClosingAScreenClearsItsFlagOnTheMainWindow()
-        Dim main As App.Forms3.MainForm = My.MyProject.Forms.App_Forms3_MainForm
+        ' The screens reach the main window's default instance, which My.Forms holds under a name
+        ' that depends on how many MainForm classes are in the build.
+        Dim forms As Object = My.MyProject.Forms
+        Dim slot As PropertyInfo = forms.GetType().GetProperties().Single(Function(p) p.PropertyType Is GetType(App.Forms3.MainForm))
+        Dim main As App.Forms3.MainForm = DirectCast(slot.GetValue(forms), App.Forms3.MainForm)
         Try
             main.ToolbarViewReady = True
             main.MenuViewReady = True
@@ -378,7 +382,7 @@ Public Class ReportsTests
             Screen(Of GridReports.ReportGridForm)().Close()
             Assert.False(main.GridViewReady)
         Finally
-            My.MyProject.Forms.App_Forms3_MainForm = Nothing
+            slot.SetValue(forms, Nothing)
         End Try
     End Sub
 End Class

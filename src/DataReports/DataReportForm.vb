@@ -57,7 +57,7 @@ Class DataReportForm
     End Sub
 
     Private Sub Kwindow_Form_Closing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
-        My.Forms.App_Forms3_MainForm.ChartViewReady = False
+        Global.App.Forms3.MainForm.ChartViewReady = False
     End Sub
 
 

@@ -36,7 +36,7 @@ Class ReportGridForm
 
 
     Private Sub Form_Close(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
-        My.Forms.App_Forms3_MainForm.GridViewReady = False
+        Global.App.Forms3.MainForm.GridViewReady = False
     End Sub
 
     Private Sub Form_Load(sender As Object, e As EventArgs) Handles Me.Load

@@ -25,7 +25,7 @@ Partial Class ReportForm
 
 
     Private Sub ReportForm_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
-        My.Forms.App_Forms3_MainForm.MenuViewReady = False
+        Global.App.Forms3.MainForm.MenuViewReady = False
     End Sub
 
 

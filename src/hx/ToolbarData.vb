@@ -28,7 +28,7 @@ Friend Class ToolbarData
     End Sub
 
     Private Sub CostAreadiff_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
-        My.Forms.App_Forms3_MainForm.ToolbarViewReady = False
+        Global.App.Forms3.MainForm.ToolbarViewReady = False
     End Sub
 
     Private Sub CostAreadiff_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
