@@ -230,7 +230,8 @@ Partial Class ReportForm
         Dim rowHeight As Integer = DataGridView1.RowTemplate.Height
 
         Try
-            ' After a failed load (no table, or one without columns) no filler is added.
+            ' No filler is added after a failed load (no table, or one without columns), when the first
+            ' column takes no text, or while the member names read here are hidden strings.
             CallByName(CallByName(DataGridView1.DataSource, ib.StringTable.acbo(50558), CallType.Get), ib.StringTable.acbo(50570), CallType.Method, "")
             Dim ict As Integer = DataGridView1.RowCount - 1
 

@@ -137,7 +137,8 @@ Friend Class ToolbarData
         Dim headerHeight As Integer = DataGridView1.ColumnHeadersHeight
         Dim rowHeight As Integer = DataGridView1.RowTemplate.Height
         Try
-            ' After a failed load (no table, or one without columns) no filler is added.
+            ' No filler is added after a failed load (no table, or one without columns), or when the
+            ' first column takes no text, as phy's auto-number phyCode does not.
             DataGridView1.DataSource.Rows.Add("")
             Dim lastRow As Integer = DataGridView1.RowCount - 1
             If lastRow = 0 Then
