@@ -20,10 +20,13 @@ Public Class ReportsTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        For Each f As Form In _forms
-            f.Dispose()
-        Next
-        SynchronizationContext.SetSynchronizationContext(_previousContext)
+        Try
+            For Each f As Form In _forms
+                f.Dispose()
+            Next
+        Finally
+            SynchronizationContext.SetSynchronizationContext(_previousContext)
+        End Try
     End Sub
 
     ' Opens the screen as the main window does, and lets the load worker that Load starts finish.
