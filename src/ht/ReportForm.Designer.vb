@@ -69,27 +69,27 @@ Partial Class ReportForm
         Me.Splitter1.Dock = System.Windows.Forms.DockStyle.Top
         Me.Splitter1.Enabled = False
         Me.Splitter1.Location = New System.Drawing.Point(0, 40)
-        Me.Splitter1.Name = ib.StringTable.acbo(36838)
+        Me.Splitter1.Name = Localization.StringTable.acbo(36838)
         Me.Splitter1.Size = New System.Drawing.Size(985, 1)
         Me.Splitter1.TabIndex = 49
         Me.Splitter1.TabStop = False
         '
         'ToolStripSeparator5
         '
-        Me.ToolStripSeparator5.Name = ib.StringTable.acbo(33944)
+        Me.ToolStripSeparator5.Name = Localization.StringTable.acbo(33944)
         Me.ToolStripSeparator5.Size = New System.Drawing.Size(6, 40)
         '
         'ToolStripLabel4
         '
-        Me.ToolStripLabel4.Name = ib.StringTable.acbo(53180)
+        Me.ToolStripLabel4.Name = Localization.StringTable.acbo(53180)
         Me.ToolStripLabel4.Size = New System.Drawing.Size(20, 37)
-        Me.ToolStripLabel4.Text = ib.StringTable.acbo(53214)
+        Me.ToolStripLabel4.Text = Localization.StringTable.acbo(53214)
         '
         'ToolStripLabel3
         '
-        Me.ToolStripLabel3.Name = ib.StringTable.acbo(51388)
+        Me.ToolStripLabel3.Name = Localization.StringTable.acbo(51388)
         Me.ToolStripLabel3.Size = New System.Drawing.Size(56, 37)
-        Me.ToolStripLabel3.Text = ib.StringTable.acbo(57038)
+        Me.ToolStripLabel3.Text = Localization.StringTable.acbo(57038)
         '
         'ToolStrip1
         '
@@ -97,53 +97,53 @@ Partial Class ReportForm
         Me.ToolStrip1.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
         Me.ToolStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripLabel3, Me.ToolStripLabel4, Me.ToolStripButton4, Me.ToolStripSeparator5, Me.ToolStripLabel1, Me.ToolStripTextBox1, Me.ToolStripButton1, Me.ToolStripSeparator1, Me.ToolStripButton2})
         Me.ToolStrip1.Location = New System.Drawing.Point(0, 0)
-        Me.ToolStrip1.Name = ib.StringTable.acbo(7478)
+        Me.ToolStrip1.Name = Localization.StringTable.acbo(7478)
         Me.ToolStrip1.Size = New System.Drawing.Size(985, 40)
         Me.ToolStrip1.TabIndex = 48
-        Me.ToolStrip1.Text = ib.StringTable.acbo(7478)
+        Me.ToolStrip1.Text = Localization.StringTable.acbo(7478)
         '
         'ToolStripButton4
         '
         Me.ToolStripButton4.Image = Properties.Resources2.GetImage194()
-        Me.ToolStripButton4.Name = ib.StringTable.acbo(8234)
+        Me.ToolStripButton4.Name = Localization.StringTable.acbo(8234)
         Me.ToolStripButton4.Size = New System.Drawing.Size(44, 37)
-        Me.ToolStripButton4.Text = ib.StringTable.acbo(57050)
+        Me.ToolStripButton4.Text = Localization.StringTable.acbo(57050)
         Me.ToolStripButton4.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
-        Me.ToolStripButton4.ToolTipText = ib.StringTable.acbo(31762)
+        Me.ToolStripButton4.ToolTipText = Localization.StringTable.acbo(31762)
         '
         'ToolStripLabel1
         '
-        Me.ToolStripLabel1.Name = ib.StringTable.acbo(32550)
+        Me.ToolStripLabel1.Name = Localization.StringTable.acbo(32550)
         Me.ToolStripLabel1.Size = New System.Drawing.Size(32, 37)
-        Me.ToolStripLabel1.Text = ib.StringTable.acbo(57062)
+        Me.ToolStripLabel1.Text = Localization.StringTable.acbo(57062)
         '
         'ToolStripTextBox1
         '
-        Me.ToolStripTextBox1.Name = ib.StringTable.acbo(35360)
+        Me.ToolStripTextBox1.Name = Localization.StringTable.acbo(35360)
         Me.ToolStripTextBox1.Size = New System.Drawing.Size(150, 40)
         '
         'ToolStripButton1
         '
         Me.ToolStripButton1.Image = Properties.Resources2.GetImage194()
-        Me.ToolStripButton1.Name = ib.StringTable.acbo(7502)
+        Me.ToolStripButton1.Name = Localization.StringTable.acbo(7502)
         Me.ToolStripButton1.Size = New System.Drawing.Size(66, 37)
-        Me.ToolStripButton1.Text = ib.StringTable.acbo(49788)
+        Me.ToolStripButton1.Text = Localization.StringTable.acbo(49788)
         Me.ToolStripButton1.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
-        Me.ToolStripButton1.ToolTipText = ib.StringTable.acbo(31762)
+        Me.ToolStripButton1.ToolTipText = Localization.StringTable.acbo(31762)
         '
         'ToolStripSeparator1
         '
-        Me.ToolStripSeparator1.Name = ib.StringTable.acbo(7546)
+        Me.ToolStripSeparator1.Name = Localization.StringTable.acbo(7546)
         Me.ToolStripSeparator1.Size = New System.Drawing.Size(6, 40)
         '
         'ToolStripButton2
         '
         Me.ToolStripButton2.Image = Properties.Resources2.GetImage330()
-        Me.ToolStripButton2.Name = ib.StringTable.acbo(7588)
+        Me.ToolStripButton2.Name = Localization.StringTable.acbo(7588)
         Me.ToolStripButton2.Size = New System.Drawing.Size(70, 37)
-        Me.ToolStripButton2.Text = ib.StringTable.acbo(53264)
+        Me.ToolStripButton2.Text = Localization.StringTable.acbo(53264)
         Me.ToolStripButton2.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
-        Me.ToolStripButton2.ToolTipText = ib.StringTable.acbo(53288)
+        Me.ToolStripButton2.ToolTipText = Localization.StringTable.acbo(53288)
         '
         'Panel1
         '
@@ -166,7 +166,7 @@ Partial Class ReportForm
         Me.Panel1.Controls.Add(Me.Label1)
         Me.Panel1.Dock = System.Windows.Forms.DockStyle.Top
         Me.Panel1.Location = New System.Drawing.Point(0, 41)
-        Me.Panel1.Name = ib.StringTable.acbo(4918)
+        Me.Panel1.Name = Localization.StringTable.acbo(4918)
         Me.Panel1.Size = New System.Drawing.Size(985, 83)
         Me.Panel1.TabIndex = 51
         '
@@ -174,26 +174,26 @@ Partial Class ReportForm
         '
         Me.Label7.BackColor = System.Drawing.Color.FromArgb(51, 133, 255)
         Me.Label7.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.Label7.Font = New System.Drawing.Font(ib.StringTable.acbo(5008), 10.5!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
+        Me.Label7.Font = New System.Drawing.Font(Localization.StringTable.acbo(5008), 10.5!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
         Me.Label7.ForeColor = System.Drawing.Color.White
         Me.Label7.Location = New System.Drawing.Point(906, 20)
-        Me.Label7.Name = ib.StringTable.acbo(21476)
+        Me.Label7.Name = Localization.StringTable.acbo(21476)
         Me.Label7.Size = New System.Drawing.Size(48, 48)
         Me.Label7.TabIndex = 106
-        Me.Label7.Text = ib.StringTable.acbo(57070)
+        Me.Label7.Text = Localization.StringTable.acbo(57070)
         Me.Label7.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
         'Label8
         '
         Me.Label8.BackColor = System.Drawing.Color.FromArgb(51, 133, 255)
         Me.Label8.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.Label8.Font = New System.Drawing.Font(ib.StringTable.acbo(5008), 10.5!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
+        Me.Label8.Font = New System.Drawing.Font(Localization.StringTable.acbo(5008), 10.5!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
         Me.Label8.ForeColor = System.Drawing.Color.White
         Me.Label8.Location = New System.Drawing.Point(808, 20)
-        Me.Label8.Name = ib.StringTable.acbo(21528)
+        Me.Label8.Name = Localization.StringTable.acbo(21528)
         Me.Label8.Size = New System.Drawing.Size(83, 48)
         Me.Label8.TabIndex = 105
-        Me.Label8.Text = ib.StringTable.acbo(31762)
+        Me.Label8.Text = Localization.StringTable.acbo(31762)
         Me.Label8.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
         'RadioButton2
@@ -201,28 +201,28 @@ Partial Class ReportForm
         Me.RadioButton2.AutoSize = True
         Me.RadioButton2.Checked = True
         Me.RadioButton2.Location = New System.Drawing.Point(21, 51)
-        Me.RadioButton2.Name = ib.StringTable.acbo(57078)
+        Me.RadioButton2.Name = Localization.StringTable.acbo(57078)
         Me.RadioButton2.Size = New System.Drawing.Size(71, 16)
         Me.RadioButton2.TabIndex = 104
         Me.RadioButton2.TabStop = True
-        Me.RadioButton2.Text = ib.StringTable.acbo(57106)
+        Me.RadioButton2.Text = Localization.StringTable.acbo(57106)
         Me.RadioButton2.UseVisualStyleBackColor = True
         '
         'RadioButton1
         '
         Me.RadioButton1.AutoSize = True
         Me.RadioButton1.Location = New System.Drawing.Point(21, 18)
-        Me.RadioButton1.Name = ib.StringTable.acbo(57118)
+        Me.RadioButton1.Name = Localization.StringTable.acbo(57118)
         Me.RadioButton1.Size = New System.Drawing.Size(83, 16)
         Me.RadioButton1.TabIndex = 103
-        Me.RadioButton1.Text = ib.StringTable.acbo(57146)
+        Me.RadioButton1.Text = Localization.StringTable.acbo(57146)
         Me.RadioButton1.UseVisualStyleBackColor = True
         '
         'MyTextBox6
         '
         Me.MyTextBox6.Location = New System.Drawing.Point(643, 49)
         Me.MyTextBox6.MaxLength = 50
-        Me.MyTextBox6.Name = ib.StringTable.acbo(50130)
+        Me.MyTextBox6.Name = Localization.StringTable.acbo(50130)
         Me.MyTextBox6.HintText = ""
         Me.MyTextBox6.ShowCustomContextMenu = True
         Me.MyTextBox6.Size = New System.Drawing.Size(151, 21)
@@ -232,16 +232,16 @@ Partial Class ReportForm
         '
         Me.Label6.AutoSize = True
         Me.Label6.Location = New System.Drawing.Point(582, 53)
-        Me.Label6.Name = ib.StringTable.acbo(14534)
+        Me.Label6.Name = Localization.StringTable.acbo(14534)
         Me.Label6.Size = New System.Drawing.Size(53, 12)
         Me.Label6.TabIndex = 101
-        Me.Label6.Text = ib.StringTable.acbo(57160)
+        Me.Label6.Text = Localization.StringTable.acbo(57160)
         '
         'MyTextBox5
         '
         Me.MyTextBox5.Location = New System.Drawing.Point(376, 49)
         Me.MyTextBox5.MaxLength = 200
-        Me.MyTextBox5.Name = ib.StringTable.acbo(21452)
+        Me.MyTextBox5.Name = Localization.StringTable.acbo(21452)
         Me.MyTextBox5.HintText = ""
         Me.MyTextBox5.ShowCustomContextMenu = True
         Me.MyTextBox5.Size = New System.Drawing.Size(194, 21)
@@ -251,16 +251,16 @@ Partial Class ReportForm
         '
         Me.Label5.AutoSize = True
         Me.Label5.Location = New System.Drawing.Point(317, 53)
-        Me.Label5.Name = ib.StringTable.acbo(14510)
+        Me.Label5.Name = Localization.StringTable.acbo(14510)
         Me.Label5.Size = New System.Drawing.Size(53, 12)
         Me.Label5.TabIndex = 99
-        Me.Label5.Text = ib.StringTable.acbo(57172)
+        Me.Label5.Text = Localization.StringTable.acbo(57172)
         '
         'MyTextBox4
         '
         Me.MyTextBox4.Location = New System.Drawing.Point(643, 16)
         Me.MyTextBox4.MaxLength = 50
-        Me.MyTextBox4.Name = ib.StringTable.acbo(21366)
+        Me.MyTextBox4.Name = Localization.StringTable.acbo(21366)
         Me.MyTextBox4.HintText = ""
         Me.MyTextBox4.ShowCustomContextMenu = True
         Me.MyTextBox4.Size = New System.Drawing.Size(151, 21)
@@ -270,16 +270,16 @@ Partial Class ReportForm
         '
         Me.Label4.AutoSize = True
         Me.Label4.Location = New System.Drawing.Point(582, 20)
-        Me.Label4.Name = ib.StringTable.acbo(14486)
+        Me.Label4.Name = Localization.StringTable.acbo(14486)
         Me.Label4.Size = New System.Drawing.Size(53, 12)
         Me.Label4.TabIndex = 97
-        Me.Label4.Text = ib.StringTable.acbo(57184)
+        Me.Label4.Text = Localization.StringTable.acbo(57184)
         '
         'MyTextBox3
         '
         Me.MyTextBox3.Location = New System.Drawing.Point(376, 16)
         Me.MyTextBox3.MaxLength = 50
-        Me.MyTextBox3.Name = ib.StringTable.acbo(21322)
+        Me.MyTextBox3.Name = Localization.StringTable.acbo(21322)
         Me.MyTextBox3.HintText = ""
         Me.MyTextBox3.ShowCustomContextMenu = True
         Me.MyTextBox3.Size = New System.Drawing.Size(194, 21)
@@ -289,16 +289,16 @@ Partial Class ReportForm
         '
         Me.Label3.AutoSize = True
         Me.Label3.Location = New System.Drawing.Point(317, 20)
-        Me.Label3.Name = ib.StringTable.acbo(5020)
+        Me.Label3.Name = Localization.StringTable.acbo(5020)
         Me.Label3.Size = New System.Drawing.Size(53, 12)
         Me.Label3.TabIndex = 95
-        Me.Label3.Text = ib.StringTable.acbo(51540)
+        Me.Label3.Text = Localization.StringTable.acbo(51540)
         '
         'MyTextBox2
         '
         Me.MyTextBox2.Location = New System.Drawing.Point(167, 49)
         Me.MyTextBox2.MaxLength = 50
-        Me.MyTextBox2.Name = ib.StringTable.acbo(14560)
+        Me.MyTextBox2.Name = Localization.StringTable.acbo(14560)
         Me.MyTextBox2.HintText = ""
         Me.MyTextBox2.ShowCustomContextMenu = True
         Me.MyTextBox2.Size = New System.Drawing.Size(141, 21)
@@ -308,16 +308,16 @@ Partial Class ReportForm
         '
         Me.Label2.AutoSize = True
         Me.Label2.Location = New System.Drawing.Point(119, 53)
-        Me.Label2.Name = ib.StringTable.acbo(5752)
+        Me.Label2.Name = Localization.StringTable.acbo(5752)
         Me.Label2.Size = New System.Drawing.Size(41, 12)
         Me.Label2.TabIndex = 93
-        Me.Label2.Text = ib.StringTable.acbo(50270)
+        Me.Label2.Text = Localization.StringTable.acbo(50270)
         '
         'MyTextBox1
         '
         Me.MyTextBox1.Location = New System.Drawing.Point(167, 16)
         Me.MyTextBox1.MaxLength = 50
-        Me.MyTextBox1.Name = ib.StringTable.acbo(14334)
+        Me.MyTextBox1.Name = Localization.StringTable.acbo(14334)
         Me.MyTextBox1.HintText = ""
         Me.MyTextBox1.ShowCustomContextMenu = True
         Me.MyTextBox1.Size = New System.Drawing.Size(141, 21)
@@ -327,10 +327,10 @@ Partial Class ReportForm
         '
         Me.Label1.AutoSize = True
         Me.Label1.Location = New System.Drawing.Point(119, 20)
-        Me.Label1.Name = ib.StringTable.acbo(5544)
+        Me.Label1.Name = Localization.StringTable.acbo(5544)
         Me.Label1.Size = New System.Drawing.Size(41, 12)
         Me.Label1.TabIndex = 91
-        Me.Label1.Text = ib.StringTable.acbo(50280)
+        Me.Label1.Text = Localization.StringTable.acbo(50280)
         '
         'Panel2
         '
@@ -338,7 +338,7 @@ Partial Class ReportForm
         Me.Panel2.Controls.Add(Me.DataGridView1)
         Me.Panel2.Dock = System.Windows.Forms.DockStyle.Fill
         Me.Panel2.Location = New System.Drawing.Point(0, 124)
-        Me.Panel2.Name = ib.StringTable.acbo(5344)
+        Me.Panel2.Name = Localization.StringTable.acbo(5344)
         Me.Panel2.Size = New System.Drawing.Size(985, 436)
         Me.Panel2.TabIndex = 52
         '
@@ -348,9 +348,9 @@ Partial Class ReportForm
         Me.MyProgress1.SetPercentage(0.0!)
         Me.MyProgress1.SetShowPercentage(False)
         Me.MyProgress1.Location = New System.Drawing.Point(390, 155)
-        Me.MyProgress1.Name = ib.StringTable.acbo(50354)
+        Me.MyProgress1.Name = Localization.StringTable.acbo(50354)
         Me.MyProgress1.SetDuration(0L)
-        Me.MyProgress1.SetCaption(ib.StringTable.acbo(50380))
+        Me.MyProgress1.SetCaption(Localization.StringTable.acbo(50380))
         Me.MyProgress1.SetStatusText(Nothing)
         Me.MyProgress1.Size = New System.Drawing.Size(269, 81)
         Me.MyProgress1.TabIndex = 19
@@ -370,7 +370,7 @@ Partial Class ReportForm
         Me.DataGridView1.ColumnHeadersBorderStyle = System.Windows.Forms.DataGridViewHeaderBorderStyle.Single
         DataGridViewCellStyle2.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
         DataGridViewCellStyle2.BackColor = System.Drawing.Color.FromArgb(240, 240, 240)
-        DataGridViewCellStyle2.Font = New System.Drawing.Font(ib.StringTable.acbo(13906), 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
+        DataGridViewCellStyle2.Font = New System.Drawing.Font(Localization.StringTable.acbo(13906), 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
         DataGridViewCellStyle2.ForeColor = System.Drawing.SystemColors.WindowText
         DataGridViewCellStyle2.SelectionBackColor = System.Drawing.SystemColors.Highlight
         DataGridViewCellStyle2.SelectionForeColor = System.Drawing.SystemColors.HighlightText
@@ -380,7 +380,7 @@ Partial Class ReportForm
         Me.DataGridView1.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.DisableResizing
         DataGridViewCellStyle3.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
         DataGridViewCellStyle3.BackColor = System.Drawing.SystemColors.Window
-        DataGridViewCellStyle3.Font = New System.Drawing.Font(ib.StringTable.acbo(13906), 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
+        DataGridViewCellStyle3.Font = New System.Drawing.Font(Localization.StringTable.acbo(13906), 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
         DataGridViewCellStyle3.ForeColor = System.Drawing.SystemColors.ControlText
         DataGridViewCellStyle3.SelectionBackColor = System.Drawing.SystemColors.Highlight
         DataGridViewCellStyle3.SelectionForeColor = System.Drawing.SystemColors.HighlightText
@@ -390,12 +390,12 @@ Partial Class ReportForm
         Me.DataGridView1.EnableHeadersVisualStyles = False
         Me.DataGridView1.GridColor = System.Drawing.Color.FromArgb(232, 232, 232)
         Me.DataGridView1.Location = New System.Drawing.Point(0, 0)
-        Me.DataGridView1.Name = ib.StringTable.acbo(38196)
+        Me.DataGridView1.Name = Localization.StringTable.acbo(38196)
         Me.DataGridView1.ReadOnly = True
         Me.DataGridView1.RowHeadersBorderStyle = System.Windows.Forms.DataGridViewHeaderBorderStyle.Single
         DataGridViewCellStyle4.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
         DataGridViewCellStyle4.BackColor = System.Drawing.Color.FromArgb(240, 240, 240)
-        DataGridViewCellStyle4.Font = New System.Drawing.Font(ib.StringTable.acbo(13906), 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
+        DataGridViewCellStyle4.Font = New System.Drawing.Font(Localization.StringTable.acbo(13906), 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
         DataGridViewCellStyle4.ForeColor = System.Drawing.SystemColors.WindowText
         DataGridViewCellStyle4.SelectionBackColor = System.Drawing.SystemColors.Highlight
         DataGridViewCellStyle4.SelectionForeColor = System.Drawing.SystemColors.HighlightText
@@ -417,8 +417,8 @@ Partial Class ReportForm
         Me.Controls.Add(Me.Panel1)
         Me.Controls.Add(Me.Splitter1)
         Me.Controls.Add(Me.ToolStrip1)
-        Me.Name = ib.StringTable.acbo(7042)
-        Me.Text = ib.StringTable.acbo(7042)
+        Me.Name = Localization.StringTable.acbo(7042)
+        Me.Text = Localization.StringTable.acbo(7042)
         Me.ToolStrip1.ResumeLayout(False)
         Me.ToolStrip1.PerformLayout()
         Me.Panel1.ResumeLayout(False)

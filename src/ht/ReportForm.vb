@@ -32,10 +32,10 @@ Partial Class ReportForm
     Private Sub ReportForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         MyProgress1.SetTarget(Panel2)
 
-        Dim sd1 As Date = CDate(Format(pdn_dtpicker1.Value, ib.StringTable.acbo(5832)))
+        Dim sd1 As Date = CDate(Format(pdn_dtpicker1.Value, Localization.StringTable.acbo(5832)))
 
-        pdn_dtpicker1.Value = sd1 & ib.StringTable.acbo(5856)
-        pdn_dtpicker2.Value = sd1 & ib.StringTable.acbo(5878)
+        pdn_dtpicker1.Value = sd1 & Localization.StringTable.acbo(5856)
+        pdn_dtpicker2.Value = sd1 & Localization.StringTable.acbo(5878)
 
         Me.BackgroundWorker1.WorkerReportsProgress = True
         Me.BackgroundWorker1.WorkerSupportsCancellation = True
@@ -165,8 +165,8 @@ Partial Class ReportForm
     End Sub
 
     Private Sub ToolStripButton2_Click(sender As Object, e As EventArgs) Handles ToolStripButton2.Click
-        If DataExport.ExcelExporter.ExportWithSaveDialog(DataGridView1, ib.StringTable.acbo(7042)) Then
-            Dim msg As New App.TitleBar.BorderlessForm(ib.StringTable.acbo(53410), ib.StringTable.acbo(6344))
+        If DataExport.ExcelExporter.ExportWithSaveDialog(DataGridView1, Localization.StringTable.acbo(7042)) Then
+            Dim msg As New App.TitleBar.BorderlessForm(Localization.StringTable.acbo(53410), Localization.StringTable.acbo(6344))
             msg.ShowDialog()
         End If
     End Sub
@@ -232,7 +232,7 @@ Partial Class ReportForm
         Try
             ' No filler is added after a failed load (no table, or one without columns), when the first
             ' column takes no text, or while the member names read here are hidden strings.
-            CallByName(CallByName(DataGridView1.DataSource, ib.StringTable.acbo(50558), CallType.Get), ib.StringTable.acbo(50570), CallType.Method, "")
+            CallByName(CallByName(DataGridView1.DataSource, Localization.StringTable.acbo(50558), CallType.Get), Localization.StringTable.acbo(50570), CallType.Method, "")
             Dim ict As Integer = DataGridView1.RowCount - 1
 
             If ict = 0 Then
@@ -305,7 +305,7 @@ Partial Class ReportForm
         Dim allEmpty As Boolean = MyTextBox1.Text.Trim = "" And MyTextBox2.Text.Trim = "" And MyTextBox3.Text.Trim = "" And MyTextBox4.Text.Trim = "" And MyTextBox5.Text.Trim = "" And MyTextBox6.Text.Trim = ""
 
         If allEmpty Then
-            Dim msg As New App.TitleBar.BorderlessForm(ib.StringTable.acbo(57196), ib.StringTable.acbo(6344))
+            Dim msg As New App.TitleBar.BorderlessForm(Localization.StringTable.acbo(57196), Localization.StringTable.acbo(6344))
             msg.ShowDialog()
             Return
         End If
@@ -313,35 +313,35 @@ Partial Class ReportForm
         pdn_s1 = ""
 
         If RadioButton1.Checked Then
-            pdn_s1 = ib.StringTable.acbo(57218) & Format(pdn_dtpicker1.Value, ib.StringTable.acbo(6240)) & ib.StringTable.acbo(15610) & Format(pdn_dtpicker2.Value, ib.StringTable.acbo(6240)) & ib.StringTable.acbo(17950)
+            pdn_s1 = Localization.StringTable.acbo(57218) & Format(pdn_dtpicker1.Value, Localization.StringTable.acbo(6240)) & Localization.StringTable.acbo(15610) & Format(pdn_dtpicker2.Value, Localization.StringTable.acbo(6240)) & Localization.StringTable.acbo(17950)
         End If
 
         If MyTextBox1.Text.Trim <> "" Then
-            pdn_s1 = pdn_s1 + IIf(pdn_s1.Trim <> "", ib.StringTable.acbo(57252) & SqlText(MyTextBox1.Text.Trim) & ib.StringTable.acbo(57288), ib.StringTable.acbo(57298) & SqlText(MyTextBox1.Text.Trim) & ib.StringTable.acbo(57288))
+            pdn_s1 = pdn_s1 + IIf(pdn_s1.Trim <> "", Localization.StringTable.acbo(57252) & SqlText(MyTextBox1.Text.Trim) & Localization.StringTable.acbo(57288), Localization.StringTable.acbo(57298) & SqlText(MyTextBox1.Text.Trim) & Localization.StringTable.acbo(57288))
         End If
 
         If MyTextBox2.Text.Trim <> "" Then
-            pdn_s1 = pdn_s1 + IIf(pdn_s1.Trim <> "", ib.StringTable.acbo(57326) & SqlText(MyTextBox2.Text.Trim) & ib.StringTable.acbo(57288), ib.StringTable.acbo(57362) & SqlText(MyTextBox2.Text.Trim) & ib.StringTable.acbo(57288))
+            pdn_s1 = pdn_s1 + IIf(pdn_s1.Trim <> "", Localization.StringTable.acbo(57326) & SqlText(MyTextBox2.Text.Trim) & Localization.StringTable.acbo(57288), Localization.StringTable.acbo(57362) & SqlText(MyTextBox2.Text.Trim) & Localization.StringTable.acbo(57288))
         End If
 
         If MyTextBox3.Text.Trim <> "" Then
-            pdn_s1 = pdn_s1 + IIf(pdn_s1.Trim <> "", ib.StringTable.acbo(57390) & SqlText(MyTextBox3.Text.Trim) & ib.StringTable.acbo(57288), ib.StringTable.acbo(57428) & SqlText(MyTextBox3.Text.Trim) & ib.StringTable.acbo(57288))
+            pdn_s1 = pdn_s1 + IIf(pdn_s1.Trim <> "", Localization.StringTable.acbo(57390) & SqlText(MyTextBox3.Text.Trim) & Localization.StringTable.acbo(57288), Localization.StringTable.acbo(57428) & SqlText(MyTextBox3.Text.Trim) & Localization.StringTable.acbo(57288))
         End If
 
         If MyTextBox4.Text.Trim <> "" Then
-            pdn_s1 = pdn_s1 + IIf(pdn_s1.Trim <> "", ib.StringTable.acbo(57458) & SqlText(MyTextBox4.Text.Trim) & ib.StringTable.acbo(57570), ib.StringTable.acbo(57582) & SqlText(MyTextBox4.Text.Trim) & ib.StringTable.acbo(57570))
+            pdn_s1 = pdn_s1 + IIf(pdn_s1.Trim <> "", Localization.StringTable.acbo(57458) & SqlText(MyTextBox4.Text.Trim) & Localization.StringTable.acbo(57570), Localization.StringTable.acbo(57582) & SqlText(MyTextBox4.Text.Trim) & Localization.StringTable.acbo(57570))
         End If
 
         If MyTextBox5.Text.Trim <> "" Then
-            pdn_s1 = pdn_s1 + IIf(pdn_s1.Trim <> "", ib.StringTable.acbo(57686) & SqlText(MyTextBox5.Text.Trim) & ib.StringTable.acbo(57570), ib.StringTable.acbo(57794) & SqlText(MyTextBox5.Text.Trim) & ib.StringTable.acbo(57570))
+            pdn_s1 = pdn_s1 + IIf(pdn_s1.Trim <> "", Localization.StringTable.acbo(57686) & SqlText(MyTextBox5.Text.Trim) & Localization.StringTable.acbo(57570), Localization.StringTable.acbo(57794) & SqlText(MyTextBox5.Text.Trim) & Localization.StringTable.acbo(57570))
         End If
 
         If MyTextBox6.Text.Trim <> "" Then
-            pdn_s1 = pdn_s1 + IIf(pdn_s1.Trim <> "", ib.StringTable.acbo(57894) & SqlText(MyTextBox6.Text.Trim) & ib.StringTable.acbo(57288), ib.StringTable.acbo(57932) & SqlText(MyTextBox6.Text.Trim) & ib.StringTable.acbo(57288))
+            pdn_s1 = pdn_s1 + IIf(pdn_s1.Trim <> "", Localization.StringTable.acbo(57894) & SqlText(MyTextBox6.Text.Trim) & Localization.StringTable.acbo(57288), Localization.StringTable.acbo(57932) & SqlText(MyTextBox6.Text.Trim) & Localization.StringTable.acbo(57288))
         End If
 
         If pdn_s1.Trim <> "" Then
-            pdn_s1 = ib.StringTable.acbo(57962) & pdn_s1
+            pdn_s1 = Localization.StringTable.acbo(57962) & pdn_s1
         End If
 
         Me.BackgroundWorker3.WorkerReportsProgress = True

@@ -8,7 +8,7 @@ Namespace App.Forms3
         ''' </summary>
         Private Sub HandleWorkCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker2.RunWorkerCompleted
             If Not _isCancelled Then
-                SetItemText(GetStatusLabel2(Me), ib.StringTable.GetString(6282))
+                SetItemText(GetStatusLabel2(Me), Localization.StringTable.GetString(6282))
                 SetWorkerReportsProgress(ReadCacheValue(Me), True)
                 SetWorkerSupportsCancellation(ReadCacheValue(Me), True)
                 ' The busy check keeps a new start from overlapping a run still in progress.
@@ -22,7 +22,7 @@ Namespace App.Forms3
                     ' The timer is stopped before the modal dialog so it cannot fire again while
                     ' the message is open and the program is closing.
                     SetTimerEnabled(ReadStartupValue(Me), False)
-                    Dim mismatchForm As New App.TitleBar.BorderlessForm(ib.StringTable.GetString(6316), ib.StringTable.GetString(6344))
+                    Dim mismatchForm As New App.TitleBar.BorderlessForm(Localization.StringTable.GetString(6316), Localization.StringTable.GetString(6344))
                     ShowModalDialog(mismatchForm)
                     ExitApplication()
                 End If
@@ -33,7 +33,7 @@ Namespace App.Forms3
                     ' The parsed expiry is formatted with a string-table pattern and converted
                     ' back. Anything the pattern leaves out is dropped, so the comparison works at
                     ' that precision.
-                    expiryDate = ToDateValue(FormatValue(ParseDateTime(GetExpiryDate(_connectionInfo)), ib.StringTable.GetString(6240)))
+                    expiryDate = ToDateValue(FormatValue(ParseDateTime(GetExpiryDate(_connectionInfo)), Localization.StringTable.GetString(6240)))
                     ' Only a current date strictly later than the expiry counts as expired. An
                     ' equal value still passes.
                     If CompareDates(aj.AppContext.CurrentTime, expiryDate) > 0 Then
@@ -41,7 +41,7 @@ Namespace App.Forms3
                         ' With _isRunning set, expiry ends the program. Otherwise the detail
                         ' dialog is shown and the program carries on.
                         If _isRunning Then
-                            Dim expiredForm As New App.TitleBar.BorderlessForm(ib.StringTable.GetString(6352), ib.StringTable.GetString(6344))
+                            Dim expiredForm As New App.TitleBar.BorderlessForm(Localization.StringTable.GetString(6352), Localization.StringTable.GetString(6344))
                             ShowModalDialog(expiredForm)
                             ExitApplication()
                         End If
@@ -71,7 +71,7 @@ Namespace App.Forms3
         End Sub
 
         Private Sub OpenPrintDialog(ByVal sender As Object, ByVal e As System.EventArgs)
-            LogEntry(ib.StringTable.GetString(6380))
+            LogEntry(Localization.StringTable.GetString(6380))
             Dim frm As New App.Login.LoginForm()
             ShowModalDialog(frm)
         End Sub
