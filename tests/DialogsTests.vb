@@ -53,19 +53,26 @@ Public Class DialogsTests
 
     <Fact>
     Public Sub ChangePassword_RefusedServiceShowsOneMessageAndKeepsTheLogin()
+        Dim login = aj.AppContext.UserConnectionArgs
         aj.AppContext.AccountInput = "user1"
+        aj.AppContext.UserConnectionArgs = New fs.CommandArgs()
         aj.AppContext.UserConnectionArgs.SetCredentials("user1", "old1")
-        Using form As New Validation.RegistrationForm()
-            form.Show()
-            form.MyTextBox1.Text = "old1"
-            form.MyTextBox3.Text = "new1"
-            form.MyTextBox4.Text = "new1"
-            form.MyTextBox5.Text = CStr(Validation.RegistrationForm.CaptchaText).ToUpper()
-            Dim messages = Confirming(Sub() form.CommandLink1.PerformClick())
-            Assert.Equal(1, messages.Count)
-            Assert.Equal("old1", aj.AppContext.UserConnectionArgs.taz)
-            Assert.False(form.IsDisposed)
-        End Using
+        Try
+            Using form As New Validation.RegistrationForm()
+                form.Show()
+                form.MyTextBox1.Text = "old1"
+                form.MyTextBox3.Text = "new1"
+                form.MyTextBox4.Text = "new1"
+                form.MyTextBox5.Text = CStr(Validation.RegistrationForm.CaptchaText).ToUpper()
+                Dim messages = Confirming(Sub() form.CommandLink1.PerformClick())
+                Assert.Equal(1, messages.Count)
+                Assert.Equal("old1", aj.AppContext.UserConnectionArgs.taz)
+                Assert.False(form.IsDisposed)
+            End Using
+        Finally
+            aj.AppContext.AccountInput = ""
+            aj.AppContext.UserConnectionArgs = login
+        End Try
     End Sub
 
     <Fact>
