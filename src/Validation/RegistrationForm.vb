@@ -95,7 +95,6 @@ Partial Friend Class RegistrationForm
 
     Private Sub CommandLink1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CommandLink1.Click
         Dim strReg As String
-        Dim replied As Boolean
         Dim resultForm As App.TitleBar.BorderlessForm
         Dim captchaForm As App.TitleBar.BorderlessForm
         Dim invalidForm As App.TitleBar.BorderlessForm
@@ -105,10 +104,8 @@ Partial Friend Class RegistrationForm
             ' The captcha check ignores case and surrounding spaces in the typed text.
             If CStr(CaptchaText).ToLower = MyTextBox5.Text.Trim.ToLower Then
                 strReg = ""
-                replied = False
                 Try
                     strReg = Servicephp.BSService.Module1.ws.add(aj.AppContext.AccountInput & Localization.StringTable.acbo(21230) & aj.AppContext.fqj & Localization.StringTable.acbo(21230) & MyTextBox1.Text.Trim & Localization.StringTable.acbo(21230) & MyTextBox3.Text.Trim & Localization.StringTable.acbo(21230) & aj.AppContext.CombineValues(MyTextBox1.Text.Trim, MyTextBox1.Text.Trim) & Localization.StringTable.acbo(21230) & aj.AppContext.CombineValues(MyTextBox3.Text.Trim, MyTextBox3.Text.Trim) & Localization.StringTable.acbo(51034) & aj.AppContext.fql, Localization.StringTable.acbo(51056))
-                    replied = True
                 Catch myerror As Exception
                     ' Any service exception becomes a fixed message shown to the user.
                     strReg = Localization.StringTable.acbo(51084)
@@ -116,8 +113,8 @@ Partial Friend Class RegistrationForm
                 resultForm = New App.TitleBar.BorderlessForm(strReg, Localization.StringTable.acbo(6344))
                 resultForm.ShowDialog()
                 ' Login data is saved and the form closes only on an exact match with the success
-                ' reply from the service, never on the fixed failure message.
-                If replied AndAlso strReg = Localization.StringTable.acbo(51096) Then
+                ' reply.
+                If strReg = Localization.StringTable.acbo(51096) Then
                     aj.AppContext.UserConnectionArgs.SetCredentials(aj.AppContext.NormalizeText(aj.AppContext.AccountInput), aj.AppContext.NormalizeText(MyTextBox3.Text.Trim))
                     Me.Close()
                 End If
