@@ -13,16 +13,7 @@ Namespace hm
         ''' failure an empty table comes back, as from the other readers.
         ''' </summary>
         Public Shared Function xnu(ByVal startPicker As Object, ByVal endPicker As Object, ByVal connection As MySqlConnection) As DataTable
-            Dim sqltxt As String = "select cast(phyDateTime as char) phyDateTime,city,province,country,phyOrderNo,phyBillno,YSBillNo,clientCode,subject,unit,Amount1,field1,field2,field3,field4,Amount2,ClientPrice,KLPrice,LMPrice,OtherPrice from phy where phyDateTime>=?startDay and phyDateTime<?afterEndDay order by phyDateTime"
-            Dim dt As New DataTable("phy")
-            Try
-                Dim cmdd As New MySqlCommand(sqltxt, connection)
-                AddRange(cmdd, startPicker, endPicker)
-                Dim adapter As New MySqlDataAdapter(cmdd)
-                adapter.Fill(dt)
-            Catch ex As Exception
-            End Try
-            Return dt
+            Return FillRange("select cast(phyDateTime as char) phyDateTime,city,province,country,phyOrderNo,phyBillno,YSBillNo,clientCode,subject,unit,Amount1,field1,field2,field3,field4,Amount2,ClientPrice,KLPrice,LMPrice,OtherPrice from phy where phyDateTime>=?from and phyDateTime<?until order by phyDateTime", "phy", DayOf(startPicker), DayOf(endPicker).AddDays(1), connection)
         End Function
 
         ''' <summary>
@@ -31,12 +22,37 @@ Namespace hm
         ''' failure, give zeros.
         ''' </summary>
         Public Shared Function xnw(ByVal startPicker As Object, ByVal endPicker As Object, ByVal connection As MySqlConnection) As hr.BoardRecord
-            Dim sqltxt As String = "select coalesce(sum(phyOrderNo),0),coalesce(sum(field1),0),coalesce(sum(field2),0),coalesce(sum(field3),0),coalesce(sum(field4),0),coalesce(sum(ClientPrice),0) from phy where phyDateTime>=?startDay and phyDateTime<?afterEndDay"
             Dim totals As New hr.BoardRecord
+            ReadTotals("select coalesce(sum(phyOrderNo),0),coalesce(sum(field1),0),coalesce(sum(field2),0),coalesce(sum(field3),0),coalesce(sum(field4),0),coalesce(sum(ClientPrice),0) from phy where phyDateTime>=?from and phyDateTime<?until", totals, DayOf(startPicker), DayOf(endPicker).AddDays(1), connection)
+            Return totals
+        End Function
+
+        ' The day a picker holds, whatever its time.
+        Friend Shared Function DayOf(ByVal picker As Object) As Date
+            Return CType(picker, DateTimePicker).Value.Date
+        End Function
+
+        ' The rows of a statement over the dates from ?from up to, not including, ?until.
+        Friend Shared Function FillRange(ByVal sqltxt As String, ByVal tableName As String, ByVal from As Date, ByVal until As Date, ByVal connection As MySqlConnection) As DataTable
+            Dim dt As New DataTable(tableName)
+            Try
+                Dim cmdd As New MySqlCommand(sqltxt, connection)
+                cmdd.Parameters.AddWithValue("?from", from)
+                cmdd.Parameters.AddWithValue("?until", until)
+                Dim adapter As New MySqlDataAdapter(cmdd)
+                adapter.Fill(dt)
+            Catch ex As Exception
+            End Try
+            Return dt
+        End Function
+
+        ' The six sums of a statement over the same dates, into the footer's fields.
+        Friend Shared Sub ReadTotals(ByVal sqltxt As String, ByVal totals As Timing.TimestampRecord, ByVal from As Date, ByVal until As Date, ByVal connection As MySqlConnection)
             Dim reader As MySqlDataReader = Nothing
             Try
                 Dim cmdd As New MySqlCommand(sqltxt, connection)
-                AddRange(cmdd, startPicker, endPicker)
+                cmdd.Parameters.AddWithValue("?from", from)
+                cmdd.Parameters.AddWithValue("?until", until)
                 reader = cmdd.ExecuteReader()
                 If reader.Read() Then
                     totals.Rate = CDbl(reader.GetValue(0))
@@ -50,13 +66,6 @@ Namespace hm
             Finally
                 If reader IsNot Nothing Then reader.Close()
             End Try
-            Return totals
-        End Function
-
-        ' The whole start day through the whole end day, whatever time the pickers hold.
-        Private Shared Sub AddRange(ByVal cmdd As MySqlCommand, ByVal startPicker As Object, ByVal endPicker As Object)
-            cmdd.Parameters.AddWithValue("?startDay", CType(startPicker, DateTimePicker).Value.Date)
-            cmdd.Parameters.AddWithValue("?afterEndDay", CType(endPicker, DateTimePicker).Value.Date.AddDays(1))
         End Sub
     End Class
 End Namespace
