@@ -55,28 +55,28 @@ Namespace App.Forms3
             End If
         End Sub
 
-        Private Sub OpenFilterDialog(ByVal sender As Object, ByVal e As System.EventArgs)
+        Private Sub OpenFilterDialog(ByVal sender As Object, ByVal e As System.EventArgs) Handles AboutMenuItem.Click
             Dim frm As New BillingDialogs.AboutForm()
             ShowModalDialog(frm)
         End Sub
 
-        Private Sub OpenDetailDialog(ByVal sender As Object, ByVal e As System.EventArgs)
+        Private Sub OpenDetailDialog(ByVal sender As Object, ByVal e As System.EventArgs) Handles RenewMenuItem.Click
             Dim frm As New dw.DetailDialog()
             ShowModalDialog(frm)
         End Sub
 
-        Private Sub OpenExportDialog(ByVal sender As Object, ByVal e As System.EventArgs)
+        Private Sub OpenExportDialog(ByVal sender As Object, ByVal e As System.EventArgs) Handles ChangePasswordMenuItem.Click
             Dim frm As New Validation.RegistrationForm()
             ShowModalDialog(frm)
         End Sub
 
-        Private Sub OpenPrintDialog(ByVal sender As Object, ByVal e As System.EventArgs)
+        Private Sub OpenPrintDialog(ByVal sender As Object, ByVal e As System.EventArgs) Handles UpdateMenuItem.Click
             LogEntry(Localization.StringTable.GetString(6380))
-            Dim frm As New App.Login.LoginForm()
+            Dim frm As New Global.Views.LoginForm()
             ShowModalDialog(frm)
         End Sub
 
-        Private Sub OpenSettingsDialog(ByVal sender As Object, ByVal e As System.EventArgs)
+        Private Sub OpenSettingsDialog(ByVal sender As Object, ByVal e As System.EventArgs) Handles BasicSettingsMenuItem.Click
             Dim frm As New ec.SettingsDialog()
             ShowModalDialog(frm)
         End Sub
@@ -84,7 +84,7 @@ Namespace App.Forms3
         Private Sub OnPlaceholderClick(ByVal sender As Object, ByVal e As System.EventArgs)
         End Sub
 
-        Private Sub OpenHelpDialog(ByVal sender As Object, ByVal e As System.EventArgs)
+        Private Sub OpenHelpDialog(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripButton1.Click
             Dim frm As New Wizard.WizardForm(1)
             ShowModalDialog(frm)
         End Sub
@@ -94,7 +94,7 @@ Namespace App.Forms3
         ''' stored view instead of creating another. The same pattern is repeated for every screen
         ''' below.
         ''' </summary>
-        Private Sub RefreshHeaderView(ByVal sender As Object, ByVal e As System.EventArgs)
+        Private Sub RefreshHeaderView(ByVal sender As Object, ByVal e As System.EventArgs) Handles PriceTableMenuItem.Click
             If Not HeaderViewReady Then
                 HeaderModel = New App.Forms2.MainForm()
                 HeaderView = LoadFormIntoTab(GetTabControlHost(GetTabControl(Me)), HeaderModel)
@@ -123,7 +123,7 @@ Namespace App.Forms3
             EditInquiry(BodyModel, record)
         End Sub
 
-        Private Sub RefreshFooterView(ByVal sender As Object, ByVal e As System.EventArgs)
+        Private Sub RefreshFooterView(ByVal sender As Object, ByVal e As System.EventArgs) Handles FreightQueryMenuItem.Click
             If Not FooterViewReady Then
                 FooterModel = New App.Directions.MainForm()
                 FooterView = LoadFormIntoTab(GetTabControlHost(GetTabControl(Me)), FooterModel)
@@ -133,7 +133,7 @@ Namespace App.Forms3
             End If
         End Sub
 
-        Private Sub RefreshBodyView(ByVal sender As Object, ByVal e As System.EventArgs)
+        Private Sub RefreshBodyView(ByVal sender As Object, ByVal e As System.EventArgs) Handles AddInquiryMenuItem.Click
             If Not BodyViewReady Then
                 BodyModel = New Hardware.MainForm()
                 BodyView = LoadFormIntoTab(GetTabControlHost(GetTabControl(Me)), BodyModel)
@@ -143,7 +143,7 @@ Namespace App.Forms3
             End If
         End Sub
 
-        Private Sub RefreshSidebarView(ByVal sender As Object, ByVal e As System.EventArgs)
+        Private Sub RefreshSidebarView(ByVal sender As Object, ByVal e As System.EventArgs) Handles AddDispatchMenuItem.Click
             If Not SidebarViewReady Then
                 SidebarModel = New App.Search.MainForm()
                 SidebarView = LoadFormIntoTab(GetTabControlHost(GetTabControl(Me)), SidebarModel)
@@ -153,7 +153,7 @@ Namespace App.Forms3
             End If
         End Sub
 
-        Private Sub RefreshToolbarView(ByVal sender As Object, ByVal e As System.EventArgs)
+        Private Sub RefreshToolbarView(ByVal sender As Object, ByVal e As System.EventArgs) Handles InquiryLogMenuItem.Click
             If Not ToolbarViewReady Then
                 ToolbarModel = New hx.ToolbarData()
                 ToolbarView = LoadFormIntoTab(GetTabControlHost(GetTabControl(Me)), ToolbarModel)
@@ -163,7 +163,7 @@ Namespace App.Forms3
             End If
         End Sub
 
-        Private Sub RefreshMenuView(ByVal sender As Object, ByVal e As System.EventArgs)
+        Private Sub RefreshMenuView(ByVal sender As Object, ByVal e As System.EventArgs) Handles DispatchLogMenuItem.Click
             If Not MenuViewReady Then
                 MenuModel = New ht.ReportForm()
                 MenuView = LoadFormIntoTab(GetTabControlHost(GetTabControl(Me)), MenuModel)
@@ -177,7 +177,7 @@ Namespace App.Forms3
         ''' ReloadGrid and RebuildGrid share the same fields and do the same work. Changing one
         ''' without the other makes the two menu paths behave differently.
         ''' </summary>
-        Private Sub ReloadGrid(ByVal sender As Object, ByVal e As System.EventArgs)
+        Private Sub ReloadGrid(ByVal sender As Object, ByVal e As System.EventArgs) Handles DispatchStatsMenuItem.Click
             If Not GridViewReady Then
                 GridModel = New GridReports.ReportGridForm()
                 GridView = LoadFormIntoTab(GetTabControlHost(GetTabControl(Me)), GridModel)
@@ -191,7 +191,7 @@ Namespace App.Forms3
         ''' RefreshChartView and RebuildChart share the Chart fields, so the chart screen is created
         ''' once whichever handler fires first.
         ''' </summary>
-        Private Sub RefreshChartView(ByVal sender As Object, ByVal e As System.EventArgs)
+        Private Sub RefreshChartView(ByVal sender As Object, ByVal e As System.EventArgs) Handles InquiryStatsMenuItem.Click
             If Not ChartViewReady Then
                 ChartModel = New DataReports.DataReportForm()
                 ChartView = LoadFormIntoTab(GetTabControlHost(GetTabControl(Me)), ChartModel)
@@ -201,7 +201,7 @@ Namespace App.Forms3
             End If
         End Sub
 
-        Private Sub RebuildGrid(ByVal sender As Object, ByVal e As System.EventArgs)
+        Private Sub RebuildGrid(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripButton2.Click
             If Not GridViewReady Then
                 GridModel = New GridReports.ReportGridForm()
                 GridView = LoadFormIntoTab(GetTabControlHost(GetTabControl(Me)), GridModel)
@@ -211,7 +211,7 @@ Namespace App.Forms3
             End If
         End Sub
 
-        Private Sub RebuildChart(ByVal sender As Object, ByVal e As System.EventArgs)
+        Private Sub RebuildChart(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripButton3.Click
             If Not ChartViewReady Then
                 ChartModel = New DataReports.DataReportForm()
                 ChartView = LoadFormIntoTab(GetTabControlHost(GetTabControl(Me)), ChartModel)
@@ -221,7 +221,7 @@ Namespace App.Forms3
             End If
         End Sub
 
-        Private Sub RebuildFooter(ByVal sender As Object, ByVal e As System.EventArgs)
+        Private Sub RebuildFooter(ByVal sender As Object, ByVal e As System.EventArgs) Handles ImageButton1.Selected
             If Not FooterViewReady Then
                 FooterModel = New App.Directions.MainForm()
                 FooterView = LoadFormIntoTab(GetTabControlHost(GetTabControl(Me)), FooterModel)
@@ -231,7 +231,7 @@ Namespace App.Forms3
             End If
         End Sub
 
-        Private Sub RebuildBody(ByVal sender As Object, ByVal e As System.EventArgs)
+        Private Sub RebuildBody(ByVal sender As Object, ByVal e As System.EventArgs) Handles ImageButton2.Selected
             If Not BodyViewReady Then
                 BodyModel = New Hardware.MainForm()
                 BodyView = LoadFormIntoTab(GetTabControlHost(GetTabControl(Me)), BodyModel)
@@ -241,7 +241,7 @@ Namespace App.Forms3
             End If
         End Sub
 
-        Private Sub RebuildSidebar(ByVal sender As Object, ByVal e As System.EventArgs)
+        Private Sub RebuildSidebar(ByVal sender As Object, ByVal e As System.EventArgs) Handles ImageButton3.Selected
             If Not SidebarViewReady Then
                 SidebarModel = New App.Search.MainForm()
                 SidebarView = LoadFormIntoTab(GetTabControlHost(GetTabControl(Me)), SidebarModel)
@@ -251,7 +251,7 @@ Namespace App.Forms3
             End If
         End Sub
 
-        Private Sub RebuildToolbar(ByVal sender As Object, ByVal e As System.EventArgs)
+        Private Sub RebuildToolbar(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripButton4.Click
             If Not ToolbarViewReady Then
                 ToolbarModel = New hx.ToolbarData()
                 ToolbarView = LoadFormIntoTab(GetTabControlHost(GetTabControl(Me)), ToolbarModel)

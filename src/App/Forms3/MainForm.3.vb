@@ -29,6 +29,13 @@ Namespace App.Forms3
             DirectCast(host, i.ContentTabControl.PageBinder).ShowPage(view)
         End Sub
 
+        ''' <summary>
+        ''' Hands a quote record to the add-inquiry screen.
+        ''' </summary>
+        Friend Shared Sub EditInquiry(ByVal target As Object, ByVal record As hr.BoardRecord)
+            DirectCast(target, Hardware.MainForm).ShowRecord(record)
+        End Sub
+
         Friend Shared Function GetTabPageData(ByVal e As Object) As Point()
             Return DirectCast(e, i.ContentTabControl.TabDrawEventArgs).Points
         End Function
