@@ -4,6 +4,39 @@ Namespace App.Forms2
     Partial Friend Class MainForm
         Inherits System.Windows.Forms.Form
 
+        Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
+        Friend WithEvents ToolStripButton1 As System.Windows.Forms.ToolStripButton
+        Friend WithEvents ToolStripButton2 As System.Windows.Forms.ToolStripButton
+        Friend WithEvents ToolStripButton3 As System.Windows.Forms.ToolStripButton
+        Friend WithEvents ToolStripButton4 As System.Windows.Forms.ToolStripButton
+        Friend WithEvents ToolStripButton5 As System.Windows.Forms.ToolStripButton
+        Friend WithEvents ToolStripLabel1 As System.Windows.Forms.ToolStripButton
+        Friend WithEvents ToolStripLabel2 As System.Windows.Forms.ToolStripButton
+        Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+        Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+        Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+        Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+        Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+        Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+        Friend WithEvents Panel3 As System.Windows.Forms.Panel
+        Friend WithEvents MyComboBox4 As Selectors.SearchComboBox
+        Friend WithEvents MyComboBox3 As Selectors.SearchComboBox
+        Friend WithEvents MyTextBox6 As Inputs.MenuTextBox
+        Friend WithEvents MyTextBox5 As Inputs.MenuTextBox
+        Friend WithEvents MyTextBox4 As Inputs.MenuTextBox
+        Friend WithEvents MyTextBox3 As Inputs.MenuTextBox
+        Friend WithEvents MyTextBox2 As Inputs.MenuTextBox
+        Friend WithEvents MyTextBox1 As Inputs.MenuTextBox
+        Friend WithEvents Label10 As System.Windows.Forms.Label
+        Friend WithEvents Label9 As System.Windows.Forms.Label
+        Friend WithEvents Label8 As System.Windows.Forms.Label
+        Friend WithEvents Label7 As System.Windows.Forms.Label
+        Friend WithEvents Label6 As System.Windows.Forms.Label
+        Friend WithEvents Label5 As System.Windows.Forms.Label
+        Friend WithEvents Label4 As System.Windows.Forms.Label
+        Friend WithEvents Label3 As System.Windows.Forms.Label
+        Friend WithEvents Label2 As System.Windows.Forms.Label
+        Friend WithEvents Label1 As System.Windows.Forms.Label
         Friend WithEvents MyComboBox2 As Selectors.SearchComboBox
         Friend WithEvents MyComboBox1 As Selectors.SearchComboBox
         Friend WithEvents BackgroundWorker1 As System.ComponentModel.BackgroundWorker
@@ -20,13 +53,11 @@ Namespace App.Forms2
         Friend WithEvents MyProgress1 As ProgressDemo.ProgressView
         Friend WithEvents DataGridView1 As System.Windows.Forms.DataGridView
 
-        Private Sub OnFormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs)
-            ' The form returned for the shared binding source is cast to App.Forms3.MainForm. If
-            ' it is some other form type, CType throws, so closing this window fails.
-            CType(GetBindingSourceForm(GetSharedBindingSource()), App.Forms3.MainForm).HeaderViewReady = False
+        Private Sub OnFormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+            My.Forms.App_Forms3_MainForm.HeaderViewReady = False
         End Sub
 
-        Private Sub OnFormLoad(sender As Object, e As System.EventArgs)
+        Private Sub OnFormLoad(sender As Object, e As System.EventArgs) Handles Me.Load, ToolStripButton5.Click
             ' Both worker flags are set before the start check, so a new run begins with them
             ' already in place.
             SetWorkerReportsProgress(GetFormState(Me), True)

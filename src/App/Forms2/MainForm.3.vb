@@ -10,7 +10,7 @@ Namespace App.Forms2
 Partial Friend Class MainForm
     Inherits Form
 
-    Private Sub HandleSearchClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub HandleSearchClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton2.Click
         Dim current As FormState = New FormState()
         current = CaptureState()
 
@@ -23,7 +23,7 @@ Partial Friend Class MainForm
                 ProcessTransformWith(manager.MySqlClient, aj.AppContext.UserConnectionArgs)
                 QueryCheckSourceFirst(manager)
 
-                If RunTsrRule(current.Title, current.Owner, current.Note, current.Label, current.Source, current.Description, QueryCheckSourceObject(manager)) Then
+                If DataAccess5.RunTsrRule(current.Title, current.Owner, current.Note, current.Label, current.Source, current.Description, QueryCheckSourceObject(manager)) Then
                     SetWorkerReportsProgress(GetFormState(Me), True)
                     SetWorkerSupportsCancellation(GetFormState(Me), True)
                     If Not IsWorkerBusy(GetFormState(Me)) Then
@@ -47,7 +47,7 @@ Partial Friend Class MainForm
         End If
     End Sub
 
-    Private Sub HandleRefreshClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub HandleRefreshClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripLabel2.Click
         Dim current As FormState = New FormState()
         current = CaptureState()
 
@@ -62,7 +62,7 @@ Partial Friend Class MainForm
         End If
     End Sub
 
-    Private Sub HandleNextClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub HandleNextClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton3.Click
         ApplyDefaults()
         BindToolStripItemEnabled(ReadToolStripLabel1(Me), True)
         BindToolStripItemEnabled(ReadToolStripLabel2(Me), True)
@@ -73,7 +73,7 @@ Partial Friend Class MainForm
         RestoreState(CType(State, FormState))
     End Sub
 
-    Private Sub HandleCancelClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub HandleCancelClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripLabel1.Click
         IsBusy = True
         ReverseDefaults()
         BindToolStripItemEnabled(ReadToolStripLabel1(Me), False)
@@ -84,7 +84,7 @@ Partial Friend Class MainForm
         RestoreState(New FormState())
     End Sub
 
-    Private Sub HandleSaveClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub HandleSaveClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton1.Click
         Dim manager As ConnectionManager = New ConnectionManager(fv.JobCatalog.JobMode.Orders)
         ProcessTransformWith(manager.MySqlClient, aj.AppContext.UserConnectionArgs)
         QueryCheckSourceFirst(manager)
@@ -99,10 +99,10 @@ Partial Friend Class MainForm
             If Trim(current.Title) = "" Or Trim(current.Owner) = "" Then
                 Dim missing As BorderlessForm = New BorderlessForm(StringTable.GetString(50456), StringTable.GetString(6344))
                 ShowFormDialog(missing)
-            ElseIf RunTsmRule(current.Title, current.Owner, current.Note, current.Label, current.Source, current.Description, QueryCheckSourceObject(manager)) Then
+            ElseIf DataAccess5.RunTsmRule(current.Title, current.Owner, current.Note, current.Label, current.Source, current.Description, QueryCheckSourceObject(manager)) Then
                 Dim exists As BorderlessForm = New BorderlessForm(StringTable.GetString(50482), StringTable.GetString(6344))
                 ShowFormDialog(exists)
-            ElseIf RunTspRule(current, QueryCheckSourceObject(manager)) Then
+            ElseIf DataAccess5.RunTspRule(current, QueryCheckSourceObject(manager)) Then
                 SetWorkerReportsProgress(GetFormState(Me), True)
                 SetWorkerSupportsCancellation(GetFormState(Me), True)
                 ' A reload starts only when the worker is idle, because a BackgroundWorker that is
@@ -131,7 +131,7 @@ Partial Friend Class MainForm
 
             ' The edit is checked against the snapshot in State, which holds the values as last
             ' loaded or saved.
-            If RunTsqRule(edited, CType(State, FormState).Title, CType(State, FormState).Owner, CType(State, FormState).Note, CType(State, FormState).Label, CType(State, FormState).Source, CType(State, FormState).Description, QueryCheckSourceObject(manager)) Then
+            If DataAccess5.RunTsqRule(edited, CType(State, FormState).Title, CType(State, FormState).Owner, CType(State, FormState).Note, CType(State, FormState).Label, CType(State, FormState).Source, CType(State, FormState).Description, QueryCheckSourceObject(manager)) Then
                 SetWorkerReportsProgress(GetFormState(Me), True)
                 SetWorkerSupportsCancellation(GetFormState(Me), True)
                 If Not IsWorkerBusy(GetFormState(Me)) Then
@@ -166,7 +166,7 @@ Partial Friend Class MainForm
         Ticks = GetDataRowCollectionCount(GetDataTableRows(table))
     End Sub
 
-    Private Sub RunQueryInBackground(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub RunQueryInBackground(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
         Dim manager As ConnectionManager = New ConnectionManager(fv.JobCatalog.JobMode.Orders)
         ProcessTransformWith(manager.MySqlClient, aj.AppContext.UserConnectionArgs)
         QueryCheckSourceFirst(manager)
@@ -181,12 +181,12 @@ Partial Friend Class MainForm
 
         ' DoWork runs on a worker thread, so the page result is handed to the form's thread
         ' through an invoke rather than bound here.
-        InvokeOnControl(Me, New EventHandler(AddressOf HandleTableRowChanged), New Object() {DataAccess5.GetPage(Mode, DelayMilliseconds, Offset, RetryCount, FilterText, QueryCheckSourceObject(manager))})
+        InvokeOnControl(Me, New EventHandler(AddressOf HandleDataTableChanged), New Object() {DataAccess5.GetPage(Mode, DelayMilliseconds, Offset, RetryCount, FilterText, QueryCheckSourceObject(manager)), EventArgs.Empty})
 
         QueryCheckSourceSecond(manager)
     End Sub
 
-    Private Sub OnQueryCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+    Private Sub OnQueryCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted, BackgroundWorker2.RunWorkerCompleted
         RefreshLog()
         Try
             SetTextBoxText(GetTextBox1(Me), Mode.ToString())
@@ -216,7 +216,7 @@ Partial Friend Class MainForm
         End Try
     End Sub
 
-    Private Sub OnRowsAdded(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewRowsAddedEventArgs)
+    Private Sub OnRowsAdded(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewRowsAddedEventArgs) Handles DataGridView1.RowsAdded
         ' Numbers every row header except the last one: with 5 rows, headers 1 to 4 are set. With
         ' fewer than two rows the loop does not run.
         For i As Integer = 0 To GetGridRowCount(GetGridRows(ReadDataGridView1(Me))) - 2
@@ -224,14 +224,14 @@ Partial Friend Class MainForm
         Next
     End Sub
 
-    Private Sub OnRowsRemoved(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewRowsRemovedEventArgs)
+    Private Sub OnRowsRemoved(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewRowsRemovedEventArgs) Handles DataGridView1.RowsRemoved
         ' Same numbering as OnRowsAdded, so the remaining rows are renumbered after a removal.
         For i As Integer = 0 To GetGridRowCount(GetGridRows(ReadDataGridView1(Me))) - 2
             SetCellValue(GetRowHeaderCell(GetGridRowAt(GetGridRows(ReadDataGridView1(Me)), i)), (i + 1).ToString())
         Next
     End Sub
 
-    Private Sub HandleVerifyClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub HandleVerifyClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DataGridView1.SelectionChanged
         Try
             ' Reading selected row 0 throws when nothing is selected, and the Catch then leaves
             ' the grid unchanged.

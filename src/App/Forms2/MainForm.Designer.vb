@@ -209,7 +209,7 @@ Partial Friend Class MainForm
         Me.MyComboBox4.FormattingEnabled = True
         Me.MyComboBox4.Location = New System.Drawing.Point(481, 44)
         Me.MyComboBox4.Name = StringTable.GetString(50026)
-        Me.MyComboBox4.SearchText = ""
+        Me.MyComboBox4.PromptText = ""
         Me.MyComboBox4.Size = New System.Drawing.Size(106, 20)
         Me.MyComboBox4.TabIndex = 43
         '
@@ -224,7 +224,7 @@ Partial Friend Class MainForm
         Me.MyComboBox3.FormattingEnabled = True
         Me.MyComboBox3.Location = New System.Drawing.Point(481, 14)
         Me.MyComboBox3.Name = StringTable.GetString(50052)
-        Me.MyComboBox3.SearchText = ""
+        Me.MyComboBox3.PromptText = ""
         Me.MyComboBox3.Size = New System.Drawing.Size(106, 20)
         Me.MyComboBox3.TabIndex = 42
         '
@@ -234,7 +234,7 @@ Partial Friend Class MainForm
         Me.MyComboBox2.FormattingEnabled = True
         Me.MyComboBox2.Location = New System.Drawing.Point(300, 44)
         Me.MyComboBox2.Name = StringTable.GetString(50078)
-        Me.MyComboBox2.SearchText = ""
+        Me.MyComboBox2.PromptText = ""
         Me.MyComboBox2.Size = New System.Drawing.Size(106, 20)
         Me.MyComboBox2.TabIndex = 41
         '
@@ -244,7 +244,7 @@ Partial Friend Class MainForm
         Me.MyComboBox1.FormattingEnabled = True
         Me.MyComboBox1.Location = New System.Drawing.Point(300, 14)
         Me.MyComboBox1.Name = StringTable.GetString(50104)
-        Me.MyComboBox1.SearchText = ""
+        Me.MyComboBox1.PromptText = ""
         Me.MyComboBox1.Size = New System.Drawing.Size(106, 20)
         Me.MyComboBox1.TabIndex = 40
         '
@@ -253,52 +253,52 @@ Partial Friend Class MainForm
         Me.MyTextBox6.Location = New System.Drawing.Point(675, 74)
         Me.MyTextBox6.MaxLength = 20
         Me.MyTextBox6.Name = StringTable.GetString(50130)
-        Me.MyTextBox6.PromptText = ""
-        Me.MyTextBox6.Required = True
+        Me.MyTextBox6.HintText = ""
+        Me.MyTextBox6.ShowCustomContextMenu = True
         Me.MyTextBox6.Size = New System.Drawing.Size(140, 21)
         Me.MyTextBox6.TabIndex = 39
-        Me.MyTextBox6.TextDataType = Inputs.MenuTextBox.TextDataType.Numeric
+        Me.MyTextBox6.DataType = Inputs.MenuTextBox.TextDataType.Money
         '
         'MyTextBox5
         '
         Me.MyTextBox5.Location = New System.Drawing.Point(675, 44)
         Me.MyTextBox5.MaxLength = 20
         Me.MyTextBox5.Name = StringTable.GetString(21452)
-        Me.MyTextBox5.PromptText = ""
-        Me.MyTextBox5.Required = True
+        Me.MyTextBox5.HintText = ""
+        Me.MyTextBox5.ShowCustomContextMenu = True
         Me.MyTextBox5.Size = New System.Drawing.Size(140, 21)
         Me.MyTextBox5.TabIndex = 38
-        Me.MyTextBox5.TextDataType = Inputs.MenuTextBox.TextDataType.Numeric
+        Me.MyTextBox5.DataType = Inputs.MenuTextBox.TextDataType.Money
         '
         'MyTextBox4
         '
         Me.MyTextBox4.Location = New System.Drawing.Point(675, 14)
         Me.MyTextBox4.MaxLength = 20
         Me.MyTextBox4.Name = StringTable.GetString(21366)
-        Me.MyTextBox4.PromptText = ""
-        Me.MyTextBox4.Required = True
+        Me.MyTextBox4.HintText = ""
+        Me.MyTextBox4.ShowCustomContextMenu = True
         Me.MyTextBox4.Size = New System.Drawing.Size(140, 21)
         Me.MyTextBox4.TabIndex = 37
-        Me.MyTextBox4.TextDataType = Inputs.MenuTextBox.TextDataType.Numeric
+        Me.MyTextBox4.DataType = Inputs.MenuTextBox.TextDataType.Money
         '
         'MyTextBox3
         '
         Me.MyTextBox3.Location = New System.Drawing.Point(70, 74)
         Me.MyTextBox3.MaxLength = 20
         Me.MyTextBox3.Name = StringTable.GetString(21322)
-        Me.MyTextBox3.PromptText = ""
-        Me.MyTextBox3.Required = True
+        Me.MyTextBox3.HintText = ""
+        Me.MyTextBox3.ShowCustomContextMenu = True
         Me.MyTextBox3.Size = New System.Drawing.Size(102, 21)
         Me.MyTextBox3.TabIndex = 36
-        Me.MyTextBox3.TextDataType = Inputs.MenuTextBox.TextDataType.Numeric
+        Me.MyTextBox3.DataType = Inputs.MenuTextBox.TextDataType.Money
         '
         'MyTextBox2
         '
         Me.MyTextBox2.Location = New System.Drawing.Point(70, 44)
         Me.MyTextBox2.MaxLength = 200
         Me.MyTextBox2.Name = StringTable.GetString(14560)
-        Me.MyTextBox2.PromptText = ""
-        Me.MyTextBox2.Required = True
+        Me.MyTextBox2.HintText = ""
+        Me.MyTextBox2.ShowCustomContextMenu = True
         Me.MyTextBox2.Size = New System.Drawing.Size(178, 21)
         Me.MyTextBox2.TabIndex = 35
         '
@@ -307,8 +307,8 @@ Partial Friend Class MainForm
         Me.MyTextBox1.Location = New System.Drawing.Point(70, 14)
         Me.MyTextBox1.MaxLength = 200
         Me.MyTextBox1.Name = StringTable.GetString(14334)
-        Me.MyTextBox1.PromptText = ""
-        Me.MyTextBox1.Required = True
+        Me.MyTextBox1.HintText = ""
+        Me.MyTextBox1.ShowCustomContextMenu = True
         Me.MyTextBox1.Size = New System.Drawing.Size(178, 21)
         Me.MyTextBox1.TabIndex = 34
         '
@@ -518,13 +518,13 @@ Partial Friend Class MainForm
         'MyProgress1
         '
         Me.MyProgress1.BackColor = System.Drawing.Color.FromArgb(252, 252, 252)
-        Me.MyProgress1.CurrentValue = 0.0!
-        Me.MyProgress1.Indeterminate = False
+        Me.MyProgress1.Percentage = 0.0!
+        Me.MyProgress1.ShowPercentage = False
         Me.MyProgress1.Location = New System.Drawing.Point(276, 92)
         Me.MyProgress1.Name = StringTable.GetString(50354)
-        Me.MyProgress1.Position = 0L
-        Me.MyProgress1.ProgressText = StringTable.GetString(50380)
-        Me.MyProgress1.ProgressTitle = Nothing
+        Me.MyProgress1.Duration = 0L
+        Me.MyProgress1.Caption = StringTable.GetString(50380)
+        Me.MyProgress1.StatusText = Nothing
         Me.MyProgress1.Size = New System.Drawing.Size(269, 81)
         Me.MyProgress1.TabIndex = 18
         Me.MyProgress1.Visible = False

@@ -12,10 +12,10 @@ Namespace App.Search
             Dim DataGridViewCellStyle2 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
             Dim DataGridViewCellStyle3 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
             Dim DataGridViewCellStyle4 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
-            Me.ToolTip4 = New System.Windows.Forms.ToolTip(Me._handle)
+            Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me._handle)
             Me.Label20 = New System.Windows.Forms.Label()
             Me.Label19 = New System.Windows.Forms.Label()
-            Me.BackgroundWorker = New System.ComponentModel.BackgroundWorker()
+            Me.BackgroundWorker1 = New System.ComponentModel.BackgroundWorker()
             Me.ToolStrip1 = New System.Windows.Forms.ToolStrip()
             Me.ToolStripLabel3 = New System.Windows.Forms.ToolStripLabel()
             Me.ToolStripLabel4 = New System.Windows.Forms.ToolStripLabel()
@@ -97,7 +97,7 @@ Namespace App.Search
             Me.Label20.Size = New System.Drawing.Size(20, 20)
             Me.Label20.TabIndex = 92
             Me.Label20.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-            Me.ToolTip4.SetToolTip(Me.Label20, Localization.StringTable.acbo(8498))
+            Me.ToolTip1.SetToolTip(Me.Label20, Localization.StringTable.acbo(8498))
             '
             'Label19
             '
@@ -111,7 +111,7 @@ Namespace App.Search
             Me.Label19.Size = New System.Drawing.Size(20, 20)
             Me.Label19.TabIndex = 91
             Me.Label19.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-            Me.ToolTip4.SetToolTip(Me.Label19, Localization.StringTable.acbo(8498))
+            Me.ToolTip1.SetToolTip(Me.Label19, Localization.StringTable.acbo(8498))
             '
             'ToolStrip1
             '
@@ -405,7 +405,7 @@ Namespace App.Search
             SetSgEnabledFlag(Me.MyTextBox10, True)
             Me.MyTextBox10.Size = New System.Drawing.Size(119, 21)
             Me.MyTextBox10.TabIndex = 90
-            SetSgMode(Me.MyTextBox10, Inputs.MenuTextBox.TextDataType.Number)
+            SetSgMode(Me.MyTextBox10, Inputs.MenuTextBox.TextDataType.Money)
             '
             'Label14
             '
@@ -425,7 +425,7 @@ Namespace App.Search
             SetSgEnabledFlag(Me.MyTextBox9, True)
             Me.MyTextBox9.Size = New System.Drawing.Size(119, 21)
             Me.MyTextBox9.TabIndex = 89
-            SetSgMode(Me.MyTextBox9, Inputs.MenuTextBox.TextDataType.Number)
+            SetSgMode(Me.MyTextBox9, Inputs.MenuTextBox.TextDataType.Money)
             '
             'Label13
             '
@@ -445,7 +445,7 @@ Namespace App.Search
             SetSgEnabledFlag(Me.MyTextBox8, True)
             Me.MyTextBox8.Size = New System.Drawing.Size(119, 21)
             Me.MyTextBox8.TabIndex = 88
-            SetSgMode(Me.MyTextBox8, Inputs.MenuTextBox.TextDataType.Number)
+            SetSgMode(Me.MyTextBox8, Inputs.MenuTextBox.TextDataType.Money)
             '
             'Label12
             '
@@ -465,7 +465,7 @@ Namespace App.Search
             SetSgEnabledFlag(Me.MyTextBox7, True)
             Me.MyTextBox7.Size = New System.Drawing.Size(119, 21)
             Me.MyTextBox7.TabIndex = 87
-            SetSgMode(Me.MyTextBox7, Inputs.MenuTextBox.TextDataType.Number)
+            SetSgMode(Me.MyTextBox7, Inputs.MenuTextBox.TextDataType.Money)
             '
             'Label11
             '
@@ -590,7 +590,7 @@ Namespace App.Search
             SetSgEnabledFlag(Me.MyTextBox6, True)
             Me.MyTextBox6.Size = New System.Drawing.Size(142, 21)
             Me.MyTextBox6.TabIndex = 85
-            SetSgMode(Me.MyTextBox6, Inputs.MenuTextBox.TextDataType.Number)
+            SetSgMode(Me.MyTextBox6, Inputs.MenuTextBox.TextDataType.Money)
             '
             'MyTextBox1
             '
@@ -601,7 +601,7 @@ Namespace App.Search
             SetSgEnabledFlag(Me.MyTextBox1, True)
             Me.MyTextBox1.Size = New System.Drawing.Size(142, 21)
             Me.MyTextBox1.TabIndex = 84
-            SetSgMode(Me.MyTextBox1, Inputs.MenuTextBox.TextDataType.Number)
+            SetSgMode(Me.MyTextBox1, Inputs.MenuTextBox.TextDataType.Money)
             '
             'MyTextBox3
             '
@@ -612,7 +612,7 @@ Namespace App.Search
             SetSgEnabledFlag(Me.MyTextBox3, True)
             Me.MyTextBox3.Size = New System.Drawing.Size(142, 21)
             Me.MyTextBox3.TabIndex = 83
-            SetSgMode(Me.MyTextBox3, Inputs.MenuTextBox.TextDataType.Number)
+            SetSgMode(Me.MyTextBox3, Inputs.MenuTextBox.TextDataType.Money)
             '
             'Label10
             '
@@ -653,7 +653,7 @@ Namespace App.Search
             SetSgEnabledFlag(Me.MyTextBox5, True)
             Me.MyTextBox5.Size = New System.Drawing.Size(173, 21)
             Me.MyTextBox5.TabIndex = 80
-            SetSgMode(Me.MyTextBox5, Inputs.MenuTextBox.TextDataType.Number)
+            SetSgMode(Me.MyTextBox5, Inputs.MenuTextBox.TextDataType.Money)
             '
             'Label5
             '

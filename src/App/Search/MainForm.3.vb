@@ -52,7 +52,7 @@ Namespace App.Search
             End Try
         End Sub
 
-        Private Sub OnRowsAdded(sender As Object, e As DataGridViewRowsAddedEventArgs)
+        Private Sub OnRowsAdded(sender As Object, e As DataGridViewRowsAddedEventArgs) Handles DataGridView1.RowsAdded
             ' Count - 2 leaves the last row without a number, so 4 rows are headed 1, 2, 3.
             ' OnRowsRemoved must number the rows the same way.
             Dim lastIndex As Integer = GetRowCollectionCount(GetGridRows(GetDataGridView1(Me))) - 2
@@ -62,7 +62,7 @@ Namespace App.Search
             Next
         End Sub
 
-        Private Sub OnRowsRemoved(sender As Object, e As DataGridViewRowsRemovedEventArgs)
+        Private Sub OnRowsRemoved(sender As Object, e As DataGridViewRowsRemovedEventArgs) Handles DataGridView1.RowsRemoved
             Dim lastIndex As Integer = GetRowCollectionCount(GetGridRows(GetDataGridView1(Me))) - 2
             For i As Integer = 0 To lastIndex
                 Dim number As Integer = i + 1
@@ -70,7 +70,7 @@ Namespace App.Search
             Next
         End Sub
 
-        Private Sub OnValidatingData(sender As Object, e As EventArgs)
+        Private Sub OnValidatingData(sender As Object, e As EventArgs) Handles DataGridView1.SelectionChanged
             Try
                 ' Only the first selected row is checked. If it is the last row, the selection is
                 ' cleared. With nothing selected, the lookup fails and is ignored.
@@ -82,7 +82,7 @@ Namespace App.Search
             End Try
         End Sub
 
-        Private Sub OnToolbarClick(sender As Object, e As EventArgs)
+        Private Sub OnToolbarClick(sender As Object, e As EventArgs) Handles ToolStripButton4.Click
             ' The worker flags are set before the busy check. A click while the worker is running
             ' does nothing, so it never starts twice.
             SetWorkerReportsProgress(GetDesignerState(Me), True)
@@ -232,7 +232,7 @@ Namespace App.Search
 
 #Region "点击事件"
 
-        Private Sub OnSaveClick(sender As Object, e As EventArgs)
+        Private Sub OnSaveClick(sender As Object, e As EventArgs) Handles ToolStripButton2.Click
             Dim record As TimestampRecord = New TimestampRecord
             record = BuildRecordFromControls()
 
@@ -251,9 +251,9 @@ Namespace App.Search
             ' The database is reached only after the user confirms.
             Dim connection As ConnectionManager = New ConnectionManager(fv.JobCatalog.JobMode.Query)
             ApplyItem(connection.MySqlClient, aj.AppContext.UserConnectionArgs)
-            Dim isReady As Boolean = IsReady(connection)
-            If isReady Then
-                Dim isMatch As Boolean = IsYhcMatch(record.Label, ReadDataValue(connection))
+            Dim opened As Boolean = IsReady(connection)
+            If opened Then
+                Dim isMatch As Boolean = App.Data4.DataAccess5.ExecuteCommand(record.Label, ReadDataValue(connection))
                 If isMatch Then
                     SetWorkerReportsProgress(GetDesignerState(Me), True)
                     SetWorkerSupportsCancellation(GetDesignerState(Me), True)
@@ -279,7 +279,7 @@ Namespace App.Search
             IsDataEnabled(connection)
         End Sub
 
-        Private Sub OnCancelClick(sender As Object, e As EventArgs)
+        Private Sub OnCancelClick(sender As Object, e As EventArgs) Handles ToolStripLabel2.Click
             Dim record As TimestampRecord = New TimestampRecord
             record = BuildRecordFromControls()
 
@@ -302,7 +302,7 @@ Namespace App.Search
 
 #End Region
 
-        Private Sub HandleFormShown(sender As Object, e As EventArgs)
+        Private Sub HandleFormShown(sender As Object, e As EventArgs) Handles ToolStripButton3.Click
             ' The form opens read-only. _cachedResults must be set before it is shown, because
             ' PopulateControls reads members of the record.
             ApplyControlStates()

@@ -19,7 +19,7 @@ Namespace App.Search
         ''' Puts the form into new-record mode: New and Edit are off, Save and the other button are
         ''' on, and the fields are blank.
         ''' </summary>
-        Private Sub ProcessRequest(sender As Object, e As EventArgs)
+        Private Sub ProcessRequest(sender As Object, e As EventArgs) Handles ToolStripLabel1.Click
             _isDirty = True
             ResetControlStates()
             ToolStripLabel1.Enabled = False
@@ -34,12 +34,12 @@ Namespace App.Search
             If opened Then
                 ' This text box is set only when the connection opens; otherwise it keeps its
                 ' previous value.
-                MyTextBox14.Text = ResolveYhd(ReadDataValue(conn))
+                MyTextBox14.Text = App.Data4.DataAccess5.GenerateUniqueCode(ReadDataValue(conn))
             End If
             IsDataEnabled(conn)
         End Sub
 
-        Private Sub OnSaveClick2(sender As Object, e As EventArgs)
+        Private Sub OnSaveClick2(sender As Object, e As EventArgs) Handles ToolStripButton1.Click
             Dim conn As New ConnectionManager(JobMode.MySql)
             ApplyItem(conn.MySqlClient, AppContext.UserConnectionArgs)
             Dim opened As Boolean = IsReady(conn)
@@ -60,12 +60,12 @@ Namespace App.Search
                     Else
                         ' The duplicate check comes before the insert, so an existing name is
                         ' refused without writing anything.
-                        Dim exists As Boolean = IsYgyMatch(record.Label, ReadDataValue(conn))
+                        Dim exists As Boolean = App.Data4.DataAccess5.HasRecords(record.Label, ReadDataValue(conn))
                         If exists Then
                             Dim existsPrompt As New BorderlessForm(StringTable.GetText(58700), StringTable.GetText(6344))
                             existsPrompt.ShowDialog()
                         Else
-                            Dim inserted As Boolean = IsYhaMatch(record, ReadDataValue(conn))
+                            Dim inserted As Boolean = App.Data4.DataAccess5.SaveRecord(record, ReadDataValue(conn))
                             If inserted Then
                                 ' The inserted record is cached and appended as a row before the
                                 ' form clears to a blank record.
@@ -93,7 +93,7 @@ Namespace App.Search
                     ' The old label is the lookup key, so a renamed record still finds its
                     ' original row. _cachedResults must hold a TimestampRecord, normally the one
                     ' picked from the grid, or this line throws.
-                    Dim updated As Boolean = IsYhbMatch(record, CType(_cachedResults, TimestampRecord).Label, ReadDataValue(conn))
+                    Dim updated As Boolean = App.Data4.DataAccess5.UpdateRecord(record, CType(_cachedResults, TimestampRecord).Label, ReadDataValue(conn))
                     If updated Then
                         ' The grid row is found by record.Sequence, so the row index must match
                         ' the picked row or another row gets overwritten.
@@ -118,7 +118,7 @@ Namespace App.Search
             IsDataEnabled(conn)
         End Sub
 
-        Private Sub OnCellMouseClick(sender As Object, e As MouseEventArgs)
+        Private Sub OnCellMouseClick(sender As Object, e As MouseEventArgs) Handles DataGridView1.CellMouseClick
             ' Any failure here, such as no current cell or an empty key cell, is dropped and the
             ' form stays as it was.
             Try
@@ -132,7 +132,7 @@ Namespace App.Search
                     Dim key As String = ""
                     ' Column 0 holds the label, and the label is the lookup key.
                     key = DataGridView1.Rows(CInt(rowIndex)).Cells(0).Value.ToString()
-                    record = CType(ResolveYgz(key, ReadDataValue(conn)), TimestampRecord)
+                    record = CType(App.Data4.DataAccess5.ReadRecord(key, ReadDataValue(conn)), TimestampRecord)
                     ' Saving the grid row index lets a later update write back to this same row.
                     record.Sequence = rowIndex
                     _cachedResults = record
@@ -229,7 +229,7 @@ Namespace App.Search
             ApplyItem(conn.MySqlClient, AppContext.UserConnectionArgs)
             Dim opened As Boolean = IsReady(conn)
             If opened Then
-                MyTextBox14.Text = ResolveYhd(ReadDataValue(conn))
+                MyTextBox14.Text = App.Data4.DataAccess5.GenerateUniqueCode(ReadDataValue(conn))
             End If
             IsDataEnabled(conn)
             ' Totals are recalculated after the prefilled fields and the fetched value are in
@@ -237,7 +237,7 @@ Namespace App.Search
             RecalculateTotals()
         End Sub
 
-        Private Sub LoadDefaultTitle(sender As Object, e As EventArgs)
+        Private Sub LoadDefaultTitle(sender As Object, e As EventArgs) Handles Label19.Click
             Dim viewer As New DataViewer.MainForm(MyTextBox11.Text)
             viewer.ShowDialog()
             ' The dialog is expected to leave its choice in the session Suffix. An empty value
@@ -248,7 +248,7 @@ Namespace App.Search
             End If
         End Sub
 
-        Private Sub LoadDefaultCaption(sender As Object, e As EventArgs)
+        Private Sub LoadDefaultCaption(sender As Object, e As EventArgs) Handles Label20.Click
             Dim viewer As New App.Views.MainForm(MyTextBox12.Text)
             viewer.ShowDialog()
             ' An empty FirstValue after the dialog closes keeps the current text.

@@ -2,11 +2,11 @@ Namespace App.Search
 Partial Class MainForm
     Inherits System.Windows.Forms.Form
 
-    Private Sub HandleFormClosing(sender As Object, e As FormClosingEventArgs)
-        CType(GetDeviceViewForm(GetSharedDeviceHost()), App.Forms3.MainForm).SidebarViewReady = False
+    Private Sub HandleFormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        My.Forms.App_Forms3_MainForm.SidebarViewReady = False
     End Sub
 
-    Private Sub HandleFormLoad(sender As Object, e As EventArgs)
+    Private Sub HandleFormLoad(sender As Object, e As EventArgs) Handles Me.Load
         ' Read the current value once, before either write below, so both set values come from the
         ' same start date.
         Dim startDate As DateTime = CDate(Format(CallByName(_lateBoundTarget, Localization.StringTable.GetString(42496), CallType.Get), Localization.StringTable.GetString(5832)))
@@ -17,7 +17,7 @@ Partial Class MainForm
         ApplyControlStates()
     End Sub
 
-    Private Sub HandleRefreshClick(sender As Object, e As EventArgs)
+    Private Sub HandleRefreshClick(sender As Object, e As EventArgs) Handles Label16.Click
         RecalculateTotals()
     End Sub
 
@@ -55,7 +55,7 @@ Partial Class MainForm
     ''' <summary>
     ''' Unlike RecalculateTotals, this keeps the entered total and works the rate back from it.
     ''' </summary>
-    Private Sub HandleKeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub HandleKeyDown(sender As Object, e As KeyEventArgs) Handles MyTextBox8.KeyUp
         If Val(MyTextBox7.Text) = 0 Then
             MyTextBox9.Text = Localization.StringTable.GetString(8756)
         Else
