@@ -271,6 +271,28 @@ Namespace App.Forms2
             StartWorkerAsync(GetInnerState(Me))
         End Sub
 
+        ''' <summary>
+        ''' A clicked row is read back by its six keys (the page's Title, Owner, Note, Label,
+        ''' Source and Description columns) into the fields and kept in State, the values that an
+        ''' update is keyed on. The filler row, whose cells are empty, reads nothing.
+        ''' </summary>
+        Private Sub HandleGridCellClick(ByVal sender As System.Object, ByVal e As DataGridViewCellMouseEventArgs) Handles DataGridView1.CellMouseClick
+            Dim manager As New DataAccess2.ConnectionManager(fv.JobCatalog.JobMode.Orders)
+            ProcessTransformWith(manager.MySqlClient, aj.AppContext.UserConnectionArgs)
+            If QueryCheckSourceFirst(manager) Then
+                Try
+                    Dim cells As Object = GetRowCells(GetGridRowAt(GetGridRows(ReadDataGridView1(Me)), GetCellRowIndex(GetCurrentCell(ReadDataGridView1(Me)))))
+                    Dim entry As Object = CallSharedHelper(ConvertToString(GetCellValue(GetCellAt(cells, 1))), ConvertToString(GetCellValue(GetCellAt(cells, 2))), ConvertToString(GetCellValue(GetCellAt(cells, 4))), ConvertToString(GetCellValue(GetCellAt(cells, 5))), ConvertToString(GetCellValue(GetCellAt(cells, 6))), ConvertToString(GetCellValue(GetCellAt(cells, 7))), QueryCheckSourceObject(manager))
+                    If CType(entry, App.State2.FormState).Title <> "" Then
+                        State = entry
+                        RestoreState(CType(State, App.State2.FormState))
+                    End If
+                Catch ex As Exception
+                End Try
+            End If
+            QueryCheckSourceSecond(manager)
+        End Sub
+
         Private Sub LoadPageInBackground(ByVal sender As System.Object, ByVal e As DoWorkEventArgs) Handles BackgroundWorker2.DoWork
             Dim manager As New DataAccess2.ConnectionManager(fv.JobCatalog.JobMode.Orders)
             ProcessTransformWith(manager.MySqlClient, aj.AppContext.UserConnectionArgs)

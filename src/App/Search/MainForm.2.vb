@@ -156,7 +156,7 @@ Namespace App.Search
                     condition = Localization.StringTable.GetString(58646) & condition
                 End If
                 Dim state As FormState = New FormState()
-                state = CType(Store.Data.DataAccess5.LookupRate(condition, ReadDataValue(db)), FormState)
+                state = CType(Store.Data.DataAccess5.FindEntry(condition, ReadDataValue(db)), FormState)
                 If state.Title <> "" Or state.Owner <> "" Then
                     MyTextBox3.Text = state.Weight
                     MyTextBox1.Text = state.Width

@@ -170,19 +170,18 @@ Namespace App.Search
             record.Label = GetTextBoxText(GetMyTextBox14(Me))
             record.Title = GetTextBoxText(GetMyTextBox2(Me))
             record.Notes = GetTextBoxText(GetMyTextBox4(Me))
-            ' CDbl uses the current culture. It throws on empty or non-numeric text, so every
-            ' numeric box must hold a number before a save.
-            record.Rate = CDbl(GetTextBoxText(GetMyTextBox5(Me)))
+            ' Val reads a blank or non-numeric box as 0, as the twin screens do.
+            record.Rate = Val(GetTextBoxText(GetMyTextBox5(Me)))
             record.Source = GetComboText(GetMyComboBox1(Me))
             record.Target = GetComboText(GetMyComboBox2(Me))
             record.Owner = GetComboText(GetMyComboBox3(Me))
             record.Region = GetComboText(GetMyComboBox4(Me))
             record.Author = GetTextBoxText(GetMyTextBox11(Me))
             record.Category = GetTextBoxText(GetMyTextBox12(Me))
-            record.Weight = CDbl(GetTextBoxText(GetMyTextBox3(Me)))
-            record.Offset = CDbl(GetTextBoxText(GetMyTextBox1(Me)))
-            record.Ratio = CDbl(GetTextBoxText(GetMyTextBox6(Me)))
-            record.Scale = CDbl(GetTextBoxText(GetMyTextBox7(Me)))
+            record.Weight = Val(GetTextBoxText(GetMyTextBox3(Me)))
+            record.Offset = Val(GetTextBoxText(GetMyTextBox1(Me)))
+            record.Ratio = Val(GetTextBoxText(GetMyTextBox6(Me)))
+            record.Scale = Val(GetTextBoxText(GetMyTextBox7(Me)))
 
             If GetRadioChecked(GetRadioButton1(Me)) Then
                 record.Kind = StringTable.acbo(53444)
@@ -192,9 +191,9 @@ Namespace App.Search
                 record.Kind = StringTable.acbo(27034)
             End If
 
-            record.Margin = CDbl(GetTextBoxText(GetMyTextBox8(Me)))
-            record.Padding = CDbl(GetTextBoxText(GetMyTextBox9(Me)))
-            record.Depth = CDbl(GetTextBoxText(GetMyTextBox10(Me)))
+            record.Margin = Val(GetTextBoxText(GetMyTextBox8(Me)))
+            record.Padding = Val(GetTextBoxText(GetMyTextBox9(Me)))
+            record.Depth = Val(GetTextBoxText(GetMyTextBox10(Me)))
             record.Comment = GetTextBoxText(GetMyTextBox13(Me))
 
             Return record
