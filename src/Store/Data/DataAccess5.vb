@@ -8,7 +8,7 @@ Namespace Store.Data
 ''' price lookups find a rate by the condition they build. Every method takes an open
 ''' MySqlConnection and leaves opening and closing it to the caller.
 ''' </summary>
-Friend Class DataAccess5
+Partial Friend Class DataAccess5
 
     Private Const Columns As String = "Number,Title,Owner,Rating,Note,Label,Source,Description,Weight,Width,Height"
     ' The table's alias is written out, so a condition that does not start with its keyword (where)
