@@ -302,8 +302,8 @@ Namespace App.Search
 #End Region
 
         Private Sub HandleFormShown(sender As Object, e As EventArgs) Handles ToolStripButton3.Click
-            ' The form opens read-only. _cachedResults must be set before it is shown, because
-            ' PopulateControls reads members of the record.
+            ' Cancel: the form goes back to read-only and shows the cached record again, so
+            ' _cachedResults must hold a record, because PopulateControls reads its members.
             ApplyControlStates()
             SetToolStripItemEnabled(GetToolStripLabel1(Me), True)
             SetToolStripItemEnabled(GetToolStripLabel2(Me), True)
