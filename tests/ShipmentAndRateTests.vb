@@ -1,0 +1,629 @@
+Imports System.Reflection
+Imports System.Threading
+Imports MySql.Data.MySqlClient
+
+' The add-shipment screen (App.Search.MainForm) and the rate-table screen (App.Forms2.MainForm),
+' driven through their own controls and handlers. The program's own connection string is hidden,
+' so the screens reach no database themselves: where a job needs one, the test runs the data
+' function that the screen calls with a connection that it opens (APP_TEST_DB), and hands the
+' result to the screen the way the screen's handler does.
+Public Class ShipmentAndRateTests
+    Implements IDisposable
+
+    Private ReadOnly _previousContext As SynchronizationContext = SynchronizationContext.Current
+    Private ReadOnly _forms As New List(Of Form)
+
+    Public Sub New()
+        ' Worker completions come back to this thread, as they do to the program's UI thread.
+        SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
+        aj.AppContext.CurrentTime = #5/10/2024 9:30:00 AM#
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each f As Form In _forms
+            f.Dispose()
+        Next
+        SynchronizationContext.SetSynchronizationContext(_previousContext)
+    End Sub
+
+    Private Function NewShipment() As App.Search.MainForm
+        Dim f As New App.Search.MainForm()
+        _forms.Add(f)
+        Return f
+    End Function
+
+    Private Shared Function Open() As MySqlConnection
+        Dim conn As New MySqlConnection(Environment.GetEnvironmentVariable("APP_TEST_DB"))
+        conn.Open()
+        Return conn
+    End Function
+
+    Private Shared Sub Run(ByVal conn As MySqlConnection, ByVal sql As String, ParamArray values() As Object)
+        Dim cmd As New MySqlCommand(sql, conn)
+        For i As Integer = 0 To values.Length - 1
+            cmd.Parameters.AddWithValue("@p" & i, values(i))
+        Next
+        cmd.ExecuteNonQuery()
+    End Sub
+
+    Private Shared Function Exec(ByVal target As Object, ByVal name As String, ParamArray args() As Object) As Object
+        Return target.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, args)
+    End Function
+
+    Private Shared Function GetField(ByVal target As Object, ByVal name As String) As Object
+        Return target.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(target)
+    End Function
+
+    Private Shared Sub SetField(ByVal target As Object, ByVal name As String, ByVal value As Object)
+        target.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(target, value)
+    End Sub
+
+    ' A key typed into a box: the box raises KeyUp as it does after the text has changed.
+    Private Shared Sub Enter(ByVal box As TextBox, ByVal text As String)
+        box.Text = text
+        GetType(Control).GetMethod("OnKeyUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(box, New Object() {New KeyEventArgs(Keys.D0)})
+    End Sub
+
+    ' A click on a control of a form that is not shown (PerformClick needs a shown button).
+    Private Shared Sub Click(ByVal target As Control)
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, New Object() {EventArgs.Empty})
+    End Sub
+
+    Private Shared Function Picker(ByVal value As Date) As DateTimePicker
+        Dim p As New DateTimePicker()
+        p.Value = value
+        Return p
+    End Function
+
+    Private Shared Sub Pump(ByVal done As Func(Of Boolean), Optional ByVal timeoutMs As Integer = 10000)
+        Dim watch As Stopwatch = Stopwatch.StartNew()
+        While Not done() AndAlso watch.ElapsedMilliseconds < timeoutMs
+            Application.DoEvents()
+            Thread.Sleep(10)
+        End While
+    End Sub
+
+    ' Does what a user does in the modal dialog of the given type as soon as it is open.
+    Private Shared Function WhenOpen(Of T As Form)(ByVal act As Action(Of T), ByVal seen As List(Of T)) As Windows.Forms.Timer
+        Dim closer As New Windows.Forms.Timer()
+        closer.Interval = 50
+        AddHandler closer.Tick, Sub()
+                                    For Each open As T In Application.OpenForms.OfType(Of T)().ToList()
+                                        seen.Add(open)
+                                        act(open)
+                                    Next
+                                End Sub
+        closer.Start()
+        Return closer
+    End Function
+
+    Private Shared Function Answer(Of T As Form)(ByVal result As DialogResult, ByVal seen As List(Of T)) As Windows.Forms.Timer
+        Return WhenOpen(Of T)(Sub(open) open.DialogResult = result, seen)
+    End Function
+
+    Private Shared Function Locked(ByVal f As App.Search.MainForm) As Boolean()
+        Return {f.MyTextBox2.ReadOnly, f.MyTextBox8.ReadOnly, f.MyTextBox14.ReadOnly, Not f.MyComboBox1.Enabled, Not f.lblSearch.Enabled, Not f.Label19.Enabled}
+    End Function
+
+    ' ----- App.Search.MainForm: the calculator -----
+
+    <Fact>
+    Public Sub ShipmentCalculatorTotalsWeightTimesCountTimesTheCheckedRate()
+        Dim f = NewShipment()
+        f.MyTextBox3.Text = "1.5"
+        f.MyTextBox1.Text = "7"
+        f.MyTextBox6.Text = "10"
+        Enter(f.MyTextBox5, "2")
+        Enter(f.MyTextBox7, "3")
+        Assert.Equal({"9", "3", "4.5"}, {f.MyTextBox8.Text, f.MyTextBox9.Text, f.MyTextBox10.Text})
+
+        ' The radio buttons pick the rate: the second box, then the third.
+        f.RadioButton2.Checked = True
+        Assert.Equal("42", f.MyTextBox8.Text)
+        f.RadioButton3.Checked = True
+        Assert.Equal("60", f.MyTextBox8.Text)
+        Enter(f.MyTextBox6, "0.25")
+        Assert.Equal("1.5", f.MyTextBox8.Text)
+    End Sub
+
+    <Fact>
+    Public Sub ShipmentCalculatorWorksBackFromTheTotalOrAPerUnitFigureToTheRate()
+        Dim f = NewShipment()
+        f.MyTextBox5.Text = "2"
+        f.MyTextBox7.Text = "3"
+        ' From the total: per piece, per weight unit and the checked rate.
+        Enter(f.MyTextBox8, "12")
+        Assert.Equal({"4", "6", "2"}, {f.MyTextBox9.Text, f.MyTextBox10.Text, f.MyTextBox3.Text})
+        ' From the per-piece figure (count x figure), and from the per-weight figure.
+        f.RadioButton2.Checked = True
+        Enter(f.MyTextBox9, "5")
+        Assert.Equal({"15", "7.5", "2.5"}, {f.MyTextBox8.Text, f.MyTextBox10.Text, f.MyTextBox1.Text})
+        Enter(f.MyTextBox10, "4")
+        Assert.Equal({"8", "2.6667", "1.3333"}, {f.MyTextBox8.Text, f.MyTextBox9.Text, f.MyTextBox1.Text})
+    End Sub
+
+    <Fact>
+    Public Sub ShipmentCalculatorShowsNoFigureForAZeroDivisorAndTakesBlankBoxesAsZero()
+        Dim f = NewShipment()
+        f.MyTextBox3.Text = "4"
+        Enter(f.MyTextBox5, "")
+        Enter(f.MyTextBox7, "")
+        Assert.Equal({"0", "", ""}, {f.MyTextBox8.Text, f.MyTextBox9.Text, f.MyTextBox10.Text})
+        ' A total over a zero count leaves the rate as it was.
+        Enter(f.MyTextBox8, "10")
+        Assert.Equal("4", f.MyTextBox3.Text)
+        ' Blank per-unit boxes with a blank count or weight change nothing.
+        Enter(f.MyTextBox9, "")
+        Enter(f.MyTextBox10, "")
+        Assert.Equal("10", f.MyTextBox8.Text)
+    End Sub
+
+    ' ----- App.Search.MainForm: the ledger jobs -----
+
+    ' A shipment as the screen's fields hold it.
+    Private Shared Sub Fill(ByVal f As App.Search.MainForm, ByVal code As String, ByVal supplier As String)
+        f.MyTextBox14.Text = code
+        f.MyTextBox2.Text = supplier
+        f.MyTextBox4.Text = "acct"
+        f.MyTextBox5.Text = "2"
+        f.MyComboBox1.Text = "s1"
+        f.MyComboBox2.Text = "s2"
+        f.MyComboBox3.Text = "s3"
+        f.MyComboBox4.Text = "s4"
+        f.MyTextBox11.Text = "a"
+        f.MyTextBox12.Text = "c"
+        f.MyTextBox3.Text = "1.5"
+        f.MyTextBox1.Text = "0"
+        f.MyTextBox6.Text = "0"
+        f.MyTextBox7.Text = "3"
+        f.MyTextBox8.Text = "9"
+        f.MyTextBox9.Text = "3"
+        f.MyTextBox10.Text = "4.5"
+        f.MyTextBox13.Text = "note"
+    End Sub
+
+    <Fact>
+    Public Sub ShipmentNewUnlocksTheFieldsBlanksThemAndTheCodeIsTheDaysFirstFreeSerial()
+        Dim f = NewShipment()
+        Exec(f, "ApplyControlStates")
+        Fill(f, "X", "S")
+        f.ToolStripLabel1.PerformClick()
+        Assert.All(Locked(f), Sub(isLocked) Assert.False(isLocked))
+        Assert.Equal({False, False, False, True, True}, {f.ToolStripLabel1.Enabled, f.ToolStripLabel2.Enabled, f.ToolStripButton2.Enabled, f.ToolStripButton1.Enabled, f.ToolStripButton3.Enabled})
+        Assert.Equal({"", "0", ""}, {f.MyTextBox2.Text, f.MyTextBox8.Text, f.MyComboBox1.Text})
+        Assert.True(CBool(GetField(f, "_isDirty")))
+
+        ' The new code the screen then asks for: "B", today, and the first serial not taken.
+        Using conn = Open()
+            Assert.Equal("B" & Format(Now, "yyyyMMdd") & "0001", App.Data4.DataAccess5.GenerateUniqueCode(conn))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ShipmentListByDateRangeFillsTheGridAndAPickedRowFillsTheLockedForm()
+        Using conn = Open()
+            Run(conn, "delete from 支出流水 where 日期 between '2004-02-01' and '2004-02-29 23:59:59'")
+            Dim f = NewShipment()
+            Fill(f, "E-1", "SUPA")
+            Dim record As Timing.TimestampRecord = CType(Exec(f, "BuildRecordFromControls"), Timing.TimestampRecord)
+            record.Timestamp = #2/3/2004 8:00:00 AM#
+            Assert.True(App.Data4.DataAccess5.SaveRecord(record, conn))
+            Dim id As Long = CLng(New MySqlCommand("select LAST_INSERT_ID()", conn).ExecuteScalar())
+            Run(conn, "insert ignore into Account(id, AccountName, BankID) values (@p0, 'acct', null)", id)
+
+            ' The worker's table, handed to the form as its Invoke does, with both arguments.
+            ' Refresh runs the screen's list worker; with the hidden login it finds no
+            ' connection and lists nothing.
+            Dim shown = NewShipment()
+            Assert.NotEqual(IntPtr.Zero, shown.Handle)
+            shown.ToolStripButton4.PerformClick()
+            Assert.True(shown.BackgroundWorker1.IsBusy)
+            Pump(Function() Not shown.BackgroundWorker1.IsBusy)
+            Assert.True(CBool(GetField(shown, "_isDirty2")))
+            Dim table As DataTable = App.Data4.DataAccess5.BuildDateRangeTable(Picker(#2/1/2004#), Picker(#2/29/2004#), conn)
+            shown.Invoke(New EventHandler(Sub(s, e) Exec(shown, "OnTableRowChanged", s, e)), New Object() {table, EventArgs.Empty})
+            Assert.Equal(1, shown.DataGridView1.Rows.Count)
+
+            ' The picked row's first cell is the key that the record is read by.
+            Dim key As String = shown.DataGridView1.Rows(0).Cells(0).Value.ToString()
+            Dim picked As Timing.TimestampRecord = App.Data4.DataAccess5.ReadRecord(key, conn)
+            Exec(shown, "PopulateControls", picked)
+            Exec(shown, "ApplyControlStates")
+            Assert.Equal({"E-1", "SUPA", "acct", "2", "s1", "9", "note"}, {shown.MyTextBox14.Text, shown.MyTextBox2.Text, shown.MyTextBox4.Text, shown.MyTextBox5.Text, shown.MyComboBox1.Text, shown.MyTextBox8.Text, shown.MyTextBox13.Text})
+            Assert.All(Locked(shown), Sub(isLocked) Assert.True(isLocked))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ShipmentSaveInsertsAfterTheExistsCheckAddsTheGridRowAndUpdatesByKey()
+        Using conn = Open()
+            Dim f = NewShipment()
+            Exec(f, "WriteColumnHeaders")
+            Fill(f, "E-2", "SUPB")
+            Dim record As Timing.TimestampRecord = CType(Exec(f, "BuildRecordFromControls"), Timing.TimestampRecord)
+            Assert.Equal(#5/10/2024 9:30:00 AM#, record.Timestamp)
+            Assert.Equal(4.5, record.Depth)
+            Assert.True(App.Data4.DataAccess5.SaveRecord(record, conn))
+            Dim id As Long = CLng(New MySqlCommand("select LAST_INSERT_ID()", conn).ExecuteScalar())
+            Assert.True(App.Data4.DataAccess5.HasRecords(id, conn))
+
+            ' The saved record joins the grid: label first in the screen's own columns ...
+            Exec(f, "AppendRecordRow", record)
+            Assert.Equal({"E-2", "SUPB"}, {CStr(f.DataGridView1.Rows(0).Cells(0).Value), CStr(f.DataGridView1.Rows(0).Cells(2).Value)})
+            ' ... and in the order ReadRecord takes the columns once a range is listed.
+            Dim listed As DataTable = App.Data4.DataAccess5.BuildDateRangeTable(Picker(#5/10/2024#), Picker(#5/10/2024#), conn)
+            Exec(f, "OnTableRowChanged", listed, EventArgs.Empty)
+            Dim before As Integer = listed.Rows.Count
+            Exec(f, "AppendRecordRow", record)
+            Assert.Equal(before + 1, f.DataGridView1.Rows.Count)
+            Assert.Equal({"E-2", "SUPB"}, {CStr(listed.Rows(before)("酒店编号")), CStr(listed.Rows(before)("供应商ID"))})
+
+            ' Update: the edited fields go back over the row with that key.
+            f.MyTextBox2.Text = "SUPC"
+            Dim edited As Timing.TimestampRecord = CType(Exec(f, "BuildRecordFromControls"), Timing.TimestampRecord)
+            Assert.True(App.Data4.DataAccess5.UpdateRecord(edited, id, conn))
+            Assert.Equal("SUPC", App.Data4.DataAccess5.ReadRecord(id, conn).Title)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ShipmentEditUnlocksAPickedRecordAndCancelRestoresIt()
+        Dim f = NewShipment()
+        Fill(f, "E-3", "SUPD")
+        Dim picked As Timing.TimestampRecord = CType(Exec(f, "BuildRecordFromControls"), Timing.TimestampRecord)
+        SetField(f, "_cachedResults", picked)
+        Exec(f, "ApplyControlStates")
+
+        f.ToolStripLabel2.PerformClick()
+        Assert.All(Locked(f), Sub(isLocked) Assert.False(isLocked))
+        Assert.Equal({False, True, True}, {f.ToolStripLabel1.Enabled, f.ToolStripButton1.Enabled, f.ToolStripButton3.Enabled})
+        Assert.False(CBool(GetField(f, "_isDirty")))
+
+        f.MyTextBox2.Text = "changed"
+        f.MyTextBox8.Text = "1"
+        f.ToolStripButton3.PerformClick()
+        Assert.Equal({"SUPD", "9"}, {f.MyTextBox2.Text, f.MyTextBox8.Text})
+        Assert.All(Locked(f), Sub(isLocked) Assert.True(isLocked))
+        Assert.Equal({True, True, False, False}, {f.ToolStripLabel1.Enabled, f.ToolStripLabel2.Enabled, f.ToolStripButton1.Enabled, f.ToolStripButton3.Enabled})
+    End Sub
+
+    <Fact>
+    Public Sub ShipmentEditAndTheRecordActionNeedAnEntryCode()
+        Dim f = NewShipment()
+        Exec(f, "ApplyControlStates")
+        Dim seen As New List(Of ExitConfirmation.ConfirmationDialog)
+        Dim closer = Answer(DialogResult.No, seen)
+        Try
+            ' With no code in the form, neither does anything.
+            f.ToolStripLabel2.PerformClick()
+            f.ToolStripButton2.PerformClick()
+            Assert.True(f.MyTextBox2.ReadOnly)
+            Assert.Empty(seen)
+
+            ' With one, the action asks first; a No leaves the form as it was.
+            Fill(f, "E-4", "SUPE")
+            f.ToolStripButton2.PerformClick()
+            Assert.Single(seen)
+            Assert.Equal("E-4", f.MyTextBox14.Text)
+        Finally
+            closer.Stop()
+        End Try
+    End Sub
+
+    ' ----- App.Search.MainForm: the grid rules -----
+
+    <Fact>
+    Public Sub ShipmentGridNumbersEveryRowButTheFillerAndNeverKeepsTheFillerSelected()
+        Dim f = NewShipment()
+        Assert.NotEqual(IntPtr.Zero, f.Handle)
+        Exec(f, "WriteColumnHeaders")
+        For i As Integer = 1 To 4
+            f.DataGridView1.Rows.Add("r" & i)
+        Next
+        Assert.Equal({"1", "2", "3", Nothing}, f.DataGridView1.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.HeaderCell.Value)).ToArray())
+        f.DataGridView1.Rows.RemoveAt(0)
+        Assert.Equal({"1", "2", Nothing}, f.DataGridView1.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.HeaderCell.Value)).ToArray())
+
+        f.DataGridView1.Rows(1).Selected = True
+        Assert.Equal(1, f.DataGridView1.SelectedRows.Count)
+        f.DataGridView1.Rows(2).Selected = True
+        Assert.Equal(0, f.DataGridView1.SelectedRows.Count)
+    End Sub
+
+    ' ----- App.Search.MainForm: the rate lookup and the pickers -----
+
+    <Fact>
+    Public Sub ShipmentRatePickerFillsRouteCustomerAndWeightFromThePick()
+        Dim f = NewShipment()
+        Dim pick As New App.State2.FormState()
+        pick.Title = "zz6-route"
+        pick.Owner = "zz6-client"
+        pick.Rating = 2.5
+        aj.AppContext.CurrentState = pick
+        Dim seen As New List(Of hb.DialogForm)
+        Dim closer = Answer(DialogResult.Cancel, seen)
+        Try
+            ' Closed without a pick, the fields stay; picked, they take the rate's values.
+            f.ToolStripButton5.PerformClick()
+            Assert.Equal({"", ""}, {f.MyTextBox2.Text, f.MyTextBox5.Text})
+            closer.Stop()
+            closer = Answer(DialogResult.OK, seen)
+            f.ToolStripButton5.PerformClick()
+            Assert.Equal(2, seen.Count)
+            Assert.Equal({"zz6-route", "zz6-client", "2.5"}, {f.MyTextBox2.Text, f.MyTextBox4.Text, f.MyTextBox5.Text})
+        Finally
+            closer.Stop()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ShipmentRateLookupFindsTheFirstRateTheConditionPicks()
+        ' The screen builds its condition from hidden fragments; the lookup it calls takes the
+        ' condition tail as written here.
+        Using conn = Open()
+            Run(conn, "delete from rate where Owner='zz6-find'")
+            Run(conn, "insert into rate(Title, Owner, Rating, Weight, Width, Height) values ('A', 'zz6-find', 1, 11, 12, 13), ('B', 'zz6-find', 2, 21, 22, 23)")
+            Dim found As App.State2.FormState = Store.Data.DataAccess5.FindEntry("where Owner='zz6-find' and Title='B'", conn)
+            Assert.Equal({21.0, 22.0, 23.0}, {found.Weight, found.Width, found.Height})
+            Assert.Equal("", Store.Data.DataAccess5.FindEntry("where Owner='zz6-none'", conn).Title)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ShipmentPickersFillSupplierAndAccountFromTheirPick()
+        Dim f = NewShipment()
+        f.MyTextBox11.Text = "kept"
+        Dim session As New App.Models2.SessionState()
+        session.Suffix = "zz6-supplier"
+        Dim config As New App.Records.ConfigRecord()
+        config.FirstValue = "zz6-account"
+        Dim lookups As New List(Of DataViewer.MainForm)
+        Dim products As New List(Of App.Views.MainForm)
+        ' Closed without a pick, the lookup leaves the text as it was.
+        Dim closer = WhenOpen(Of DataViewer.MainForm)(Sub(open) open.Close(), lookups)
+        Click(f.Label19)
+        closer.Stop()
+        Assert.Equal("kept", f.MyTextBox11.Text)
+        ' A pick is what each picker leaves in aj.AppContext as it closes.
+        closer = WhenOpen(Of DataViewer.MainForm)(Sub(open)
+                                                      aj.AppContext.CurrentSession = session
+                                                      open.Close()
+                                                  End Sub, lookups)
+        Dim closeProduct = WhenOpen(Of App.Views.MainForm)(Sub(open)
+                                                               aj.AppContext.CurrentConfig = config
+                                                               open.Close()
+                                                           End Sub, products)
+        Try
+            Click(f.Label19)
+            Click(f.Label20)
+        Finally
+            closer.Stop()
+            closeProduct.Stop()
+        End Try
+        Assert.Equal(2, lookups.Count)
+        Assert.Single(products)
+        Assert.Equal({"zz6-supplier", "zz6-account"}, {f.MyTextBox11.Text, f.MyTextBox12.Text})
+    End Sub
+
+    ' ----- App.Forms2.MainForm: the rate table -----
+
+    Private Function NewRates() As App.Forms2.MainForm
+        Dim f As New App.Forms2.MainForm()
+        _forms.Add(f)
+        Return f
+    End Function
+
+    Private Shared Function Rate(ByVal title As String, ByVal owner As String, ByVal note As String) As App.State2.FormState
+        Dim r As New App.State2.FormState()
+        r.Title = title
+        r.Owner = owner
+        r.Rating = 1.5
+        r.Note = note
+        r.Label = "l"
+        r.Source = "s"
+        r.Description = "d"
+        r.Weight = 3
+        r.Width = 4
+        r.Height = 5
+        Return r
+    End Function
+
+    Private Shared Function RateLocked(ByVal f As App.Forms2.MainForm) As Boolean()
+        Return {f.MyTextBox1.ReadOnly, f.MyTextBox6.ReadOnly, Not f.MyComboBox1.Enabled, Not f.MyComboBox4.Enabled}
+    End Function
+
+    Private Shared Function RateToolbar(ByVal f As App.Forms2.MainForm) As Boolean()
+        Return {f.ToolStripLabel1.Enabled, f.ToolStripLabel2.Enabled, f.ToolStripButton2.Enabled, f.ToolStripButton1.Enabled, f.ToolStripButton3.Enabled}
+    End Function
+
+    <Fact>
+    Public Sub RatePageIsListedWithItsPageAndPageCount()
+        Using conn = Open()
+            Run(conn, "delete from rate where Owner='zz6-page'")
+            For i As Integer = 1 To 5
+                Run(conn, "insert into rate(Title, Owner) values (@p0, 'zz6-page')", "r" & i)
+            Next
+            ' Page 3 of 2-row pages: the fifth row alone.
+            Dim page As Integer = 3, size As Integer = 2, pages As Integer = 0, rows As Integer = 0
+            Dim table As DataTable = Store.Data.DataAccess5.GetPage(page, size, pages, rows, "where Owner='zz6-page'", conn)
+
+            Dim f = NewRates()
+            Assert.NotEqual(IntPtr.Zero, f.Handle)
+            SetField(f, "Mode", page)
+            SetField(f, "Offset", pages)
+            f.Invoke(New EventHandler(Sub(s, e) Exec(f, "HandleDataTableChanged", s, e)), New Object() {table, EventArgs.Empty})
+            Exec(f, "OnQueryCompleted", f, Nothing)
+            Assert.Equal({"r5"}, f.DataGridView1.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(1).Value)).ToArray())
+            Assert.Equal({"3", "3"}, {f.TextBox1.Text, f.Label12.Text})
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RatePagerButtonsFollowThePageAndThePageCount()
+        Dim f = NewRates()
+        Dim states = Function(mode As Integer, pages As Integer, rows As Long) As Boolean()
+                         SetField(f, "Mode", mode)
+                         SetField(f, "Offset", pages)
+                         SetField(f, "Ticks", rows)
+                         Exec(f, "OnQueryCompleted", f, Nothing)
+                         Return {f.Button1.Enabled, f.Button2.Enabled, f.Button3.Enabled}
+                     End Function
+        Assert.Equal({False, False, False}, states(1, 0, 0))
+        Assert.Equal({False, False, False}, states(1, 1, 10))
+        Assert.Equal({False, True, True}, states(1, 3, 10))
+        Assert.Equal({True, True, True}, states(2, 3, 10))
+        Assert.Equal({True, True, False}, states(3, 3, 10))
+    End Sub
+
+    <Fact>
+    Public Sub RatePagerLoadsOnlyPagesWithinOneToThePageCount()
+        Dim f = NewRates()
+        Assert.NotEqual(IntPtr.Zero, f.Handle)
+        SetField(f, "Offset", 3)
+        Dim asks = Function(button As Button, mode As Integer, typed As String) As Boolean
+                       SetField(f, "Mode", mode)
+                       SetField(f, "Ticks", 10L)
+                       Exec(f, "OnQueryCompleted", f, Nothing)
+                       f.TextBox1.Text = typed
+                       Click(button)
+                       Dim started As Boolean = f.BackgroundWorker2.IsBusy
+                       Pump(Function() Not f.BackgroundWorker2.IsBusy)
+                       SetField(f, "Offset", 3)
+                       Return started
+                   End Function
+        ' Back from the first page, forward from the last, or to a page out of range or not a
+        ' number: nothing is loaded.
+        Assert.False(asks(f.Button1, 1, ""))
+        Assert.False(asks(f.Button3, 3, ""))
+        Assert.False(asks(f.Button2, 1, "4"))
+        Assert.False(asks(f.Button2, 2, "0"))
+        Assert.False(asks(f.Button2, 2, "x"))
+        Assert.True(asks(f.Button1, 2, ""))
+        Assert.True(asks(f.Button3, 2, ""))
+        Assert.True(asks(f.Button2, 1, "3"))
+    End Sub
+
+    <Fact>
+    Public Sub RateNewUnlocksBlankFieldsAndCancelRestoresTheLockedEntry()
+        Dim f = NewRates()
+        Exec(f, "ApplyDefaults")
+        SetField(f, "State", Rate("zz6-kept", "o", ""))
+        Exec(f, "RestoreState", GetField(f, "State"))
+
+        f.ToolStripLabel1.PerformClick()
+        Assert.All(RateLocked(f), Sub(isLocked) Assert.False(isLocked))
+        Assert.Equal({False, False, False, True, True}, RateToolbar(f))
+        Assert.Equal({"", "0"}, {f.MyTextBox1.Text, f.MyTextBox3.Text})
+
+        f.MyTextBox1.Text = "typed"
+        f.ToolStripButton3.PerformClick()
+        Assert.All(RateLocked(f), Sub(isLocked) Assert.True(isLocked))
+        Assert.Equal({True, True, True, False, False}, RateToolbar(f))
+        Assert.Equal({"zz6-kept", "1.5"}, {f.MyTextBox1.Text, f.MyTextBox3.Text})
+    End Sub
+
+    <Fact>
+    Public Sub RateSaveNeedsRouteAndCustomerBeforeTheDatabase()
+        Dim f = NewRates()
+        f.ToolStripLabel1.PerformClick()
+        f.MyTextBox2.Text = "customer only"
+        Dim seen As New List(Of App.TitleBar.BorderlessForm)
+        Dim closer = Answer(DialogResult.OK, seen)
+        Try
+            f.ToolStripButton1.PerformClick()
+        Finally
+            closer.Stop()
+        End Try
+        Assert.Single(seen)
+        Assert.False(f.MyTextBox1.ReadOnly)
+    End Sub
+
+    <Fact>
+    Public Sub RateInsertIsRefusedWhenTheKeysExist()
+        Using conn = Open()
+            Run(conn, "delete from rate where Owner='zz6-ins'")
+            Dim f = NewRates()
+            f.ToolStripLabel1.PerformClick()
+            Exec(f, "RestoreState", Rate("zz6-a", "zz6-ins", "n"))
+            Dim entry As App.State2.FormState = CType(Exec(f, "CaptureState"), App.State2.FormState)
+            ' The screen's order: the exists check, then the insert.
+            Assert.False(Store.Data.DataAccess5.RunTsmRule(entry.Title, entry.Owner, entry.Note, entry.Label, entry.Source, entry.Description, conn))
+            Assert.True(Store.Data.DataAccess5.RunTspRule(entry, conn))
+            Assert.True(Store.Data.DataAccess5.RunTsmRule(entry.Title, entry.Owner, entry.Note, entry.Label, entry.Source, entry.Description, conn))
+            ' Another key value is another rate.
+            Assert.False(Store.Data.DataAccess5.RunTsmRule(entry.Title, entry.Owner, "other", entry.Label, entry.Source, entry.Description, conn))
+            Dim saved As App.State2.FormState = Store.Data.DataAccess5.ReadEntry("zz6-a", "zz6-ins", "n", "l", "s", "d", conn)
+            Assert.Equal({1.5, 3.0, 4.0, 5.0}, {saved.Rating, saved.Weight, saved.Width, saved.Height})
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RateEditOfAPickedRowUpdatesTheRowKeyedOnItsOldValues()
+        Using conn = Open()
+            Run(conn, "delete from rate where Owner like 'zz6-upd%'")
+            Assert.True(Store.Data.DataAccess5.RunTspRule(Rate("zz6-b", "zz6-upd", "n"), conn))
+            Assert.True(Store.Data.DataAccess5.RunTspRule(Rate("zz6-c", "zz6-upd", "n"), conn))
+
+            ' The picked row, read back by its keys, fills the locked fields and is kept in State.
+            Dim f = NewRates()
+            Exec(f, "ApplyDefaults")
+            Dim picked As App.State2.FormState = Store.Data.DataAccess5.ReadEntry("zz6-b", "zz6-upd", "n", "l", "s", "d", conn)
+            SetField(f, "State", picked)
+            Exec(f, "RestoreState", picked)
+            f.ToolStripLabel2.PerformClick()
+            Assert.All(RateLocked(f), Sub(isLocked) Assert.False(isLocked))
+            Assert.Equal({False, False, False, True, True}, RateToolbar(f))
+
+            f.MyTextBox2.Text = "zz6-upd2"
+            f.MyTextBox6.Text = "9"
+            Dim old As App.State2.FormState = CType(GetField(f, "State"), App.State2.FormState)
+            Dim edited As App.State2.FormState = CType(Exec(f, "CaptureState"), App.State2.FormState)
+            Assert.True(Store.Data.DataAccess5.RunTsqRule(edited, old.Title, old.Owner, old.Note, old.Label, old.Source, old.Description, conn))
+            Assert.Equal(9.0, Store.Data.DataAccess5.ReadEntry("zz6-b", "zz6-upd2", "n", "l", "s", "d", conn).Height)
+            Assert.Equal("", Store.Data.DataAccess5.ReadEntry("zz6-b", "zz6-upd", "n", "l", "s", "d", conn).Title)
+            Assert.Equal(5.0, Store.Data.DataAccess5.ReadEntry("zz6-c", "zz6-upd", "n", "l", "s", "d", conn).Height)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RateDeleteAsksFirstAndRemovesOnlyThatRate()
+        Dim f = NewRates()
+        Dim seen As New List(Of ExitConfirmation.ConfirmationDialog)
+        Dim closer = Answer(DialogResult.No, seen)
+        Try
+            ' No entry in the fields: no question. An entry and a No: nothing else happens.
+            f.ToolStripButton2.PerformClick()
+            Assert.Empty(seen)
+            Exec(f, "RestoreState", Rate("zz6-d", "zz6-del", "n"))
+            f.ToolStripButton2.PerformClick()
+            Assert.Single(seen)
+            Assert.Equal("zz6-d", f.MyTextBox1.Text)
+        Finally
+            closer.Stop()
+        End Try
+
+        Using conn = Open()
+            Run(conn, "delete from rate where Owner='zz6-del'")
+            Store.Data.DataAccess5.RunTspRule(Rate("zz6-d", "zz6-del", "n"), conn)
+            Store.Data.DataAccess5.RunTspRule(Rate("zz6-e", "zz6-del", "n"), conn)
+            Dim current As App.State2.FormState = CType(Exec(f, "CaptureState"), App.State2.FormState)
+            Assert.True(Store.Data.DataAccess5.RunTsrRule(current.Title, current.Owner, current.Note, current.Label, current.Source, current.Description, conn))
+            Assert.False(Store.Data.DataAccess5.RunTsrRule(current.Title, current.Owner, current.Note, current.Label, current.Source, current.Description, conn))
+            Assert.Equal("zz6-e", Store.Data.DataAccess5.ReadEntry("zz6-e", "zz6-del", "n", "l", "s", "d", conn).Title)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RateGridNumbersEveryRowButTheFillerAndNeverKeepsTheFillerSelected()
+        Dim f = NewRates()
+        Assert.NotEqual(IntPtr.Zero, f.Handle)
+        ' Mono raises RowsAdded only for rows added by hand, so the rows are added that way.
+        f.DataGridView1.Columns.Add("Number", "Number")
+        For i As Integer = 1 To 3
+            f.DataGridView1.Rows.Add(New Object() {i})
+        Next
+        Assert.Equal({"1", "2", Nothing}, f.DataGridView1.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.HeaderCell.Value)).ToArray())
+        f.DataGridView1.Rows(2).Selected = True
+        Assert.Equal(0, f.DataGridView1.SelectedRows.Count)
+    End Sub
+End Class
