@@ -518,13 +518,13 @@ Partial Friend Class MainForm
         'MyProgress1
         '
         Me.MyProgress1.BackColor = System.Drawing.Color.FromArgb(252, 252, 252)
-        Me.MyProgress1.Percentage = 0.0!
-        Me.MyProgress1.ShowPercentage = False
+        Me.MyProgress1.SetPercentage(0.0!)
+        Me.MyProgress1.SetShowPercentage(False)
         Me.MyProgress1.Location = New System.Drawing.Point(276, 92)
         Me.MyProgress1.Name = StringTable.GetString(50354)
-        Me.MyProgress1.Duration = 0L
-        Me.MyProgress1.Caption = StringTable.GetString(50380)
-        Me.MyProgress1.StatusText = Nothing
+        Me.MyProgress1.SetDuration(0L)
+        Me.MyProgress1.SetCaption(StringTable.GetString(50380))
+        Me.MyProgress1.SetStatusText(Nothing)
         Me.MyProgress1.Size = New System.Drawing.Size(269, 81)
         Me.MyProgress1.TabIndex = 18
         Me.MyProgress1.Visible = False

@@ -194,23 +194,23 @@ Namespace App.Search
 
         ' The progress overlay over the grid.
         Friend Shared Sub SetSensorLevel(view As Object, value As Single)
-            DirectCast(view, ProgressDemo.ProgressView).Percentage = value
+            DirectCast(view, ProgressDemo.ProgressView).SetPercentage(value)
         End Sub
 
         Friend Shared Sub SetSensorFlag(view As Object, value As Boolean)
-            DirectCast(view, ProgressDemo.ProgressView).ShowPercentage = value
+            DirectCast(view, ProgressDemo.ProgressView).SetShowPercentage(value)
         End Sub
 
         Friend Shared Sub SetSensorCount(view As Object, value As Long)
-            DirectCast(view, ProgressDemo.ProgressView).Duration = value
+            DirectCast(view, ProgressDemo.ProgressView).SetDuration(value)
         End Sub
 
         Friend Shared Sub SetSensorName(view As Object, value As String)
-            DirectCast(view, ProgressDemo.ProgressView).Caption = value
+            DirectCast(view, ProgressDemo.ProgressView).SetCaption(value)
         End Sub
 
         Friend Shared Sub SetSensorTitle(view As Object, value As String)
-            DirectCast(view, ProgressDemo.ProgressView).StatusText = value
+            DirectCast(view, ProgressDemo.ProgressView).SetStatusText(value)
         End Sub
 
         Friend Shared Sub SetSensorPayload(view As Object, target As Object)
@@ -222,7 +222,7 @@ Namespace App.Search
         End Sub
 
         Friend Shared Sub SetTaskFlag(view As Object, value As Boolean)
-            DirectCast(view, ProgressDemo.ProgressView).Active = value
+            DirectCast(view, ProgressDemo.ProgressView).SetActive(value)
         End Sub
 
         ' The toolbar and label art is not in the source: the buttons show no image.
