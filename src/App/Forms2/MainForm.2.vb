@@ -54,7 +54,7 @@ Namespace App.Forms2
         Friend WithEvents DataGridView1 As System.Windows.Forms.DataGridView
 
         Private Sub OnFormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-            My.Forms.App_Forms3_MainForm.HeaderViewReady = False
+            Global.App.Forms3.MainForm.HeaderViewReady = False
         End Sub
 
         Private Sub OnFormLoad(sender As Object, e As System.EventArgs) Handles Me.Load, ToolStripButton5.Click

@@ -3,7 +3,7 @@ Partial Class MainForm
     Inherits System.Windows.Forms.Form
 
     Private Sub HandleFormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
-        My.Forms.App_Forms3_MainForm.SidebarViewReady = False
+        Global.App.Forms3.MainForm.SidebarViewReady = False
     End Sub
 
     Private Sub HandleFormLoad(sender As Object, e As EventArgs) Handles Me.Load
