@@ -52,7 +52,7 @@ Namespace App.Search
             End Try
         End Sub
 
-        Private Sub OnRowsAdded(sender As Object, e As DataGridViewRowsAddedEventArgs)
+        Private Sub OnRowsAdded(sender As Object, e As DataGridViewRowsAddedEventArgs) Handles DataGridView1.RowsAdded
             ' Count - 2 leaves the last row without a number, so 4 rows are headed 1, 2, 3.
             ' OnRowsRemoved must number the rows the same way.
             Dim lastIndex As Integer = GetRowCollectionCount(GetGridRows(GetDataGridView1(Me))) - 2
@@ -62,7 +62,7 @@ Namespace App.Search
             Next
         End Sub
 
-        Private Sub OnRowsRemoved(sender As Object, e As DataGridViewRowsRemovedEventArgs)
+        Private Sub OnRowsRemoved(sender As Object, e As DataGridViewRowsRemovedEventArgs) Handles DataGridView1.RowsRemoved
             Dim lastIndex As Integer = GetRowCollectionCount(GetGridRows(GetDataGridView1(Me))) - 2
             For i As Integer = 0 To lastIndex
                 Dim number As Integer = i + 1
@@ -70,7 +70,7 @@ Namespace App.Search
             Next
         End Sub
 
-        Private Sub OnValidatingData(sender As Object, e As EventArgs)
+        Private Sub OnValidatingData(sender As Object, e As EventArgs) Handles DataGridView1.SelectionChanged
             Try
                 ' Only the first selected row is checked. If it is the last row, the selection is
                 ' cleared. With nothing selected, the lookup fails and is ignored.
@@ -82,7 +82,7 @@ Namespace App.Search
             End Try
         End Sub
 
-        Private Sub OnToolbarClick(sender As Object, e As EventArgs)
+        Private Sub OnToolbarClick(sender As Object, e As EventArgs) Handles ToolStripButton4.Click
             ' The worker flags are set before the busy check. A click while the worker is running
             ' does nothing, so it never starts twice.
             SetWorkerReportsProgress(GetDesignerState(Me), True)
@@ -170,19 +170,18 @@ Namespace App.Search
             record.Label = GetTextBoxText(GetMyTextBox14(Me))
             record.Title = GetTextBoxText(GetMyTextBox2(Me))
             record.Notes = GetTextBoxText(GetMyTextBox4(Me))
-            ' CDbl uses the current culture. It throws on empty or non-numeric text, so every
-            ' numeric box must hold a number before a save.
-            record.Rate = CDbl(GetTextBoxText(GetMyTextBox5(Me)))
+            ' Val reads a blank or non-numeric box as 0, as the twin screens do.
+            record.Rate = Val(GetTextBoxText(GetMyTextBox5(Me)))
             record.Source = GetComboText(GetMyComboBox1(Me))
             record.Target = GetComboText(GetMyComboBox2(Me))
             record.Owner = GetComboText(GetMyComboBox3(Me))
             record.Region = GetComboText(GetMyComboBox4(Me))
             record.Author = GetTextBoxText(GetMyTextBox11(Me))
             record.Category = GetTextBoxText(GetMyTextBox12(Me))
-            record.Weight = CDbl(GetTextBoxText(GetMyTextBox3(Me)))
-            record.Offset = CDbl(GetTextBoxText(GetMyTextBox1(Me)))
-            record.Ratio = CDbl(GetTextBoxText(GetMyTextBox6(Me)))
-            record.Scale = CDbl(GetTextBoxText(GetMyTextBox7(Me)))
+            record.Weight = Val(GetTextBoxText(GetMyTextBox3(Me)))
+            record.Offset = Val(GetTextBoxText(GetMyTextBox1(Me)))
+            record.Ratio = Val(GetTextBoxText(GetMyTextBox6(Me)))
+            record.Scale = Val(GetTextBoxText(GetMyTextBox7(Me)))
 
             If GetRadioChecked(GetRadioButton1(Me)) Then
                 record.Kind = StringTable.acbo(53444)
@@ -192,9 +191,9 @@ Namespace App.Search
                 record.Kind = StringTable.acbo(27034)
             End If
 
-            record.Margin = CDbl(GetTextBoxText(GetMyTextBox8(Me)))
-            record.Padding = CDbl(GetTextBoxText(GetMyTextBox9(Me)))
-            record.Depth = CDbl(GetTextBoxText(GetMyTextBox10(Me)))
+            record.Margin = Val(GetTextBoxText(GetMyTextBox8(Me)))
+            record.Padding = Val(GetTextBoxText(GetMyTextBox9(Me)))
+            record.Depth = Val(GetTextBoxText(GetMyTextBox10(Me)))
             record.Comment = GetTextBoxText(GetMyTextBox13(Me))
 
             Return record
@@ -232,7 +231,7 @@ Namespace App.Search
 
 #Region "点击事件"
 
-        Private Sub OnSaveClick(sender As Object, e As EventArgs)
+        Private Sub OnSaveClick(sender As Object, e As EventArgs) Handles ToolStripButton2.Click
             Dim record As TimestampRecord = New TimestampRecord
             record = BuildRecordFromControls()
 
@@ -251,9 +250,9 @@ Namespace App.Search
             ' The database is reached only after the user confirms.
             Dim connection As ConnectionManager = New ConnectionManager(fv.JobCatalog.JobMode.Query)
             ApplyItem(connection.MySqlClient, aj.AppContext.UserConnectionArgs)
-            Dim isReady As Boolean = IsReady(connection)
-            If isReady Then
-                Dim isMatch As Boolean = IsYhcMatch(record.Label, ReadDataValue(connection))
+            Dim opened As Boolean = IsReady(connection)
+            If opened Then
+                Dim isMatch As Boolean = App.Data4.DataAccess5.ExecuteCommand(record.Label, ReadDataValue(connection))
                 If isMatch Then
                     SetWorkerReportsProgress(GetDesignerState(Me), True)
                     SetWorkerSupportsCancellation(GetDesignerState(Me), True)
@@ -279,7 +278,7 @@ Namespace App.Search
             IsDataEnabled(connection)
         End Sub
 
-        Private Sub OnCancelClick(sender As Object, e As EventArgs)
+        Private Sub OnCancelClick(sender As Object, e As EventArgs) Handles ToolStripLabel2.Click
             Dim record As TimestampRecord = New TimestampRecord
             record = BuildRecordFromControls()
 
@@ -302,9 +301,9 @@ Namespace App.Search
 
 #End Region
 
-        Private Sub HandleFormShown(sender As Object, e As EventArgs)
-            ' The form opens read-only. _cachedResults must be set before it is shown, because
-            ' PopulateControls reads members of the record.
+        Private Sub HandleFormShown(sender As Object, e As EventArgs) Handles ToolStripButton3.Click
+            ' Cancel: the form goes back to read-only and shows the cached record again, so
+            ' _cachedResults must hold a record, because PopulateControls reads its members.
             ApplyControlStates()
             SetToolStripItemEnabled(GetToolStripLabel1(Me), True)
             SetToolStripItemEnabled(GetToolStripLabel2(Me), True)
