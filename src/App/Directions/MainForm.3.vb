@@ -665,10 +665,10 @@ Namespace App.Directions
 
         ''' <summary>
         ''' Hands the quote to the main window, whose UpdateBody opens the add-inquiry screen with
-        ''' it. UpdateBody is in App/Forms3/MainForm.2.vb, so the call is late-bound.
+        ''' it.
         ''' </summary>
         Friend Shared Sub ProcessResult(host As Object, record As hr.BoardRecord)
-            host.UpdateBody(record)
+            DirectCast(host, Global.App.Forms3.MainForm).UpdateBody(record)
         End Sub
 
         Friend Shared Function GetCachedRoute(board As Object) As String
