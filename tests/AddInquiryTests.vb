@@ -44,20 +44,6 @@ Public Class AddInquiryTests
         Return f
     End Function
 
-    Private Shared Function Open() As MySqlConnection
-        Dim conn As New MySqlConnection(Environment.GetEnvironmentVariable("APP_TEST_DB"))
-        conn.Open()
-        Return conn
-    End Function
-
-    Private Shared Sub Run(ByVal conn As MySqlConnection, ByVal sql As String, ParamArray values() As Object)
-        Dim cmd As New MySqlCommand(sql, conn)
-        For i As Integer = 0 To values.Length - 1
-            cmd.Parameters.AddWithValue("@p" & i, values(i))
-        Next
-        cmd.ExecuteNonQuery()
-    End Sub
-
     Private Shared Function [Call](ByVal target As Object, ByVal name As String, ParamArray args() As Object) As Object
         Return target.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, args)
     End Function

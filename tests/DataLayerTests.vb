@@ -6,20 +6,6 @@ Imports Database
 ' connection and works on rows of its own, so tests of other areas can share the tables.
 Public Class DataLayerTests
 
-    Private Shared Function Open() As MySqlConnection
-        Dim conn As New MySqlConnection(Environment.GetEnvironmentVariable("APP_TEST_DB"))
-        conn.Open()
-        Return conn
-    End Function
-
-    Private Shared Sub Run(ByVal conn As MySqlConnection, ByVal sql As String, ParamArray values() As Object)
-        Dim cmd As New MySqlCommand(sql, conn)
-        For i As Integer = 0 To values.Length - 1
-            cmd.Parameters.AddWithValue("@p" & i, values(i))
-        Next
-        cmd.ExecuteNonQuery()
-    End Sub
-
     Private Shared Function LastId(ByVal conn As MySqlConnection) As Long
         Return CLng(New MySqlCommand("select LAST_INSERT_ID()", conn).ExecuteScalar())
     End Function

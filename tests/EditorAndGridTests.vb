@@ -184,15 +184,9 @@ Public Class EditorAndGridTests
         Assert.True(condition())
     End Sub
 
-    Private Shared Function OpenTestDb() As MySqlConnection
-        Dim conn As New MySqlConnection(Environment.GetEnvironmentVariable("APP_TEST_DB"))
-        conn.Open()
-        Return conn
-    End Function
-
     <Fact>
     Public Sub BrowserLoadsAPageAndStepsThroughPages()
-        Using conn = OpenTestDb()
+        Using conn = Open()
             Dim browser As New App.DataBrowser.DataBrowserControl()
             Using f = Host(browser)
                 Dim loads = 0
@@ -230,7 +224,7 @@ Public Class EditorAndGridTests
 
     <Fact>
     Public Sub BrowserFillsTablesOverMySqlAndLoadsWithoutPaging()
-        Using conn = OpenTestDb()
+        Using conn = Open()
             Using cmd As New MySqlCommand("DROP TABLE IF EXISTS browse_items; CREATE TABLE browse_items (id INT PRIMARY KEY, name VARCHAR(20)); INSERT INTO browse_items VALUES (1,'a'),(2,'b'),(3,'c');", conn)
                 cmd.ExecuteNonQuery()
             End Using

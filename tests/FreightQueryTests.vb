@@ -125,8 +125,7 @@ Public Class FreightQueryTests
         Click(f.lblSearch)
         Assert.Equal(New String() {"T-fq", "x"}, {f.MyTextBox2.Text, f.MyTextBox3.Text})
 
-        Using conn As New MySqlConnection(Environment.GetEnvironmentVariable("APP_TEST_DB"))
-            conn.Open()
+        Using conn As MySqlConnection = Open()
             Call New MySqlCommand("delete from rate where Title='T-fq'", conn).ExecuteNonQuery()
             Dim add As New MySqlCommand("insert into rate(Title,Owner,Rating,Weight,Width,Height) values ('T-fq',@o,@r,@w,@w+1,@w+2)", conn)
             add.Parameters.AddWithValue("@o", "")

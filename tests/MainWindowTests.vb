@@ -182,8 +182,7 @@ Public Class MainWindowTests
         Dim readings = DirectCast(Field(dashboard, "dailyReadings").GetValue(dashboard), WeeklyChart.DashboardForm.DailyReading())
         ' The week's figures as the dashboard's worker reads them, one day at a time, here through
         ' the test's own connection.
-        Using conn As New MySqlConnection(Environment.GetEnvironmentVariable("APP_TEST_DB"))
-            conn.Open()
+        Using conn As MySqlConnection = Open()
             Call New MySqlCommand("delete from 支出流水 where ID=1", conn).ExecuteNonQuery()
             Call New MySqlCommand("insert into 支出流水(ID, 日期, 索取费用, 现金支付) values (1, '2024-05-08 09:30:00', 100, 300)", conn).ExecuteNonQuery()
             For d As Integer = 0 To 6

@@ -88,20 +88,6 @@ Public Class ReportsTests
         Return closer
     End Function
 
-    Private Shared Function Open() As MySqlConnection
-        Dim conn As New MySqlConnection(Environment.GetEnvironmentVariable("APP_TEST_DB"))
-        conn.Open()
-        Return conn
-    End Function
-
-    Private Shared Sub Run(ByVal conn As MySqlConnection, ByVal sql As String, ParamArray values() As Object)
-        Dim cmd As New MySqlCommand(sql, conn)
-        For i As Integer = 0 To values.Length - 1
-            cmd.Parameters.AddWithValue("@p" & i, values(i))
-        Next
-        cmd.ExecuteNonQuery()
-    End Sub
-
     ' An inquiry with the entry number in city and its amounts in the columns the totals add up.
     Private Shared Sub Inquiry(ByVal conn As MySqlConnection, ByVal day As Date, ByVal entryNo As String, ByVal client As String, ByVal amount As Double)
         Run(conn, "insert into phy(phyDateTime,city,clientCode,phyOrderNo,field1,field2,field3,field4,ClientPrice,KLPrice,LMPrice) values(@p0,@p1,@p2,@p3,@p3*2,@p3*3,@p3*4,@p3*5,@p3*6,0,0)", day, entryNo, client, amount)
