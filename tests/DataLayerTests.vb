@@ -176,23 +176,6 @@ Public Class DataLayerTests
     End Sub
 
     <Fact>
-    Public Sub WeeklySummarySumsTheCashOfRowOneAndIsEmptyWithoutIt()
-        Using conn = Open()
-            Run(conn, "delete from 支出流水 where ID=1")
-            Run(conn, "insert into 支出流水(ID, 日期, 索取费用, 现金支付) values (1, '2003-05-06 08:00:00', 2.5, 10)")
-            Dim s As App.Metrics.MetricsSnapshot = App.Data4.DataAccess5.ReadSummaryByDateRange(#5/6/2003#, #5/6/2003#, conn)
-            Assert.Equal(1L, s.Counter)
-            Assert.Equal(7.5, s.Ratio)
-            Assert.Equal(10.0, s.Weight)
-
-            Dim none As App.Metrics.MetricsSnapshot = App.Data4.DataAccess5.ReadSummaryByDateRange(#5/7/2003#, #5/8/2003#, conn)
-            Assert.Equal(0L, none.Counter)
-            Assert.Equal(0.0, none.Weight)
-            Run(conn, "delete from 支出流水 where ID=1")
-        End Using
-    End Sub
-
-    <Fact>
     Public Sub ExpenseRecordIsSavedReadAndUpdated()
         Using conn = Open()
             Dim r = Expense(#3/3/2002#, "SUP3", 1.25, 20)

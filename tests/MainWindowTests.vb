@@ -3,9 +3,9 @@ Imports MySql.Data.MySqlClient
 Imports System.Threading
 Imports App.Forms3
 
-' The main window as the login leaves it (created here directly) and its dashboard tab. The
-' program's own connection string is hidden, so the window reaches no database: its load worker
-' finds no connection and its poll reads no server time.
+' The main window as the login leaves it (created here directly) and its dashboard tab. Where a
+' test gives the screens the test database's connection string, the window and its dashboard reach
+' it as they would after a login; elsewhere its load worker finds no connection.
 Public Class MainWindowTests
     Implements IDisposable
 
@@ -15,7 +15,7 @@ Public Class MainWindowTests
     Public Sub New()
         ' Worker completions come back to this thread, as they do to the program's UI thread.
         SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
-        aj.AppContext.CurrentTime = #5/10/2024#
+        aj.AppContext.CurrentTime = #5/10/2024 2:49:40 PM#
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -76,12 +76,12 @@ Public Class MainWindowTests
         Assert.IsType(Of WeeklyChart.DashboardForm)(first.Content)
         Assert.Same(first, window.ContentTabControl1.SelectedTab)
         Assert.True(first.Content.Visible)
-        Assert.Equal(#5/10/2024#.ToString(), window.StatusLabel1.Text)
+        Assert.Equal(#5/10/2024 2:49:40 PM#.ToString(), window.StatusLabel1.Text)
         Assert.True(window.Timer1.Enabled)
 
         ' Timer1 adds one second per tick and shows the new time.
-        Pump(Function() aj.AppContext.CurrentTime >= #5/10/2024 12:00:01 AM#, 5000)
-        Assert.True(aj.AppContext.CurrentTime >= #5/10/2024 12:00:01 AM#)
+        Pump(Function() aj.AppContext.CurrentTime >= #5/10/2024 2:49:41 PM#, 5000)
+        Assert.True(aj.AppContext.CurrentTime >= #5/10/2024 2:49:41 PM#)
         Pump(Function() window.StatusLabel1.Text = aj.AppContext.CurrentTime.ToString(), 2000)
         Assert.Equal(aj.AppContext.CurrentTime.ToString(), window.StatusLabel1.Text)
     End Sub
@@ -119,7 +119,7 @@ Public Class MainWindowTests
         Dim seen As New List(Of dw.DetailDialog)
         Dim closer As Windows.Forms.Timer = Dismisser(seen)
         Try
-            For Each expiry As String In {#5/10/2024#.ToString(), #5/9/2024 11:59:59 PM#.ToString()}
+            For Each expiry As String In {#5/10/2024 2:49:40 PM#.ToString(), #5/10/2024 2:49:39 PM#.ToString()}
                 Dim window As MainForm = NewWindow()
                 Dim licence As New Licensing.LicenseRecord()
                 licence.ExpireDate = expiry
@@ -176,30 +176,48 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
-    Public Sub TheDashboardPlotsEachDaysFiguresFromTheExpenseTable()
-        Dim dashboard As New WeeklyChart.DashboardForm()
-        _forms.Add(dashboard)
-        Dim readings = DirectCast(Field(dashboard, "dailyReadings").GetValue(dashboard), WeeklyChart.DashboardForm.DailyReading())
-        ' The week's figures as the dashboard's worker reads them, one day at a time, here through
-        ' the test's own connection.
+    Public Sub TheDashboardTabPlotsEachDayOfTheWeekEndingAtTheWorkDateAndItsLinkReloads()
+        ' Two or three rows a day from the 4th to the 10th, at the day's first and last second and
+        ' at noon, saved without an ID as the program saves them; one row on each side of the week.
         Using conn As MySqlConnection = Open()
-            Call New MySqlCommand("delete from 支出流水 where ID=1", conn).ExecuteNonQuery()
-            Call New MySqlCommand("insert into 支出流水(ID, 日期, 索取费用, 现金支付) values (1, '2024-05-08 09:30:00', 100, 300)", conn).ExecuteNonQuery()
-            For d As Integer = 0 To 6
-                Dim s As App.Metrics.MetricsSnapshot = App.Data4.DataAccess5.ReadSummaryByDateRange(#5/4/2024#.AddDays(d), #5/4/2024 11:59:59 PM#.AddDays(d), conn)
-                readings(d).Count = s.Counter
-                readings(d).Value = s.Ratio
+            Run(conn, "delete from 支出流水 where 日期 between '2024-05-01' and '2024-05-20'")
+            For day As Integer = 0 To 6
+                Dim rows As Integer = If(day = 4 OrElse day = 6, 3, 2)
+                For k As Integer = 0 To rows - 1
+                    Run(conn, "insert into 支出流水(日期, 酒店编号, 索取费用, 现金支付) values (@p0, @p1, @p2, @p3)",
+                        #5/4/2024#.AddDays(day).AddSeconds({0, 86399, 43200}(k)), "B" & Format(#5/4/2024#.AddDays(day), "yyyyMMdd") & "000" & (k + 1), k, 20 * (day + 1) + 5 * k)
+                Next
             Next
-            Call New MySqlCommand("delete from 支出流水 where ID=1", conn).ExecuteNonQuery()
+            Run(conn, "insert into 支出流水(日期, 酒店编号, 索取费用, 现金支付) values ('2024-05-03 23:59:59', 'B202405030001', 0, 1000), ('2024-05-11 00:00:00', 'B202405110001', 0, 1000)")
         End Using
-        ' The worker leaves its range on the day before the work date.
-        Field(dashboard, "startDate").SetValue(dashboard, #5/9/2024#)
+        Dim login As fs.CommandArgs = aj.AppContext.UserConnectionArgs
+        aj.AppContext.UserConnectionArgs = New fs.CommandArgs()
+        aj.AppContext.UserConnectionArgs.taw = Environment.GetEnvironmentVariable("APP_TEST_DB")
+        Try
+            Dim window As MainForm = NewWindow()
+            window.Show()
+            Dim dashboard = DirectCast(DirectCast(window.ContentTabControl1.TabPages(0), k.DataTableView).Content, WeeklyChart.DashboardForm)
+            Pump(Function() dashboard.LinkLabel2.Enabled)
 
-        Invoke(dashboard, "BackgroundWorker1_RunWorkerCompleted", dashboard, Nothing)
+            Dim counts = dashboard.Chart2.Series("上车数量").Points
+            Assert.Equal({"4", "5", "6", "7", "8", "9", "10"}, counts.Select(Function(p) p.AxisLabel).ToArray())
+            Assert.Equal({2.0, 2, 2, 2, 3, 2, 3}, counts.Select(Function(p) p.YValue).ToArray())
+            ' Each day's cash paid less the fees claimed.
+            Assert.Equal({44.0, 84, 124, 164, 312, 244, 432}, dashboard.Chart2.Series("累计上车").Points.Select(Function(p) p.YValue).ToArray())
+            ' The work date's tiles, then the day before's.
+            Assert.Equal({"3", "432", "2", "244"}, {dashboard.CommandLink3.Description, dashboard.CommandLink4.Description, dashboard.CommandLink1.Description, dashboard.CommandLink2.Description})
+            Assert.False(dashboard.LoadingCircle1.Active)
 
-        Dim counts = dashboard.Chart2.Series("上车数量").Points
-        Assert.Equal({0.0, 0, 0, 0, 1, 0, 0}, counts.Select(Function(p) p.YValue).ToArray())
-        Assert.Equal({0.0, 0, 0, 0, 200, 0, 0}, dashboard.Chart2.Series("累计上车").Points.Select(Function(p) p.YValue).ToArray())
-        Assert.Equal("8", counts(4).AxisLabel)
+            Using conn As MySqlConnection = Open()
+                Run(conn, "insert into 支出流水(日期, 酒店编号, 索取费用, 现金支付) values ('2024-05-10 18:00:00', 'B202405100004', 0, 100)")
+            End Using
+            Invoke(dashboard, "LinkLabel2_LinkClicked", dashboard.LinkLabel2, Nothing)
+            Assert.False(dashboard.LinkLabel2.Enabled)
+            Pump(Function() dashboard.LinkLabel2.Enabled)
+            Assert.Equal({"4", "532"}, {dashboard.CommandLink3.Description, dashboard.CommandLink4.Description})
+            Assert.Equal(4.0, counts(6).YValue)
+        Finally
+            aj.AppContext.UserConnectionArgs = login
+        End Try
     End Sub
 End Class

@@ -57,7 +57,7 @@ Partial Class DashboardForm
         LoadingCircle1.Active = True
         ' The range starts seven days before the work date because the worker adds one day before
         ' each query. For work date 10, the first queried day is the 4th and the last is the 10th.
-        tmpdt = CDate(Format(aj.AppContext.CurrentTime, ""))
+        tmpdt = CDate(Format(aj.AppContext.WorkDate, ""))
         startDate = CDate(tmpdt & " 0:0:0")
         endDate = CDate(tmpdt & " 23:59:59")
         startDate = startDate.AddDays(-7)

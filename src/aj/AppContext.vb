@@ -14,6 +14,12 @@ Namespace aj
 
         ' The server's clock: read at login and by the main window, and ticked by its status clock.
         Public Shared CurrentTime As Date
+        ' The work date: the date part of the server's clock.
+        Public Shared ReadOnly Property WorkDate As Date
+            Get
+                Return CurrentTime.Date
+            End Get
+        End Property
         Public Shared MachineId As String = ""
         ' The encoded account; the plain, normalised one is AccountInput.
         Public Shared AccountName As String = ""

@@ -36,19 +36,19 @@ Class DataAccess5
         Return 数据
     End Function
     ''' <summary>
-    ''' Sums cash payments for rows with ID=1 whose date falls in the inclusive range. The second
-    ''' value is cash paid minus claimed fees, and the third is cash paid alone.
+    ''' Counts the rows whose date falls in the inclusive range and sums their cash payments. The
+    ''' second value is cash paid minus claimed fees, and the third is cash paid alone.
     ''' </summary>
     Public Shared Function ReadSummaryByDateRange(ByVal 开始时间 As Date, ByVal 结束时间 As Date, ByVal myConnection As Object) As App.Metrics.MetricsSnapshot
         Dim maReader As Global.MySql.Data.MySqlClient.MySqlDataReader = Nothing
         Dim 合计 As App.Metrics.MetricsSnapshot = New App.Metrics.MetricsSnapshot
         Try
-            Dim sqlstr As String = "select ID,SUM(现金支付)-SUM(索取费用) 出纳支出,SUM(现金支付) 现金支付  from 支出流水 where DATE_FORMAT(日期,'%Y-%m-%d')>='" & Format(开始时间, "yyyy-MM-dd") & "' and DATE_FORMAT(日期,'%Y-%m-%d')<='" & Format(结束时间, "yyyy-MM-dd") & "' and ID=1"
+            Dim sqlstr As String = "select COUNT(*),SUM(现金支付)-SUM(索取费用) 出纳支出,SUM(现金支付) 现金支付  from 支出流水 where DATE_FORMAT(日期,'%Y-%m-%d')>='" & Format(开始时间, "yyyy-MM-dd") & "' and DATE_FORMAT(日期,'%Y-%m-%d')<='" & Format(结束时间, "yyyy-MM-dd") & "'"
             Dim 命令 As Global.MySql.Data.MySqlClient.MySqlCommand = New Global.MySql.Data.MySqlClient.MySqlCommand(sqlstr, CType(myConnection, Global.MySql.Data.MySqlClient.MySqlConnection))
             maReader = 命令.ExecuteReader
             ' An aggregate without GROUP BY always yields one row, so Read succeeds even when
-            ' nothing matches. In that case the sums and ID are NULL, GetInt32 throws, and the
-            ' catch returns the snapshot with its default values.
+            ' nothing matches. In that case the count is 0 and the sums are NULL, CDbl throws, and
+            ' the catch returns the snapshot with its default values.
             If maReader.Read Then
                 合计.Counter = maReader.GetInt32(0)
                 合计.Ratio = CDbl(maReader.GetValue(1))
