@@ -37,8 +37,8 @@ Public Class EditorAndGridTests
             ed.Text = "one two one two"
             Assert.True(ed.FindToolStripButton.Enabled)
             Assert.False(ed.FindNextToolStripButton.Enabled)
-            ed.Editor.Select(15, 0)
-            Dim shownText As String = Nothing, shownUp As Boolean
+            ed.Editor.Select(0, 0)
+            Dim shownText As String = Nothing, shownUp As Boolean, searchUp As Boolean
             Dim answer As New Timer With {.Interval = 50}
             AddHandler answer.Tick, Sub()
                                         Dim dialog = Application.OpenForms.OfType(Of TextFinder.FindDialog)().FirstOrDefault()
@@ -47,19 +47,26 @@ Public Class EditorAndGridTests
                                         shownText = dialog.txtSearchText.Text
                                         shownUp = dialog.rdoSearchUp.Checked
                                         dialog.txtSearchText.Text = "two"
-                                        dialog.rdoSearchUp.Checked = True
+                                        dialog.rdoSearchUp.Checked = searchUp
                                         dialog.btnFind.PerformClick()
                                     End Sub
             answer.Start()
             ed.FindToolStripButton.PerformClick()
             Assert.Equal("", shownText)
             Assert.False(shownUp)
+            Assert.Equal({4, 3}, {ed.Editor.SelectionStart, ed.Editor.SelectionLength})
             Assert.True(ed.FindNextToolStripButton.Enabled)
-            ' The next search opens with the last term and direction.
+            ' Find next goes on from the match it selected.
+            ed.FindNextToolStripButton.PerformClick()
+            Assert.Equal({12, 3}, {ed.Editor.SelectionStart, ed.Editor.SelectionLength})
+            ' The next search opens with the last term and direction; upwards it ends before the
+            ' selection.
+            searchUp = True
             answer.Start()
             ed.FindToolStripButton.PerformClick()
             Assert.Equal("two", shownText)
-            Assert.True(shownUp)
+            Assert.False(shownUp)
+            Assert.Equal({4, 3}, {ed.Editor.SelectionStart, ed.Editor.SelectionLength})
         End Using
     End Sub
 

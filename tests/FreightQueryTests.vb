@@ -3,8 +3,8 @@ Imports MySql.Data.MySqlClient
 Imports App.State2
 
 ' The freight-query screen (App.Directions.MainForm), driven through its own controls and handlers.
-' The program's connection string is hidden, so the screen reaches no database by itself: the rate
-' lookup is checked through the function its handler calls, with a connection of the test's own.
+' The rate lookup's conditions are hidden strings, so through the screen it finds nothing: it is
+' checked through the function its handler calls, with a connection of the test's own.
 Public Class FreightQueryTests
     Implements IDisposable
 

@@ -521,9 +521,12 @@ Namespace TextEditor
 
         ''' <summary>
         ''' Returns -1 when no match exists. An endPosition of -1 searches to the end of the text.
+        ''' A match is selected, which Mono's Find does not do by itself.
         ''' </summary>
         Friend Shared Function FindTextInEditor(editor As Object, searchValue As Object, start As Integer, endPosition As Integer, options As RichTextBoxFinds) As Integer
-            Return DirectCast(editor, RichTextBox).Find(DirectCast(searchValue, String), start, endPosition, options)
+            Dim position As Integer = DirectCast(editor, RichTextBox).Find(DirectCast(searchValue, String), start, endPosition, options)
+            If position >= 0 Then DirectCast(editor, RichTextBox).Select(position, DirectCast(searchValue, String).Length)
+            Return position
         End Function
 
         ''' <summary>
