@@ -26,7 +26,7 @@ Public Class MainMenuTests
         ' Worker completions come back to this thread, as they do to the program's UI thread.
         SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
         AddHandler Application.ThreadException, _onUiError
-        aj.AppContext.CurrentTime = #5/10/2024#
+        aj.AppContext.CurrentTime = #5/10/2024 2:49:40 PM#
         _slot = _forms.GetType().GetProperties().Single(Function(p) p.PropertyType Is GetType(MainForm))
         _window = DirectCast(_slot.GetValue(_forms), MainForm)
         _window.Show()
@@ -254,10 +254,10 @@ Public Class MainMenuTests
         Try
             ' An expiry equal to the server time passes; one a second earlier opens the renewal, and
             ' the session carries on (it was not already running on an expired licence).
-            SetField("_connectionInfo", Licence(#5/10/2024#))
+            SetField("_connectionInfo", Licence(#5/10/2024 2:49:40 PM#))
             PollCompletes()
             Assert.Empty(seen)
-            SetField("_connectionInfo", Licence(#5/9/2024 11:59:59 PM#))
+            SetField("_connectionInfo", Licence(#5/10/2024 2:49:39 PM#))
             PollCompletes()
             Assert.Single(seen)
             ' The check is marked busy while its renewal is open, and free again after.
