@@ -7,7 +7,8 @@ Imports MySql.Data.MySqlClient
 ' controls. The program's connection string is hidden, so a screen's own worker reaches no
 ' database: where a job needs one, the test does what the worker does with a connection of its own
 ' (APP_TEST_DB), calling the same data function with the screen's own inputs, and hands the result
-' to the screen as the worker would.
+' to the screen as the worker would. The statistics tests log in instead (NOTES.md, "Behind the
+' login"), so those screens load on their own.
 Public Class ReportsTests
     Implements IDisposable
 
@@ -26,6 +27,7 @@ Public Class ReportsTests
             Next
         Finally
             SynchronizationContext.SetSynchronizationContext(_previousContext)
+            If _login IsNot Nothing Then aj.AppContext.UserConnectionArgs = _login
         End Try
     End Sub
 
@@ -60,7 +62,7 @@ Public Class ReportsTests
         target.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, args)
     End Sub
 
-    ' Clicks a button that starts a worker and waits for it: it finds no connection.
+    ' Clicks a button that starts a worker and waits for it (with no login it reaches no database).
     Private Shared Sub Click(ByVal f As Form, ByVal button As ToolStripItem)
         button.PerformClick()
         Pump(Function() Not Workers(f).Any(Function(w) w.IsBusy))
@@ -204,58 +206,78 @@ Public Class ReportsTests
         Next
     End Sub
 
-    <Fact>
-    Public Sub InquiryStatisticsListTheChosenDaysWithTheirTotalsUnderTheirColumns()
-        Using conn = Open()
-            Run(conn, "delete from phy where phyDateTime between '1996-02-01' and '1996-02-29 23:59:59'")
-            Inquiry(conn, #2/9/1996 11:59:59 PM#, "before", "C", 100)
-            Inquiry(conn, #2/10/1996#, "D10", "C", 1)
-            Inquiry(conn, #2/12/1996 11:59:59 PM#, "D12", "C", 2)
-            Inquiry(conn, #2/13/1996#, "after", "C", 100)
-            Dim stats As DataReports.DataReportForm = Screen(Of DataReports.DataReportForm)()
-            Field(stats, "dates").Value = #2/10/1996 3:00:00 PM#
-            Field(stats, "datei").Value = #2/12/1996 8:00:00 AM#
-            Click(stats, stats.ToolStripButton4)
-            stats.GetType().GetField("saveparams", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(stats, hm.DataResolver.xnw(Field(stats, "dates"), Field(stats, "datei"), conn))
-            Deliver(stats, "MygridBind", "BackgroundWorker1_RunWorkerCompleted", hm.DataResolver.xnu(Field(stats, "dates"), Field(stats, "datei"), conn))
+    ' ----- The statistics screens, each loading through its own worker and connection -----
 
-            Assert.Equal(New String() {"D10", "D12"}, Column(stats.DataGridView1, "city"))
-            ' The two rows and the filler row below them.
-            Assert.Equal(3, stats.DataGridView1.Rows.Count)
-            AssertTotals(stats.DataGridView1, stats.DataGridView2, {"phyOrderNo", "field1", "field2", "field3", "field4", "ClientPrice"})
+    ' The whole test connection string in the login's first part, as NOTES.md tells; Dispose gives
+    ' back the login before.
+    Private _login As fs.CommandArgs
+
+    Private Sub LogIn()
+        _login = aj.AppContext.UserConnectionArgs
+        aj.AppContext.UserConnectionArgs = New fs.CommandArgs()
+        aj.AppContext.UserConnectionArgs.taw = Environment.GetEnvironmentVariable("APP_TEST_DB")
+    End Sub
+
+    ' Seven rows at the given times holding 100, 1, 2, 4, 8, 16 and 100 in the first summed column
+    ' (@p1) and 2 to 6 times that in the other five; each has a distinct number (@p2).
+    Private Shared Sub Seed(ByVal insert As String, ByVal times() As Date)
+        Dim amounts() As Double = {100, 1, 2, 4, 8, 16, 100}
+        Using conn = Open()
+            For i As Integer = 0 To 6
+                Run(conn, insert, times(i), amounts(i), "9" & Format(times(i), "yyMMddHHmmss"))
+            Next
         End Using
     End Sub
 
-    <Fact>
-    Public Sub PaymentStatisticsListTheChosenMonthsWithTheirTotalsUnderTheirColumns()
-        Using conn = Open()
-            Run(conn, "delete from 支出流水 where 日期 between '1996-01-01' and '1996-04-30 23:59:59'")
-            Payment(conn, #1/31/1996 11:59:59 PM#, "before", "S", 100)
-            Payment(conn, #2/1/1996#, "F1", "S", 1)
-            Payment(conn, #3/31/1996 11:59:59 PM#, "M31", "S", 2)
-            Payment(conn, #4/1/1996#, "after", "S", 100)
-            Dim stats As GridReports.ReportGridForm = Screen(Of GridReports.ReportGridForm)()
-            Field(stats, "bosDatePicker").Value = #2/15/1996#
-            Field(stats, "eosDatePicker").Value = #3/10/1996#
-            Click(stats, stats.ToolStripButton4)
-            stats.GetType().GetField("mainTable", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(stats, ValueBuilder.GetHeaderRecord(Field(stats, "bosDatePicker"), Field(stats, "eosDatePicker"), conn))
-            Deliver(stats, "SetData", "BackgroundWorker1_RunWorkerCompleted", ValueBuilder.GetDetailTable(Field(stats, "bosDatePicker"), Field(stats, "eosDatePicker"), conn))
-
-            Assert.Equal(New String() {"F1", "M31"}, Column(stats.DataGridView1, "单号"))
-            ' The two rows and the filler row below them.
-            Assert.Equal(3, stats.DataGridView1.Rows.Count)
-            AssertTotals(stats.DataGridView1, stats.DataGridView2, {"索取费用", "现金支付", "每件金额", "出库重量", "国际运费", "领用人"})
-        End Using
-    End Sub
-
-    ' The rows in range hold 1 and 2 in the first summed column and 2, 3, 4, 5 and 6 times that
-    ' in the others; each total heads the footer column under the detail column it adds up.
-    Private Shared Sub AssertTotals(ByVal detail As DataGridView, ByVal footer As DataGridView, ByVal names() As String)
+    ' The grid lists the rows of the picked times, oldest first, with the filler row below them,
+    ' and each total heads the footer column under the detail column it adds up.
+    Private Shared Sub AssertListed(ByVal f As Form, ByVal times() As Date, ByVal picked() As Integer, ByVal names() As String)
+        Dim detail As DataGridView = DirectCast(Field(f, "_DataGridView1"), DataGridView)
+        Dim footer As DataGridView = DirectCast(Field(f, "_DataGridView2"), DataGridView)
+        Assert.Equal(picked.Select(Function(i) Format(times(i), "yyyy-MM-dd HH:mm:ss")).ToArray(), Column(detail, detail.Columns(0).Name))
+        Assert.Equal(picked.Length + 1, detail.Rows.Count)
+        Dim sum As Integer = picked.Sum(Function(i) CInt(2 ^ (i - 1)))
         Dim at() As Integer = {4, 11, 12, 13, 14, 16}
         For i As Integer = 0 To 5
             Assert.Equal(names(i), detail.Columns(at(i)).HeaderText)
-            Assert.Equal(CStr(3 * (If(i = 0, 1, i + 1))), footer.Columns(at(i)).HeaderText)
+            Assert.Equal(CStr(sum * (i + 1)), footer.Columns(at(i)).HeaderText)
         Next
+    End Sub
+
+    <Fact>
+    Public Sub InquiryStatisticsListTodayOnOpeningAndTheChosenDaysOnRefreshWithTheirTotals()
+        Dim d As Date = Date.Today
+        Dim times() As Date = {d.AddDays(-2).AddSeconds(-1), d.AddDays(-2), d.AddDays(-2).AddHours(13), d.AddSeconds(-1), d, d.AddDays(1).AddSeconds(-1), d.AddDays(1)}
+        Using conn = Open()
+            Run(conn, "delete from phy where phyDateTime between @p0 and @p1", times(0), times(6))
+        End Using
+        Seed("insert into phy(phyDateTime,city,phyOrderNo,field1,field2,field3,field4,ClientPrice) values(@p0,@p2,@p1,@p1*2,@p1*3,@p1*4,@p1*5,@p1*6)", times)
+        LogIn()
+        Dim stats As DataReports.DataReportForm = Screen(Of DataReports.DataReportForm)()
+        Dim names() As String = {"phyOrderNo", "field1", "field2", "field3", "field4", "ClientPrice"}
+        AssertListed(stats, times, {4, 5}, names)
+        Field(stats, "dates").Value = d.AddDays(-2).AddHours(15)
+        Field(stats, "datei").Value = d.AddDays(-1).AddHours(8)
+        Click(stats, stats.ToolStripButton4)
+        AssertListed(stats, times, {1, 2, 3}, names)
+    End Sub
+
+    <Fact>
+    Public Sub PaymentStatisticsListThisMonthOnOpeningAndTheChosenMonthsOnRefreshWithTheirTotals()
+        Dim m As Date = Date.Today.AddDays(1 - Date.Today.Day)
+        Dim times() As Date = {m.AddMonths(-2).AddSeconds(-1), m.AddMonths(-2), m.AddMonths(-2).AddDays(9).AddHours(13), m.AddSeconds(-1), m, m.AddMonths(1).AddSeconds(-1), m.AddMonths(1)}
+        Using conn = Open()
+            Run(conn, "delete from 支出流水 where 日期 between @p0 and @p1", times(0), times(6))
+        End Using
+        Seed("insert into 支出流水(日期,单号,索取费用,现金支付,每件金额,出库重量,国际运费,领用人) values(@p0,@p2,@p1,@p1*2,@p1*3,@p1*4,@p1*5,@p1*6)", times)
+        LogIn()
+        Dim stats As GridReports.ReportGridForm = Screen(Of GridReports.ReportGridForm)()
+        Dim names() As String = {"索取费用", "现金支付", "每件金额", "出库重量", "国际运费", "领用人"}
+        AssertListed(stats, times, {4, 5}, names)
+        Field(stats, "bosDatePicker").Value = m.AddMonths(-2).AddDays(14)
+        Field(stats, "eosDatePicker").Value = m.AddMonths(-1).AddDays(2)
+        Click(stats, stats.ToolStripButton4)
+        AssertListed(stats, times, {1, 2, 3}, names)
     End Sub
 
     <Fact>
