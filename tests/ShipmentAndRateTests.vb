@@ -6,7 +6,8 @@ Imports MySql.Data.MySqlClient
 ' driven through their own controls and handlers. The program's own connection string is hidden,
 ' so the screens reach no database themselves: where a job needs one, the test runs the data
 ' function that the screen calls with a connection that it opens (APP_TEST_DB), and hands the
-' result to the screen the way the screen's handler does.
+' result to the screen the way the screen's handler does. The rate-table and rate-picker tests log
+' in instead (NOTES.md, "Behind the login"), so those screens list, save and delete on their own.
 Public Class ShipmentAndRateTests
     Implements IDisposable
 
@@ -24,6 +25,7 @@ Public Class ShipmentAndRateTests
             f.Dispose()
         Next
         SynchronizationContext.SetSynchronizationContext(_previousContext)
+        If _login IsNot Nothing Then aj.AppContext.UserConnectionArgs = _login
     End Sub
 
     Private Function NewShipment() As App.Search.MainForm
@@ -319,27 +321,29 @@ Public Class ShipmentAndRateTests
     ' ----- App.Search.MainForm: the rate lookup and the pickers -----
 
     <Fact>
-    Public Sub ShipmentRatePickerFillsRouteCustomerAndWeightFromThePick()
+    Public Sub ShipmentRatePickerListsTheRatesAndFillsRouteCustomerAndWeightFromTheRowPicked()
+        SeedRates("zz6-client", "zz6-r1", "zz6-r2")
+        LogIn()
         Dim f = NewShipment()
-        Dim pick As New App.State2.FormState()
-        pick.Title = "zz6-route"
-        pick.Owner = "zz6-client"
-        pick.Rating = 2.5
-        aj.AppContext.CurrentState = pick
         Dim seen As New List(Of hb.DialogForm)
-        Dim closer = Answer(DialogResult.Cancel, seen)
+        Dim lists As New List(Of String())
+        ' Closed without a pick, the fields stay; a double-click on a listed row picks that rate.
+        Dim closer = WhenOpen(Of hb.DialogForm)(Sub(open) open.Close(), seen)
         Try
-            ' Closed without a pick, the fields stay; picked, they take the rate's values.
             f.ToolStripButton5.PerformClick()
-            Assert.Equal({"", ""}, {f.MyTextBox2.Text, f.MyTextBox5.Text})
             closer.Stop()
-            closer = Answer(DialogResult.OK, seen)
+            Assert.Equal({"", ""}, {f.MyTextBox2.Text, f.MyTextBox5.Text})
+            closer = WhenOpen(Of hb.DialogForm)(Sub(open)
+                                                    lists.Add(Listed(open.DataGridView1, 1))
+                                                    open.DataGridView1.CurrentCell = open.DataGridView1.Rows(1).Cells(1)
+                                                    Exec(open.DataGridView1, "OnCellDoubleClick", New DataGridViewCellEventArgs(1, 1))
+                                                End Sub, seen)
             f.ToolStripButton5.PerformClick()
-            Assert.Equal(2, seen.Count)
-            Assert.Equal({"zz6-route", "zz6-client", "2.5"}, {f.MyTextBox2.Text, f.MyTextBox4.Text, f.MyTextBox5.Text})
         Finally
             closer.Stop()
         End Try
+        Assert.Equal({"zz6-r1", "zz6-r2"}, lists.Single())
+        Assert.Equal({"zz6-r2", "zz6-client", "1.5"}, {f.MyTextBox2.Text, f.MyTextBox4.Text, f.MyTextBox5.Text})
     End Sub
 
     <Fact>
@@ -422,26 +426,65 @@ Public Class ShipmentAndRateTests
         Return {f.ToolStripLabel1.Enabled, f.ToolStripLabel2.Enabled, f.ToolStripButton2.Enabled, f.ToolStripButton1.Enabled, f.ToolStripButton3.Enabled}
     End Function
 
-    <Fact>
-    Public Sub RatePageIsListedWithItsPageAndPageCount()
-        Using conn = Open()
-            Run(conn, "delete from rate where Owner='zz6-page'")
-            For i As Integer = 1 To 5
-                Run(conn, "insert into rate(Title, Owner) values (@p0, 'zz6-page')", "r" & i)
-            Next
-            ' Page 3 of 2-row pages: the fifth row alone.
-            Dim page As Integer = 3, size As Integer = 2, pages As Integer = 0, rows As Integer = 0
-            Dim table As DataTable = Store.Data.DataAccess5.GetPage(page, size, pages, rows, "where Owner='zz6-page'", conn)
+    ' The whole test connection string in the login's first part, as NOTES.md tells; Dispose gives
+    ' back the login before.
+    Private _login As fs.CommandArgs
 
-            Dim f = NewRates()
-            Assert.NotEqual(IntPtr.Zero, f.Handle)
-            SetField(f, "Mode", page)
-            SetField(f, "Offset", pages)
-            f.Invoke(New EventHandler(Sub(s, e) Exec(f, "HandleDataTableChanged", s, e)), New Object() {table, EventArgs.Empty})
-            Exec(f, "OnQueryCompleted", f, Nothing)
-            Assert.Equal({"r5"}, f.DataGridView1.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(1).Value)).ToArray())
-            Assert.Equal({"3", "3"}, {f.TextBox1.Text, f.Label12.Text})
+    Private Sub LogIn()
+        _login = aj.AppContext.UserConnectionArgs
+        aj.AppContext.UserConnectionArgs = New fs.CommandArgs()
+        aj.AppContext.UserConnectionArgs.taw = Environment.GetEnvironmentVariable("APP_TEST_DB")
+    End Sub
+
+    ' The rate table holds only these rates, each with the values of Rate(title, owner, "n").
+    Private Shared Sub SeedRates(ByVal owner As String, ParamArray titles() As String)
+        Using conn = Open()
+            Run(conn, "delete from rate")
+            For Each title As String In titles
+                Run(conn, "insert into rate(Title,Owner,Rating,Note,Label,Source,Description,Weight,Width,Height) values (@p0,@p1,1.5,'n','l','s','d',3,4,5)", title, owner)
+            Next
         End Using
+    End Sub
+
+    ' Every rate in the table in its order, its fields joined by commas, the rates by semicolons.
+    Private Shared Function StoredRates() As String
+        Using conn = Open()
+            Return CStr(New MySqlCommand("select coalesce(group_concat(concat_ws(',',Title,Owner,Rating,Note,Label,Source,Description,Weight,Width,Height) order by Number separator ';'),'') from rate", conn).ExecuteScalar())
+        End Using
+    End Function
+
+    ' The rate table as the main window opens it, behind the login, with its first page loaded.
+    Private Function ShownRates() As App.Forms2.MainForm
+        LogIn()
+        Dim f = NewRates()
+        f.Show()
+        Pump(Function() Not f.BackgroundWorker1.IsBusy)
+        Return f
+    End Function
+
+    Private Shared Function Listed(ByVal grid As DataGridView, ByVal column As Integer) As String()
+        Return grid.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(column).Value)).ToArray()
+    End Function
+
+    ' A click on a listed rate, as the grid raises it.
+    Private Shared Sub ClickRate(ByVal f As App.Forms2.MainForm, ByVal row As Integer)
+        f.DataGridView1.CurrentCell = f.DataGridView1.Rows(row).Cells(1)
+        Exec(f.DataGridView1, "OnCellMouseClick", New DataGridViewCellMouseEventArgs(1, row, 0, 0, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)))
+    End Sub
+
+    <Fact>
+    Public Sub RateTableListsItsFirstPageOnOpeningAndTheNextPageForward()
+        SeedRates("zz6-page", Enumerable.Range(1, 503).Select(Function(i) "r" & i).ToArray())
+        Dim f = ShownRates()
+        ' Pages of 500 rates: the first of two, then forward to the last three.
+        Assert.Equal(Enumerable.Range(1, 500).Select(Function(i) "r" & i), Listed(f.DataGridView1, 1))
+        Assert.Equal({"1", "2"}, {f.TextBox1.Text, f.Label12.Text})
+        Assert.Equal({False, True, True}, {f.Button1.Enabled, f.Button2.Enabled, f.Button3.Enabled})
+        Click(f.Button3)
+        Pump(Function() Not f.BackgroundWorker2.IsBusy)
+        Assert.Equal({"r501", "r502", "r503"}, Listed(f.DataGridView1, 1))
+        Assert.Equal({"2", "2"}, {f.TextBox1.Text, f.Label12.Text})
+        Assert.Equal({True, True, False}, {f.Button1.Enabled, f.Button2.Enabled, f.Button3.Enabled})
     End Sub
 
     <Fact>
@@ -456,9 +499,7 @@ Public Class ShipmentAndRateTests
                      End Function
         Assert.Equal({False, False, False}, states(1, 0, 0))
         Assert.Equal({False, False, False}, states(1, 1, 10))
-        Assert.Equal({False, True, True}, states(1, 3, 10))
         Assert.Equal({True, True, True}, states(2, 3, 10))
-        Assert.Equal({True, True, False}, states(3, 3, 10))
     End Sub
 
     <Fact>
@@ -485,7 +526,6 @@ Public Class ShipmentAndRateTests
         Assert.False(asks(f.Button2, 2, "0"))
         Assert.False(asks(f.Button2, 2, "x"))
         Assert.True(asks(f.Button1, 2, ""))
-        Assert.True(asks(f.Button3, 2, ""))
         Assert.True(asks(f.Button2, 1, "3"))
     End Sub
 
@@ -525,78 +565,78 @@ Public Class ShipmentAndRateTests
     End Sub
 
     <Fact>
-    Public Sub RateInsertIsRefusedWhenTheKeysExist()
-        Using conn = Open()
-            Run(conn, "delete from rate where Owner='zz6-ins'")
-            Dim f = NewRates()
-            f.ToolStripLabel1.PerformClick()
-            Exec(f, "RestoreState", Rate("zz6-a", "zz6-ins", "n"))
-            Dim entry As App.State2.FormState = CType(Exec(f, "CaptureState"), App.State2.FormState)
-            ' The screen's order: the exists check, then the insert.
-            Assert.False(Store.Data.DataAccess5.RunTsmRule(entry.Title, entry.Owner, entry.Note, entry.Label, entry.Source, entry.Description, conn))
-            Assert.True(Store.Data.DataAccess5.RunTspRule(entry, conn))
-            Assert.True(Store.Data.DataAccess5.RunTsmRule(entry.Title, entry.Owner, entry.Note, entry.Label, entry.Source, entry.Description, conn))
-            ' Another key value is another rate.
-            Assert.False(Store.Data.DataAccess5.RunTsmRule(entry.Title, entry.Owner, "other", entry.Label, entry.Source, entry.Description, conn))
-            Dim saved As App.State2.FormState = Store.Data.DataAccess5.ReadEntry("zz6-a", "zz6-ins", "n", "l", "s", "d", conn)
-            Assert.Equal({1.5, 3.0, 4.0, 5.0}, {saved.Rating, saved.Weight, saved.Width, saved.Height})
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub RateEditOfAPickedRowUpdatesTheRowKeyedOnItsOldValues()
-        Using conn = Open()
-            Run(conn, "delete from rate where Owner like 'zz6-upd%'")
-            Assert.True(Store.Data.DataAccess5.RunTspRule(Rate("zz6-b", "zz6-upd", "n"), conn))
-            Assert.True(Store.Data.DataAccess5.RunTspRule(Rate("zz6-c", "zz6-upd", "n"), conn))
-
-            ' The picked row, read back by its keys, fills the locked fields and is kept in State.
-            Dim f = NewRates()
-            Exec(f, "ApplyDefaults")
-            Dim picked As App.State2.FormState = Store.Data.DataAccess5.ReadEntry("zz6-b", "zz6-upd", "n", "l", "s", "d", conn)
-            SetField(f, "State", picked)
-            Exec(f, "RestoreState", picked)
-            f.ToolStripLabel2.PerformClick()
-            Assert.All(RateLocked(f), Sub(isLocked) Assert.False(isLocked))
-            Assert.Equal({False, False, False, True, True}, RateToolbar(f))
-
-            f.MyTextBox2.Text = "zz6-upd2"
-            f.MyTextBox6.Text = "9"
-            Dim old As App.State2.FormState = CType(GetField(f, "State"), App.State2.FormState)
-            Dim edited As App.State2.FormState = CType(Exec(f, "CaptureState"), App.State2.FormState)
-            Assert.True(Store.Data.DataAccess5.RunTsqRule(edited, old.Title, old.Owner, old.Note, old.Label, old.Source, old.Description, conn))
-            Assert.Equal(9.0, Store.Data.DataAccess5.ReadEntry("zz6-b", "zz6-upd2", "n", "l", "s", "d", conn).Height)
-            Assert.Equal("", Store.Data.DataAccess5.ReadEntry("zz6-b", "zz6-upd", "n", "l", "s", "d", conn).Title)
-            Assert.Equal(5.0, Store.Data.DataAccess5.ReadEntry("zz6-c", "zz6-upd", "n", "l", "s", "d", conn).Height)
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub RateDeleteAsksFirstAndRemovesOnlyThatRate()
-        Dim f = NewRates()
-        Dim seen As New List(Of ExitConfirmation.ConfirmationDialog)
-        Dim closer = Answer(DialogResult.No, seen)
+    Public Sub RateSaveInsertsTheNewRateListsItAndRefusesItsKeysAgain()
+        SeedRates("zz6-ins")
+        Dim f = ShownRates()
+        Dim seen As New List(Of App.TitleBar.BorderlessForm)
+        Dim closer = Answer(DialogResult.OK, seen)
         Try
-            ' No entry in the fields: no question. An entry and a No: nothing else happens.
-            f.ToolStripButton2.PerformClick()
-            Assert.Empty(seen)
-            Exec(f, "RestoreState", Rate("zz6-d", "zz6-del", "n"))
-            f.ToolStripButton2.PerformClick()
-            Assert.Single(seen)
-            Assert.Equal("zz6-d", f.MyTextBox1.Text)
+            ' Saved, then refused as existing: each shows its message.
+            For i As Integer = 1 To 2
+                f.ToolStripLabel1.PerformClick()
+                Exec(f, "RestoreState", Rate("zz6-a", "zz6-ins", "n"))
+                f.ToolStripButton1.PerformClick()
+                Pump(Function() Not f.BackgroundWorker1.IsBusy)
+            Next
         Finally
             closer.Stop()
         End Try
+        Assert.Equal(2, seen.Count)
+        Assert.Equal("zz6-a,zz6-ins,1.5,n,l,s,d,3,4,5", StoredRates())
+        Assert.Equal({"zz6-a"}, Listed(f.DataGridView1, 1))
+    End Sub
 
-        Using conn = Open()
-            Run(conn, "delete from rate where Owner='zz6-del'")
-            Store.Data.DataAccess5.RunTspRule(Rate("zz6-d", "zz6-del", "n"), conn)
-            Store.Data.DataAccess5.RunTspRule(Rate("zz6-e", "zz6-del", "n"), conn)
-            Dim current As App.State2.FormState = CType(Exec(f, "CaptureState"), App.State2.FormState)
-            Assert.True(Store.Data.DataAccess5.RunTsrRule(current.Title, current.Owner, current.Note, current.Label, current.Source, current.Description, conn))
-            Assert.False(Store.Data.DataAccess5.RunTsrRule(current.Title, current.Owner, current.Note, current.Label, current.Source, current.Description, conn))
-            Assert.Equal("zz6-e", Store.Data.DataAccess5.ReadEntry("zz6-e", "zz6-del", "n", "l", "s", "d", conn).Title)
-        End Using
+    <Fact>
+    Public Sub RateEditOfAClickedRowUpdatesThatRateByItsOldKeysAndListsIt()
+        SeedRates("zz6-upd", "zz6-b", "zz6-c")
+        Dim f = ShownRates()
+        ' The clicked row, read back by its keys, fills the locked fields.
+        ClickRate(f, 0)
+        Assert.Equal({"zz6-b", "zz6-upd", "5"}, {f.MyTextBox1.Text, f.MyTextBox2.Text, f.MyTextBox6.Text})
+        f.ToolStripLabel2.PerformClick()
+        Assert.All(RateLocked(f), Sub(isLocked) Assert.False(isLocked))
+        f.MyTextBox2.Text = "zz6-upd2"
+        f.MyTextBox6.Text = "9"
+        Dim seen As New List(Of App.TitleBar.BorderlessForm)
+        Dim closer = Answer(DialogResult.OK, seen)
+        Try
+            f.ToolStripButton1.PerformClick()
+            Pump(Function() Not f.BackgroundWorker1.IsBusy)
+        Finally
+            closer.Stop()
+        End Try
+        Assert.Single(seen)
+        Assert.Equal("zz6-b,zz6-upd2,1.5,n,l,s,d,3,4,9;zz6-c,zz6-upd,1.5,n,l,s,d,3,4,5", StoredRates())
+        Assert.Equal({"zz6-upd2", "zz6-upd"}, Listed(f.DataGridView1, 2))
+        Assert.All(RateLocked(f), Sub(isLocked) Assert.True(isLocked))
+    End Sub
+
+    <Fact>
+    Public Sub RateDeleteAsksFirstAndRemovesOnlyTheClickedRate()
+        SeedRates("zz6-del", "zz6-d", "zz6-e")
+        Dim f = ShownRates()
+        Dim seen As New List(Of ExitConfirmation.ConfirmationDialog)
+        Dim closer = Answer(DialogResult.No, seen)
+        Try
+            ' No entry in the fields: no question. The clicked rate and a No: nothing else happens.
+            f.ToolStripButton2.PerformClick()
+            Assert.Empty(seen)
+            ClickRate(f, 0)
+            f.ToolStripButton2.PerformClick()
+            Assert.Single(seen)
+            Assert.Equal("zz6-d", f.MyTextBox1.Text)
+            ' An OK deletes it, tells so and lists the rest.
+            closer.Stop()
+            closer = Answer(DialogResult.OK, seen)
+            f.ToolStripButton2.PerformClick()
+            Pump(Function() Not f.BackgroundWorker1.IsBusy)
+        Finally
+            closer.Stop()
+        End Try
+        Assert.Equal(3, seen.Count)
+        Assert.Equal("zz6-e,zz6-del,1.5,n,l,s,d,3,4,5", StoredRates())
+        Assert.Equal({"zz6-e"}, Listed(f.DataGridView1, 1))
+        Assert.Equal("", f.MyTextBox1.Text)
     End Sub
 
     <Fact>
