@@ -3,8 +3,10 @@
 -- Database.DataQueries.ReadRecord reads it, 支出流水 as App.Data4.DataAccess5.ReadRecord reads it.
 SET NAMES utf8mb4;
 
+-- phyCode is the inquiry's entry number, which the add-inquiry screen's insert writes into city
+-- and its other SQL (the number generator, the exists check, read, update, delete) keys on phyCode.
 CREATE TABLE phy (
-  phyCode BIGINT AUTO_INCREMENT PRIMARY KEY,
+  phyCode BIGINT NOT NULL,
   phyDateTime DATETIME,
   city VARCHAR(255),
   province VARCHAR(255),
@@ -27,7 +29,14 @@ CREATE TABLE phy (
   OtherPrice VARCHAR(255)
 );
 
-CREATE VIEW phy_allOnly AS SELECT * FROM phy;
+CREATE TRIGGER phy_entryNumber BEFORE INSERT ON phy FOR EACH ROW SET NEW.phyCode = NEW.city;
+
+-- The inquiry lists (the add-inquiry screen, the inquiry record): the screen's twenty columns in
+-- the order it writes and reads them, the entry number first and the day second, so that a date
+-- range's end day counts whole.
+CREATE VIEW phy_allOnly AS SELECT city, DATE(phyDateTime) phyDateTime, province, country, phyOrderNo,
+  phyBillno, YSBillNo, clientCode, subject, unit, Amount1, field1, field2, field3, field4, Amount2,
+  ClientPrice, KLPrice, LMPrice, OtherPrice FROM phy;
 
 CREATE TABLE 支出流水 (
   ID BIGINT AUTO_INCREMENT PRIMARY KEY,
@@ -59,9 +68,11 @@ CREATE TABLE 银行开户行 (ID BIGINT PRIMARY KEY);
 CREATE TABLE 物流公司 (ID VARCHAR(255) PRIMARY KEY);
 CREATE TABLE 供应商 (ID VARCHAR(255) PRIMARY KEY);
 
+-- The product picker (App.Views.MainForm) puts its filler row's "" in the first column and hands
+-- back the first cell as the goods name: the name comes first.
 CREATE TABLE product (
-  P_id INT AUTO_INCREMENT PRIMARY KEY,
   P_name VARCHAR(255),
+  P_id INT AUTO_INCREMENT PRIMARY KEY,
   P_weight DOUBLE,
   P_tpye VARCHAR(255)
 );

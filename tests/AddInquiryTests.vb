@@ -6,10 +6,8 @@ Imports App.State2
 
 ' The add-inquiry screen (Hardware.MainForm) and its three pickers (the lookup picker
 ' DataViewer.MainForm, the product picker App.Views.MainForm, the rate picker hb.DialogForm), driven
-' through their own controls and handlers. The program's connection string is hidden, so a screen
-' reaches no database by itself: where a job needs one, the test calls the data function that the
-' screen's handler calls, with a connection of its own (APP_TEST_DB), and hands the result to the
-' screen as the handler would.
+' through their own controls and handlers. Where a job needs the database, the test logs in
+' (NOTES.md, "Behind the login") and the screen and its workers open their own connections.
 Public Class AddInquiryTests
     Implements IDisposable
 
@@ -23,12 +21,51 @@ Public Class AddInquiryTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Try
+            If _answerer IsNot Nothing Then _answerer.Dispose()
             For Each f As Form In _forms
                 f.Dispose()
             Next
         Finally
+            aj.AppContext.UserConnectionArgs = _login
             SynchronizationContext.SetSynchronizationContext(_previousContext)
         End Try
+    End Sub
+
+    ' The whole test connection string in the login's first part, and a server time with a time of
+    ' day, as the login leaves them; Dispose gives back the login before.
+    Private ReadOnly _login As fs.CommandArgs = aj.AppContext.UserConnectionArgs
+
+    Private Shared Sub LogIn()
+        aj.AppContext.UserConnectionArgs = New fs.CommandArgs()
+        aj.AppContext.UserConnectionArgs.taw = Environment.GetEnvironmentVariable("APP_TEST_DB")
+        aj.AppContext.CurrentTime = Now
+    End Sub
+
+    ' From the call on, each message window is confirmed as it opens and each question answered OK
+    ' or No (_ok); the questions' texts and the number of messages are kept.
+    Private _answerer As System.Windows.Forms.Timer
+    Private _ok As Boolean
+    Private _messages As Integer
+    Private ReadOnly _asked As New List(Of String)
+    Private ReadOnly _answered As New HashSet(Of Form)
+
+    Private Sub Answer(ByVal ok As Boolean)
+        _ok = ok
+        If _answerer IsNot Nothing Then Return
+        _answerer = New System.Windows.Forms.Timer()
+        _answerer.Interval = 50
+        AddHandler _answerer.Tick,
+            Sub()
+                For Each d In Application.OpenForms.OfType(Of ExitConfirmation.ConfirmationDialog)().Where(Function(x) _answered.Add(x)).ToList()
+                    If TypeOf d Is App.TitleBar.BorderlessForm Then
+                        _messages += 1
+                    Else
+                        _asked.Add(d.Label1.Text)
+                    End If
+                    If _ok OrElse TypeOf d Is App.TitleBar.BorderlessForm Then d.CommandLink1.PerformClick() Else d.CommandLink2.PerformClick()
+                Next
+            End Sub
+        _answerer.Start()
     End Sub
 
     ' The screen's constructor builds every control and then stops at its first late-bound
@@ -41,6 +78,9 @@ Public Class AddInquiryTests
         Catch ex As TargetInvocationException When TypeOf ex.InnerException Is MissingMemberException
         End Try
         _forms.Add(f)
+        ' Its workers hand their table back through Invoke, which needs the window's handle; the
+        ' main window's tab would make it by showing the screen, whose Load stops the same way.
+        f.Handle.ToString()
         Return f
     End Function
 
@@ -123,65 +163,101 @@ Public Class AddInquiryTests
 
     ' ---- The jobs of the add-inquiry screen ----
 
-    <Fact>
-    Public Sub ListShowsThePhyRowsOfTheToolbarDateRange()
-        Dim f = Screen()
+    ' Logs in, seeds two inquiries a day from 3 to 7 May 2002 (at midnight and late in the day) as
+    ' the screen's save writes them, and lists 4 to 6 May through the refresh button and the
+    ' screen's own worker.
+    Private Function Listed() As Hardware.MainForm
+        LogIn()
         Using conn = Open()
             Run(conn, "delete from phy where phyDateTime between '2002-05-01' and '2002-05-31'")
-            For Each d In {#5/3/2002#, #5/4/2002#, #5/6/2002#, #5/7/2002#}
-                Database.DataQueries.InsertRecord(Inquiry("L" & d.Day, d), conn)
+            For d As Integer = 3 To 7
+                For n As Integer = 1 To 2
+                    Database.DataQueries.InsertRecord(Inquiry("200205" & Format(d, "00") & Format(n, "0000"), New Date(2002, 5, d).AddHours(If(n = 1, 0, 23.5))), conn)
+                Next
             Next
-            DirectCast(Field(f, "_savedFilter"), DateTimePicker).Value = #5/4/2002#
-            DirectCast(Field(f, "aacr"), DateTimePicker).Value = #5/6/2002#
-            ' What the list worker hands to the form.
-            Dim table As DataTable = Hardware.MainForm.LookupValue(DirectCast(Field(f, "_savedFilter"), DateTimePicker), DirectCast(Field(f, "aacr"), DateTimePicker), conn)
-            [Call](f, "OnDataTableChanged", table, EventArgs.Empty)
         End Using
-        Dim entries = f.DataGridView1.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells("city").Value)).OrderBy(Function(s) s).ToArray()
-        Assert.Equal(New String() {"L4", "L6"}, entries)
+        Dim f = Screen()
+        DirectCast(Field(f, "_savedFilter"), DateTimePicker).Value = #5/4/2002 3:00:00 PM#
+        DirectCast(Field(f, "aacr"), DateTimePicker).Value = #5/6/2002 8:00:00 AM#
+        f.ToolStripButton4.PerformClick()
+        Pump(Function() Not f.BackgroundWorker1.IsBusy)
+        Return f
+    End Function
+
+    Private Shared Function Numbers(ByVal f As Hardware.MainForm) As String()
+        Return f.DataGridView1.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(0).Value)).ToArray()
+    End Function
+
+    Private Shared Function Stored(ByVal sql As String, ByVal entryNo As String) As Object
+        Using conn = Open()
+            Dim cmd As New MySqlCommand(sql, conn)
+            cmd.Parameters.AddWithValue("@p0", entryNo)
+            Return cmd.ExecuteScalar()
+        End Using
+    End Function
+
+    ' Clicks a cell of the row, as the mouse does.
+    Private Shared Sub ClickRow(ByVal f As Hardware.MainForm, ByVal row As Integer)
+        f.DataGridView1.CurrentCell = f.DataGridView1.Rows(row).Cells(0)
+        Raise(f.DataGridView1, "OnCellMouseClick", New DataGridViewCellMouseEventArgs(0, row, 5, 5, New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)))
     End Sub
 
     <Fact>
-    Public Sub AddClearsAndUnlocksTheFieldsForANewEntryNumber()
-        Dim f = Screen()
-        [Call](f, "EnableControlsForMode")
+    Public Sub ListShowsTheInquiriesOfTheChosenDaysWholeInTheScreensColumns()
+        Dim f = Listed()
+        Assert.Equal(New String() {"200205040001", "200205040002", "200205050001", "200205050002", "200205060001", "200205060002"}, Numbers(f).OrderBy(Function(s) s).ToArray())
+        Assert.Equal(20, f.DataGridView1.Columns.Count)
+        Assert.Equal(#5/4/2002#, f.DataGridView1.Rows(0).Cells(1).Value)
+        Assert.Equal("client", f.DataGridView1.Rows(0).Cells(2).Value)
+        Assert.Equal("note", f.DataGridView1.Rows(0).Cells(19).Value)
+    End Sub
+
+    <Fact>
+    Public Sub AddGivesTheFirstFreeNumberOfTheDayAndSaveStoresTheInquiryOnce()
+        Dim f = Listed()
+        Dim today As String = Format(Now, "yyyyMMdd")
+        Using conn = Open()
+            Run(conn, "delete from phy where phyCode between @p0 and @p1", today & "0000", today & "9999")
+            Database.DataQueries.InsertRecord(Inquiry(today & "0001", Now), conn)
+        End Using
         f.MyTextBox2.Text = "old"
         f.ToolStripLabel1.PerformClick()
+        Assert.Equal(today & "0002", f.MyTextBox14.Text)
         Assert.Equal("", f.MyTextBox2.Text)
         Assert.False(f.MyTextBox2.ReadOnly)
-        Assert.True(f.MyComboBox1.Enabled)
-        Assert.True(f.ToolStripButton1.Enabled)
         Assert.False(f.ToolStripLabel1.Enabled)
-        Assert.True(CBool(Field(f, "_isLoaded")))
-        ' The number the add puts in the entry box: today's date and the first free serial.
-        Using conn = Open()
-            Dim code As String = Hardware.MainForm.ReadValue(conn)
-            Assert.Matches("^" & Format(Now, "yyyyMMdd") & "\d{4}$", code)
-            Assert.False(Hardware.MainForm.CheckCondition(code, conn))
-        End Using
+
+        f.MyTextBox2.Text = "client S"
+        f.MyTextBox5.Text = "10" : f.MyTextBox7.Text = "2.5" : f.MyTextBox3.Text = "3"
+        f.RadioButton2.Checked = True
+        Answer(True)
+        f.ToolStripButton1.PerformClick()
+        Assert.Equal("client S|10|2.5|3", Stored("select concat_ws('|',province,phyOrderNo,field4,field1) from phy where phyCode=@p0", today & "0002"))
+        ' The saved row joins the list in the screen's columns, and the fields lock.
+        Dim added As DataGridViewRow = f.DataGridView1.Rows(6)
+        Assert.Equal(New Object() {today & "0002", "client S"}, {added.Cells(0).Value, added.Cells(2).Value})
+        Assert.True(f.MyTextBox2.ReadOnly)
+
+        ' The next add gives 0003; the number of a saved inquiry is refused with a message.
+        f.ToolStripLabel1.PerformClick()
+        Assert.Equal(today & "0003", f.MyTextBox14.Text)
+        f.MyTextBox14.Text = today & "0002"
+        f.ToolStripButton1.PerformClick()
+        Assert.Equal(2, _messages)
+        Assert.Equal(1L, Stored("select count(*) from phy where phyCode=@p0", today & "0002"))
+        Assert.Equal(7, f.DataGridView1.Rows.Count)
+        Assert.True(f.ToolStripButton1.Enabled)
     End Sub
 
     <Fact>
     Public Sub OpeningARowShowsItsRecordAndLocksTheFields()
-        Dim f = Screen()
-        Using conn = Open()
-            Run(conn, "delete from phy where phyDateTime between '2002-06-01' and '2002-06-30'")
-            Database.DataQueries.InsertRecord(Inquiry("O1", #6/2/2002#), conn)
-            Database.DataQueries.InsertRecord(Inquiry("O2", #6/3/2002#), conn)
-            Dim day As New DateTimePicker()
-            day.Value = #6/3/2002#
-            [Call](f, "OnDataTableChanged", Hardware.MainForm.LookupValue(day, day, conn), EventArgs.Empty)
-            f.DataGridView1.CurrentCell = f.DataGridView1.Rows(0).Cells(0)
-            ' What the row's click does with a connection: the key from column 0, then the record.
-            Dim key As String = CStr(Hardware.MainForm.GetCellValue(Hardware.MainForm.GetCellAt(Hardware.MainForm.GetRowCells(f.DataGridView1.Rows(Hardware.MainForm.GetCellRowIndex(Hardware.MainForm.GetCurrentCell(f.DataGridView1)))), 0)))
-            Dim record As hr.BoardRecord = DirectCast(Hardware.MainForm.ConvertValue(key, conn), hr.BoardRecord)
-            [Call](f, "ShowRecordInControls", record)
-            [Call](f, "EnableControlsForMode")
-        End Using
-        Assert.Equal("O2", f.MyTextBox14.Text)
+        Dim f = Listed()
+        ClickRow(f, 3)
+        Assert.Equal(Numbers(f)(3), f.MyTextBox14.Text)
         Assert.Equal("client", f.MyTextBox2.Text)
         Assert.Equal("75", f.MyTextBox8.Text)
         Assert.True(f.MyTextBox2.ReadOnly)
+        Assert.True(f.ToolStripLabel2.Enabled)
     End Sub
 
     <Fact>
@@ -215,51 +291,44 @@ Public Class AddInquiryTests
     End Sub
 
     <Fact>
-    Public Sub SaveInsertsTheEnteredRecordAndUpdatesAnOpenedOne()
-        Dim f = Screen()
-        aj.AppContext.CurrentTime = #8/1/2002 9:30:00 AM#
-        f.ToolStripLabel1.PerformClick()
-        f.MyTextBox14.Text = "S1"
-        f.MyTextBox2.Text = "client S"
-        f.MyTextBox5.Text = "10" : f.MyTextBox7.Text = "2.5" : f.MyTextBox3.Text = "3"
-        f.RadioButton2.Checked = True
-        Dim record = DirectCast([Call](f, "BuildRecordFromControls"), hr.BoardRecord)
-        Using conn = Open()
-            Assert.True(Hardware.MainForm.TestRelation(record, conn))
-            Dim code As Long = CLng(New MySqlCommand("select LAST_INSERT_ID()", conn).ExecuteScalar())
-            Dim saved = DirectCast(Hardware.MainForm.ConvertValue(CStr(code), conn), hr.BoardRecord)
-            Assert.Equal("S1", saved.Label)
-            Assert.Equal("client S", saved.Title)
-            Assert.Equal(10.0, saved.Rate)
-            Assert.Equal(2.5, saved.Scale)
-
-            ' The opened record edited and saved again: phy's SQL keys it on phyCode.
-            f.GetType().GetField("_currentRecord", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(f, saved)
-            f.MyTextBox2.Text = "client T"
-            Assert.True(Hardware.MainForm.TestRelationWithOption(DirectCast([Call](f, "BuildRecordFromControls"), hr.BoardRecord), CStr(code), conn))
-            Assert.Equal("client T", DirectCast(Hardware.MainForm.ConvertValue(CStr(code), conn), hr.BoardRecord).Title)
-            Assert.True(Hardware.MainForm.MatchValue(CStr(code), conn))
-            Assert.False(Hardware.MainForm.CheckCondition(CStr(code), conn))
-        End Using
+    Public Sub EditedInquiryIsSavedAndRewrittenInItsGridRow()
+        Dim f = Listed()
+        ClickRow(f, 2)
+        Dim entryNo As String = f.MyTextBox14.Text
+        f.ToolStripLabel2.PerformClick()
+        f.MyTextBox2.Text = "client T"
+        Answer(True)
+        f.ToolStripButton1.PerformClick()
+        Assert.Equal("client T", Stored("select province from phy where phyCode=@p0", entryNo))
+        Assert.Equal(New Object() {entryNo, "client T", "note"}, {f.DataGridView1.Rows(2).Cells(0).Value, f.DataGridView1.Rows(2).Cells(2).Value, f.DataGridView1.Rows(2).Cells(19).Value})
+        Assert.Equal(6, f.DataGridView1.Rows.Count)
+        Assert.True(f.MyTextBox2.ReadOnly)
+        Assert.Equal(1, _messages)
     End Sub
 
     <Fact>
-    Public Sub DeleteAsksWithTheEntryNumberAndNothingWithoutOne()
-        Dim f = Screen()
+    Public Sub DeleteAsksWithTheEntryNumberAndRemovesTheInquiryOnOk()
+        Dim f = Listed()
+        Answer(False)
         f.MyTextBox14.Text = ""
         f.ToolStripButton2.PerformClick()
-        Assert.Empty(Application.OpenForms.OfType(Of ExitConfirmation.ConfirmationDialog)())
+        Assert.Empty(_asked)
 
-        Dim asked As String = Nothing
-        f.MyTextBox14.Text = "D9"
-        WithPicker(Of ExitConfirmation.ConfirmationDialog)(
-            Sub() f.ToolStripButton2.PerformClick(),
-            Sub(d)
-                asked = d.Label1.Text
-                d.CommandLink2.PerformClick()
-            End Sub)
-        Assert.EndsWith("D9", asked)
-        Assert.Equal("D9", f.MyTextBox14.Text)
+        ClickRow(f, 0)
+        Dim entryNo As String = f.MyTextBox14.Text
+        f.ToolStripButton2.PerformClick()
+        Assert.EndsWith(entryNo, Assert.Single(_asked))
+        Assert.Equal(1L, Stored("select count(*) from phy where phyCode=@p0", entryNo))
+
+        Answer(True)
+        f.ToolStripButton2.PerformClick()
+        Pump(Function() Not f.BackgroundWorker1.IsBusy)
+        Assert.Equal(0L, Stored("select count(*) from phy where phyCode=@p0", entryNo))
+        ' The list loads again without it, and the fields are emptied.
+        Assert.Equal(5, f.DataGridView1.Rows.Count)
+        Assert.DoesNotContain(entryNo, Numbers(f))
+        Assert.Equal("", f.MyTextBox14.Text)
+        Assert.Equal(1, _messages)
     End Sub
 
     ' ---- The charge calculator ----
@@ -432,57 +501,59 @@ Public Class AddInquiryTests
         Assert.False(d.Visible)
     End Sub
 
+    ' Products whose names hold 螺: two weighed (kinds 1 and 0), one of weight 0; and another name.
+    Private Shared Sub SeedProducts()
+        Using conn = Open()
+            Run(conn, "delete from product where P_name in ('螺栓','螺母','螺钉','垫片')")
+            Run(conn, "insert into product(P_name,P_weight,P_tpye) values ('螺栓',2,'1'),('螺钉',0,'1'),('垫片',1,'1'),('螺母',1,'0')")
+        End Using
+    End Sub
+
+    Private Shared Function Names(ByVal p As App.Views.MainForm) As String()
+        Return p.DataGridView1.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(0).Value)).ToArray()
+    End Function
+
     <Fact>
-    Public Sub ProductPickerOpensWithTheBoxTextAndHandsBackTheFirstFourCells()
+    Public Sub ProductPickerListsTheWeighedProductsOfTheBoxTextAndHandsBackTheName()
+        SeedProducts()
+        LogIn()
         Dim f = Screen()
-        f.MyTextBox12.Text = "bolt"
-        Dim shown As String = Nothing
+        f.MyTextBox12.Text = "螺"
+        Dim listed() As String = Nothing
         WithPicker(Of App.Views.MainForm)(
             Sub() Raise(f.Label20, "OnClick", EventArgs.Empty),
             Sub(p)
-                shown = p.MyTextBox1.Text
-                [Call](p, "SetGridRows", Table(4, {"7", "bolt M6", "2", "1"}), EventArgs.Empty)
-                [Call](p, "AdjustGrid")
-                p.DataGridView1.CurrentCell = p.DataGridView1.Rows(0).Cells(0)
+                listed = Names(p)
+                p.DataGridView1.CurrentCell = p.DataGridView1.Rows(1).Cells(0)
+                p.DataGridView1.Focus()
                 Raise(p, "OnKeyDown", New KeyEventArgs(Keys.Enter))
             End Sub)
-        Assert.Equal("bolt", shown)
-        Assert.Equal("7", f.MyTextBox12.Text)
-        Dim picked = DirectCast(aj.AppContext.CurrentConfig, App.Records.ConfigRecord)
-        Assert.Equal(New Object() {"bolt M6", "2", "1"}, {picked.SecondValue, picked.ThirdValue, picked.FourthValue})
+        ' In P_id order, and the empty filler row below them.
+        Assert.Equal(New String() {"螺栓", "螺母", ""}, listed)
+        Assert.Equal("螺母", f.MyTextBox12.Text)
     End Sub
 
     <Fact>
-    Public Sub ProductPickerNeverPicksItsFillerRow()
-        Dim p As New App.Views.MainForm("")
-        _forms.Add(p)
-        p.Show()
-        Pump(Function() Not Busy(p))
-        [Call](p, "SetGridRows", Table(4, {"7", "bolt", "2", "1"}), EventArgs.Empty)
-        [Call](p, "AdjustGrid")
-        Assert.Equal(2, p.DataGridView1.Rows.Count)
-        p.DataGridView1.CurrentCell = p.DataGridView1.Rows(1).Cells(0)
-        p.DataGridView1.Focus()
-        Raise(p, "OnKeyDown", New KeyEventArgs(Keys.Enter))
-        Assert.True(p.Visible)
-        Assert.Equal("", DirectCast(aj.AppContext.CurrentConfig, App.Records.ConfigRecord).FirstValue)
-    End Sub
-
-    <Fact>
-    Public Sub ProductQueryListsTheWeighedProductsOfTheChosenKind()
-        Dim p As New App.Views.MainForm("螺")
-        _forms.Add(p)
-        p.Show()
-        Pump(Function() Not Busy(p))
-        p.RadioButton2.Checked = True
-        Raise(p.Label23, "OnClick", EventArgs.Empty)
-        Pump(Function() Not Busy(p))
-        Using conn = Open()
-            Run(conn, "delete from product where P_name like '%螺%'")
-            Run(conn, "insert into product(P_name,P_weight,P_tpye) values ('螺栓',2,'1'),('螺母',1,'0'),('螺钉',0,'1'),('垫片',1,'1')")
-            ' What the picker's worker runs with a connection: the statement the picker built.
-            Dim t As DataTable = App.Data3.SqlDataGateway.FillTable(Field(p, "QuerySql"), "product", conn)
-            Assert.Equal(New String() {"螺栓"}, t.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("P_name"))).ToArray())
-        End Using
+    Public Sub ProductPickerListsTheChosenKindAndNeverPicksItsFillerRow()
+        SeedProducts()
+        LogIn()
+        Dim f = Screen()
+        f.MyTextBox12.Text = "螺"
+        Dim listed() As String = Nothing
+        Dim stayed As Boolean
+        WithPicker(Of App.Views.MainForm)(
+            Sub() Raise(f.Label20, "OnClick", EventArgs.Empty),
+            Sub(p)
+                p.RadioButton2.Checked = True
+                Raise(p.Label23, "OnClick", EventArgs.Empty)
+                Pump(Function() Not Busy(p))
+                listed = Names(p)
+                p.DataGridView1.CurrentCell = p.DataGridView1.Rows(1).Cells(0)
+                Raise(p.DataGridView1, "OnMouseDoubleClick", New MouseEventArgs(MouseButtons.Left, 2, 5, 5, 0))
+                stayed = p.Visible
+            End Sub)
+        Assert.Equal(New String() {"螺栓", ""}, listed)
+        Assert.True(stayed)
+        Assert.Equal("螺", f.MyTextBox12.Text)
     End Sub
 End Class

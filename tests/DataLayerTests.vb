@@ -47,11 +47,11 @@ Public Class DataLayerTests
         Using conn = Open()
             Run(conn, "delete from phy where phyDateTime between '2001-03-01' and '2001-03-31'")
             For Each d In {#3/4/2001#, #3/5/2001#, #3/7/2001#, #3/8/2001#}
-                Assert.True(DataQueries.InsertRecord(Inquiry("R" & d.Day, d, "C"), conn))
+                Assert.True(DataQueries.InsertRecord(Inquiry("9" & d.Day, d, "C"), conn))
             Next
             Dim t As DataTable = DataQueries.GetTableByDateRange(Picker(#3/5/2001 10:00:00 AM#), Picker(#3/7/2001#), conn)
             Dim labels = t.Rows.Cast(Of DataRow)().Select(Function(row) CStr(row("city"))).OrderBy(Function(s) s).ToArray()
-            Assert.Equal(New String() {"R5", "R7"}, labels)
+            Assert.Equal(New String() {"95", "97"}, labels)
         End Using
     End Sub
 
@@ -59,11 +59,11 @@ Public Class DataLayerTests
     Public Sub PhyRowsByClientCodeMatchOnlyThatClient()
         Using conn = Open()
             Run(conn, "delete from phy where clientCode in ('K1','K''2')")
-            DataQueries.InsertRecord(Inquiry("A", #4/1/2001#, "K1"), conn)
-            DataQueries.InsertRecord(Inquiry("B", #4/1/2001#, "K'2"), conn)
+            DataQueries.InsertRecord(Inquiry("1", #4/1/2001#, "K1"), conn)
+            DataQueries.InsertRecord(Inquiry("2", #4/1/2001#, "K'2"), conn)
             Dim t As DataTable = DataQueries.GetTableByFilter("K'2", conn)
             Assert.Equal(1, t.Rows.Count)
-            Assert.Equal("B", t.Rows(0)("city"))
+            Assert.Equal("2", t.Rows(0)("city"))
         End Using
     End Sub
 
@@ -71,7 +71,7 @@ Public Class DataLayerTests
     Public Sub PhyRowsByFilterTextAndFailedQueriesComeBackEmpty()
         Using conn = Open()
             Run(conn, "delete from phy where clientCode='F1'")
-            DataQueries.InsertRecord(Inquiry("F", #5/1/2001#, "F1"), conn)
+            DataQueries.InsertRecord(Inquiry("3", #5/1/2001#, "F1"), conn)
             Assert.Equal(1, DataQueries.GetTableByKey("phy_allOnly where clientCode='F1'", conn).Rows.Count)
             Dim failed As DataTable = DataQueries.GetTableByKey("no_such_table", conn)
             Assert.Equal(0, failed.Columns.Count)
@@ -81,14 +81,14 @@ Public Class DataLayerTests
     <Fact>
     Public Sub PhyRecordIsInsertedReadUpdatedAndDeleted()
         Using conn = Open()
-            Assert.True(DataQueries.InsertRecord(Inquiry("E1", #6/1/2001#, "X"), conn))
-            Dim code As Long = LastId(conn)
+            Dim code As Long = 200106010001
+            Assert.True(DataQueries.InsertRecord(Inquiry(CStr(code), #6/1/2001#, "X"), conn))
             Assert.True(DataQueries.RecordExists(code, conn))
 
             Dim read As hr.BoardRecord = DataQueries.ReadRecord(code, conn)
             Assert.Equal(code, read.Sequence)
             Assert.Equal(#6/1/2001#, read.Timestamp)
-            Assert.Equal("E1", read.Label)
+            Assert.Equal(CStr(code), read.Label)
             Assert.Equal("X", read.Owner)
             Assert.Equal(1.5, read.Rate)
             Assert.Equal(8.0, read.Depth)
@@ -114,7 +114,7 @@ Public Class DataLayerTests
         Using conn = Open()
             Dim today As Long = CLng(Format(Now, "yyyyMMdd")) * 10000
             Run(conn, "delete from phy where phyCode between @p0 and @p1", today, today + 9999)
-            Run(conn, "insert into phy(phyCode) values (@p0),(@p1)", today + 1, today + 2)
+            Run(conn, "insert into phy(city) values (@p0),(@p1)", today + 1, today + 2)
             Assert.Equal(CStr(today + 3), DataQueries.GenerateUniqueName(conn))
             Run(conn, "delete from phy where phyCode between @p0 and @p1", today, today + 9999)
         End Using

@@ -2,9 +2,9 @@ Imports System.Reflection
 Imports System.Threading
 Imports MySql.Data.MySqlClient
 
-' The record screens (hx.ToolbarData: inquiries, ht.ReportForm: payments) and the two statistics
-' screens (DataReports.DataReportForm, GridReports.ReportGridForm), driven through their own
-' controls. The program's connection string is hidden, so a screen's own worker reaches no
+' The record screens (hx.ToolbarData: inquiries, whose loads InquiryRecordTests runs;
+' ht.ReportForm: payments) and the two statistics screens (DataReports.DataReportForm,
+' GridReports.ReportGridForm), driven through their own controls. The program's connection string is hidden, so a screen's own worker reaches no
 ' database: where a job needs one, the test does what the worker does with a connection of its own
 ' (APP_TEST_DB), calling the same data function with the screen's own inputs, and hands the result
 ' to the screen as the worker would.
@@ -113,19 +113,8 @@ Public Class ReportsTests
     End Sub
 
     <Fact>
-    Public Sub InquiriesAndPaymentsAreListedForTheDatesOnTheToolbar()
+    Public Sub PaymentsAreListedForTheDatesOnTheToolbar()
         Using conn = Open()
-            Run(conn, "delete from phy where phyDateTime between '1997-06-01' and '1997-06-30 23:59:59'")
-            Inquiry(conn, #6/3/1997 11:00:00 PM#, "Q3", "C", 1)
-            Inquiry(conn, #6/4/1997#, "Q4", "C", 1)
-            Inquiry(conn, #6/6/1997#, "Q6", "C", 1)
-            Dim inquiries As hx.ToolbarData = Screen(Of hx.ToolbarData)()
-            Field(inquiries, "dtpStart").Value = #6/4/1997#
-            Field(inquiries, "dtpEnd").Value = #6/6/1997#
-            Click(inquiries, inquiries.ToolStripButton4)
-            Deliver(inquiries, "ShowData", "BackgroundWorker1_RunWorkerCompleted", Database.DataQueries.GetTableByDateRange(Field(inquiries, "dtpStart"), Field(inquiries, "dtpEnd"), conn))
-            Assert.Equal(New String() {"Q4", "Q6"}, Column(inquiries.DataGridView1, "city").OrderBy(Function(s) s).ToArray())
-
             Run(conn, "delete from 支出流水 where 日期 between '1997-06-01' and '1997-06-30 23:59:59'")
             Payment(conn, #6/3/1997 11:00:00 PM#, "P3", "S", 1)
             Payment(conn, #6/4/1997#, "P4", "S", 1)
@@ -141,17 +130,8 @@ Public Class ReportsTests
     End Sub
 
     <Fact>
-    Public Sub InquiriesOfAClientAndPaymentsOfASupplierAreListedFromTheSearchBox()
+    Public Sub PaymentsOfASupplierAreListedFromTheSearchBox()
         Using conn = Open()
-            Run(conn, "delete from phy where clientCode in ('K''7','K7')")
-            Inquiry(conn, #7/1/1997#, "A", "K'7", 1)
-            Inquiry(conn, #7/1/1997#, "B", "K7", 1)
-            Dim inquiries As hx.ToolbarData = Screen(Of hx.ToolbarData)()
-            inquiries.ToolStripTextBox1.Text = " K'7 "
-            Click(inquiries, inquiries.ToolStripButton1)
-            Deliver(inquiries, "ShowData", "BackgroundWorker2_RunWorkerCompleted", Database.DataQueries.GetTableByFilter(Field(inquiries, "MySheetNewName"), conn))
-            Assert.Equal(New String() {"A"}, Column(inquiries.DataGridView1, "city"))
-
             Run(conn, "delete from 支出流水 where 供应商ID in ('S''7','S7')")
             Payment(conn, #7/1/1997#, "X", "S'7", 1)
             Payment(conn, #7/2/1997#, "Y", "S7", 1)
@@ -164,7 +144,7 @@ Public Class ReportsTests
     End Sub
 
     <Fact>
-    Public Sub FilterPanelRefusesEmptyInputsAndSurvivesAFailedQuery()
+    Public Sub FilterPanelRefusesEmptyInputs()
         Dim seen As New List(Of App.TitleBar.BorderlessForm)
         Dim closer As Windows.Forms.Timer = Dismisser(seen)
         Try
@@ -174,21 +154,6 @@ Public Class ReportsTests
             RaiseClick(payments.Label8)
             Assert.Equal(2, seen.Count)
             Assert.False(inquiries.BackgroundWorker3.IsBusy Or payments.BackgroundWorker3.IsBusy)
-
-            ' The WHERE fragments around the values are hidden strings, so the statement the
-            ' panel builds is not valid SQL: the query comes back as a table without columns,
-            ' and the screen shows it empty and stops its progress view.
-            inquiries.MyTextBox1.Text = "京A"
-            RaiseClick(inquiries.Label8)
-            Assert.True(inquiries.BackgroundWorker3.IsBusy)
-            Pump(Function() Not inquiries.BackgroundWorker3.IsBusy)
-            Using conn = Open()
-                Deliver(inquiries, "ShowData", "BackgroundWorker3_RunWorkerCompleted", Database.DataQueries.GetTableByKey(Field(inquiries, "filterSql"), conn))
-            End Using
-            Assert.Equal(0, inquiries.DataGridView1.Rows.Count)
-            Pump(Function() Not inquiries.MyProgress1.Visible, 3000)
-            Assert.False(inquiries.MyProgress1.Visible)
-            Assert.Equal(2, seen.Count)
         Finally
             closer.Dispose()
         End Try
@@ -208,10 +173,10 @@ Public Class ReportsTests
     Public Sub InquiryStatisticsListTheChosenDaysWithTheirTotalsUnderTheirColumns()
         Using conn = Open()
             Run(conn, "delete from phy where phyDateTime between '1996-02-01' and '1996-02-29 23:59:59'")
-            Inquiry(conn, #2/9/1996 11:59:59 PM#, "before", "C", 100)
-            Inquiry(conn, #2/10/1996#, "D10", "C", 1)
-            Inquiry(conn, #2/12/1996 11:59:59 PM#, "D12", "C", 2)
-            Inquiry(conn, #2/13/1996#, "after", "C", 100)
+            Inquiry(conn, #2/9/1996 11:59:59 PM#, "9", "C", 100)
+            Inquiry(conn, #2/10/1996#, "10", "C", 1)
+            Inquiry(conn, #2/12/1996 11:59:59 PM#, "12", "C", 2)
+            Inquiry(conn, #2/13/1996#, "13", "C", 100)
             Dim stats As DataReports.DataReportForm = Screen(Of DataReports.DataReportForm)()
             Field(stats, "dates").Value = #2/10/1996 3:00:00 PM#
             Field(stats, "datei").Value = #2/12/1996 8:00:00 AM#
@@ -219,7 +184,7 @@ Public Class ReportsTests
             stats.GetType().GetField("saveparams", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(stats, hm.DataResolver.xnw(Field(stats, "dates"), Field(stats, "datei"), conn))
             Deliver(stats, "MygridBind", "BackgroundWorker1_RunWorkerCompleted", hm.DataResolver.xnu(Field(stats, "dates"), Field(stats, "datei"), conn))
 
-            Assert.Equal(New String() {"D10", "D12"}, Column(stats.DataGridView1, "city"))
+            Assert.Equal(New String() {"10", "12"}, Column(stats.DataGridView1, "city"))
             ' The two rows and the filler row below them.
             Assert.Equal(3, stats.DataGridView1.Rows.Count)
             AssertTotals(stats.DataGridView1, stats.DataGridView2, {"phyOrderNo", "field1", "field2", "field3", "field4", "ClientPrice"})

@@ -144,7 +144,7 @@ Namespace Database
             Dim params() As MySqlParameter
             Dim cmdd As MySqlCommand
 
-            ' phyCode is not in the column list, so Sequence is never written by an insert.
+            ' phyCode is not in the column list: phy takes it from city, the entry number (Label).
             sqltxt = "insert into phy(clientCode,city,province,country,phyOrderNo,phyBillno,YSBillNo,phyDateTime,subject,unit,Amount1,field1,field2,field3,field4,Amount2,ClientPrice,KLPrice,LMPrice,OtherPrice) " & _
 "values(?clientCode,?city,?province,?country,?phyOrderNo,?phyBillno,?YSBillNo,?phyDateTime,?subject,?unit,?Amount1,?field1,?field2,?field3,?field4,?Amount2,?ClientPrice,?KLPrice,?LMPrice,?OtherPrice)"
             params = New MySqlParameter() { _

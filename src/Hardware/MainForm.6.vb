@@ -328,7 +328,7 @@ Namespace Hardware
         End Sub
 
         ''' <summary>
-        ''' Appends a saved record: to the listed phy table (its columns in ReadRecord's order) when
+        ''' Appends a saved record: to the listed phy_allOnly table (the screen's twenty columns) when
         ''' the grid is bound, else as a row of the twenty captioned columns.
         ''' </summary>
         Private Sub AddRecordRow(record As hr.BoardRecord)
@@ -338,7 +338,7 @@ Namespace Hardware
                 DataGridView1.Rows.Add(New Object() {record.Label, FormatText(record.Timestamp, Localization.StringTable.acbo(6240))}.Concat(rest).ToArray())
             Else
                 Dim row As DataRow = table.NewRow()
-                row.ItemArray = New Object() {DBNull.Value, record.Timestamp, record.Label}.Concat(rest).ToArray()
+                row.ItemArray = New Object() {record.Label, record.Timestamp}.Concat(rest).ToArray()
                 table.Rows.Add(row)
             End If
         End Sub

@@ -138,7 +138,7 @@ Friend Class ToolbarData
         Dim rowHeight As Integer = DataGridView1.RowTemplate.Height
         Try
             ' No filler is added after a failed load (no table, or one without columns), or when the
-            ' first column takes no text, as phy's auto-number phyCode does not.
+            ' first column takes no text, as phy's number phyCode does not.
             DataGridView1.DataSource.Rows.Add("")
             Dim lastRow As Integer = DataGridView1.RowCount - 1
             If lastRow = 0 Then
