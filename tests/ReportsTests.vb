@@ -2,9 +2,9 @@ Imports System.Reflection
 Imports System.Threading
 Imports MySql.Data.MySqlClient
 
-' The record screens (hx.ToolbarData: inquiries, ht.ReportForm: payments) and the two statistics
-' screens (DataReports.DataReportForm, GridReports.ReportGridForm), driven through their own
-' controls. The program's connection string is hidden, so a screen's own worker reaches no
+' The record screens (hx.ToolbarData: inquiries, whose loads InquiryRecordTests runs;
+' ht.ReportForm: payments) and the two statistics screens (DataReports.DataReportForm,
+' GridReports.ReportGridForm), driven through their own controls. The program's connection string is hidden, so a screen's own worker reaches no
 ' database: where a job needs one, the test does what the worker does with a connection of its own
 ' (APP_TEST_DB), calling the same data function with the screen's own inputs, and hands the result
 ' to the screen as the worker would. The statistics tests log in instead (NOTES.md, "Behind the
@@ -90,11 +90,6 @@ Public Class ReportsTests
         Return closer
     End Function
 
-    ' An inquiry with the entry number in city and its amounts in the columns the totals add up.
-    Private Shared Sub Inquiry(ByVal conn As MySqlConnection, ByVal day As Date, ByVal entryNo As String, ByVal client As String, ByVal amount As Double)
-        Run(conn, "insert into phy(phyDateTime,city,clientCode,phyOrderNo,field1,field2,field3,field4,ClientPrice,KLPrice,LMPrice) values(@p0,@p1,@p2,@p3,@p3*2,@p3*3,@p3*4,@p3*5,@p3*6,0,0)", day, entryNo, client, amount)
-    End Sub
-
     ' A payment with its number in 单号 and its amounts in the columns the totals add up.
     Private Shared Function Payment(ByVal conn As MySqlConnection, ByVal day As Date, ByVal no As String, ByVal supplier As String, ByVal amount As Double) As Long
         Run(conn, "insert into 支出流水(日期,单号,供应商ID,索取费用,现金支付,每件金额,出库重量,国际运费,领用人,开始时间,结束时间) values(@p0,@p1,@p2,@p3,@p3*2,@p3*3,@p3*4,@p3*5,@p3*6,0,0)", day, no, supplier, amount)
@@ -115,19 +110,8 @@ Public Class ReportsTests
     End Sub
 
     <Fact>
-    Public Sub InquiriesAndPaymentsAreListedForTheDatesOnTheToolbar()
+    Public Sub PaymentsAreListedForTheDatesOnTheToolbar()
         Using conn = Open()
-            Run(conn, "delete from phy where phyDateTime between '1997-06-01' and '1997-06-30 23:59:59'")
-            Inquiry(conn, #6/3/1997 11:00:00 PM#, "Q3", "C", 1)
-            Inquiry(conn, #6/4/1997#, "Q4", "C", 1)
-            Inquiry(conn, #6/6/1997#, "Q6", "C", 1)
-            Dim inquiries As hx.ToolbarData = Screen(Of hx.ToolbarData)()
-            Field(inquiries, "dtpStart").Value = #6/4/1997#
-            Field(inquiries, "dtpEnd").Value = #6/6/1997#
-            Click(inquiries, inquiries.ToolStripButton4)
-            Deliver(inquiries, "ShowData", "BackgroundWorker1_RunWorkerCompleted", Database.DataQueries.GetTableByDateRange(Field(inquiries, "dtpStart"), Field(inquiries, "dtpEnd"), conn))
-            Assert.Equal(New String() {"Q4", "Q6"}, Column(inquiries.DataGridView1, "city").OrderBy(Function(s) s).ToArray())
-
             Run(conn, "delete from 支出流水 where 日期 between '1997-06-01' and '1997-06-30 23:59:59'")
             Payment(conn, #6/3/1997 11:00:00 PM#, "P3", "S", 1)
             Payment(conn, #6/4/1997#, "P4", "S", 1)
@@ -143,17 +127,8 @@ Public Class ReportsTests
     End Sub
 
     <Fact>
-    Public Sub InquiriesOfAClientAndPaymentsOfASupplierAreListedFromTheSearchBox()
+    Public Sub PaymentsOfASupplierAreListedFromTheSearchBox()
         Using conn = Open()
-            Run(conn, "delete from phy where clientCode in ('K''7','K7')")
-            Inquiry(conn, #7/1/1997#, "A", "K'7", 1)
-            Inquiry(conn, #7/1/1997#, "B", "K7", 1)
-            Dim inquiries As hx.ToolbarData = Screen(Of hx.ToolbarData)()
-            inquiries.ToolStripTextBox1.Text = " K'7 "
-            Click(inquiries, inquiries.ToolStripButton1)
-            Deliver(inquiries, "ShowData", "BackgroundWorker2_RunWorkerCompleted", Database.DataQueries.GetTableByFilter(Field(inquiries, "MySheetNewName"), conn))
-            Assert.Equal(New String() {"A"}, Column(inquiries.DataGridView1, "city"))
-
             Run(conn, "delete from 支出流水 where 供应商ID in ('S''7','S7')")
             Payment(conn, #7/1/1997#, "X", "S'7", 1)
             Payment(conn, #7/2/1997#, "Y", "S7", 1)
@@ -166,7 +141,7 @@ Public Class ReportsTests
     End Sub
 
     <Fact>
-    Public Sub FilterPanelRefusesEmptyInputsAndSurvivesAFailedQuery()
+    Public Sub FilterPanelRefusesEmptyInputs()
         Dim seen As New List(Of App.TitleBar.BorderlessForm)
         Dim closer As Windows.Forms.Timer = Dismisser(seen)
         Try
@@ -176,21 +151,6 @@ Public Class ReportsTests
             RaiseClick(payments.Label8)
             Assert.Equal(2, seen.Count)
             Assert.False(inquiries.BackgroundWorker3.IsBusy Or payments.BackgroundWorker3.IsBusy)
-
-            ' The WHERE fragments around the values are hidden strings, so the statement the
-            ' panel builds is not valid SQL: the query comes back as a table without columns,
-            ' and the screen shows it empty and stops its progress view.
-            inquiries.MyTextBox1.Text = "京A"
-            RaiseClick(inquiries.Label8)
-            Assert.True(inquiries.BackgroundWorker3.IsBusy)
-            Pump(Function() Not inquiries.BackgroundWorker3.IsBusy)
-            Using conn = Open()
-                Deliver(inquiries, "ShowData", "BackgroundWorker3_RunWorkerCompleted", Database.DataQueries.GetTableByKey(Field(inquiries, "filterSql"), conn))
-            End Using
-            Assert.Equal(0, inquiries.DataGridView1.Rows.Count)
-            Pump(Function() Not inquiries.MyProgress1.Visible, 3000)
-            Assert.False(inquiries.MyProgress1.Visible)
-            Assert.Equal(2, seen.Count)
         Finally
             closer.Dispose()
         End Try
