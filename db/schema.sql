@@ -29,8 +29,10 @@ CREATE TABLE phy (
 
 CREATE VIEW phy_allOnly AS SELECT * FROM phy;
 
+-- ID is a shipment's code: the add-shipment screen looks a row up in ID by the code that its
+-- insert stores in 酒店编号, so an insert without an ID takes that code as its ID.
 CREATE TABLE 支出流水 (
-  ID BIGINT AUTO_INCREMENT PRIMARY KEY,
+  ID VARCHAR(255),
   日期 DATETIME,
   酒店编号 VARCHAR(255),
   供应商ID VARCHAR(255),
@@ -53,6 +55,7 @@ CREATE TABLE 支出流水 (
   单号 VARCHAR(255),
   已结算 INT NOT NULL DEFAULT 0
 );
+CREATE TRIGGER 支出流水编号 BEFORE INSERT ON 支出流水 FOR EACH ROW SET NEW.ID = IFNULL(NEW.ID, NEW.酒店编号);
 
 CREATE TABLE Account (id BIGINT PRIMARY KEY, AccountName VARCHAR(255), BankID BIGINT);
 CREATE TABLE 银行开户行 (ID BIGINT PRIMARY KEY);

@@ -120,61 +120,6 @@ Public Class DataLayerTests
         End Using
     End Sub
 
-    ' An expense row as the add-shipment screen builds it.
-    Private Shared Function Expense(ByVal day As Date, ByVal supplier As String, ByVal fee As Double, ByVal cash As Double) As Timing.TimestampRecord
-        Dim r As New Timing.TimestampRecord()
-        r.Timestamp = day
-        r.Label = "L"
-        r.Title = supplier
-        r.Notes = "acct"
-        r.Rate = fee
-        r.Weight = cash
-        r.Kind = "k"
-        r.Comment = "no"
-        Return r
-    End Function
-
-    Private Shared Function SaveExpense(ByVal conn As MySqlConnection, ByVal r As Timing.TimestampRecord) As Long
-        Assert.True(App.Data4.DataAccess5.SaveRecord(r, conn))
-        Dim id As Long = LastId(conn)
-        Run(conn, "insert ignore into Account(id, AccountName, BankID) values (@p0, 'acct', null)", id)
-        Return id
-    End Function
-
-    <Fact>
-    Public Sub ExpensesByDateRangeTakeWholeDaysNewestFirst()
-        Using conn = Open()
-            Run(conn, "delete from 支出流水 where 日期 between '2002-01-01' and '2002-01-31 23:59:59'")
-            SaveExpense(conn, Expense(#1/9/2002 11:59:00 PM#, "S", 0, 1))
-            SaveExpense(conn, Expense(#1/10/2002#, "S", 0, 2))
-            SaveExpense(conn, Expense(#1/12/2002 11:59:00 PM#, "S", 0, 3))
-            SaveExpense(conn, Expense(#1/13/2002#, "S", 0, 4))
-            Dim t As DataTable = App.Data4.DataAccess5.BuildDateRangeTable(Picker(#1/10/2002#), Picker(#1/12/2002#), conn)
-            Assert.Equal(New Double() {3, 2}, t.Rows.Cast(Of DataRow)().Select(Function(row) CDbl(row("现金支付"))).ToArray())
-            Assert.Equal("acct", t.Rows(0)("支出帐户名称"))
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub ExpensesBySupplierAndItsUnsettledOnes()
-        Using conn = Open()
-            Run(conn, "delete from 支出流水 where 供应商ID in ('SUP1','SUP2')")
-            Dim settled As Long = SaveExpense(conn, Expense(#2/1/2002#, "SUP1", 0, 1))
-            SaveExpense(conn, Expense(#2/2/2002#, "SUP1", 0, 2))
-            SaveExpense(conn, Expense(#2/3/2002#, "SUP2", 0, 3))
-            Run(conn, "update 支出流水 set 已结算=1 where ID=@p0", settled)
-
-            Assert.Equal(2, App.Data4.DataAccess5.LoadFilteredTable("SUP1", conn).Rows.Count)
-            Dim open As DataTable = App.Data4.DataAccess5.LoadTableByKey("SUP1", conn)
-            Assert.Equal(1, open.Rows.Count)
-            Assert.Equal(2.0, CDbl(open.Rows(0)("现金支付")))
-
-            ' Undoing the settlement puts the row back into the supplier's open list.
-            Assert.True(App.Data4.DataAccess5.ExecuteCommand(settled, conn))
-            Assert.Equal(2, App.Data4.DataAccess5.LoadTableByKey("SUP1", conn).Rows.Count)
-        End Using
-    End Sub
-
     <Fact>
     Public Sub WeeklySummarySumsTheCashOfRowOneAndIsEmptyWithoutIt()
         Using conn = Open()
@@ -189,35 +134,6 @@ Public Class DataLayerTests
             Assert.Equal(0L, none.Counter)
             Assert.Equal(0.0, none.Weight)
             Run(conn, "delete from 支出流水 where ID=1")
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub ExpenseRecordIsSavedReadAndUpdated()
-        Using conn = Open()
-            Dim r = Expense(#3/3/2002#, "SUP3", 1.25, 20)
-            r.Source = "5kg"
-            r.Depth = 4
-            Dim id As Long = SaveExpense(conn, r)
-            Assert.True(App.Data4.DataAccess5.HasRecords(id, conn))
-
-            Dim read As Timing.TimestampRecord = App.Data4.DataAccess5.ReadRecord(id, conn)
-            Assert.Equal(id, read.Sequence)
-            Assert.Equal(#3/3/2002#, read.Timestamp)
-            Assert.Equal("L", read.Label)
-            Assert.Equal("SUP3", read.Title)
-            Assert.Equal(1.25, read.Rate)
-            Assert.Equal("5kg", read.Source)
-            Assert.Equal(20.0, read.Weight)
-            Assert.Equal(4.0, read.Depth)
-
-            read.Title = "SUP4"
-            read.Weight = 30
-            Assert.True(App.Data4.DataAccess5.UpdateRecord(read, id, conn))
-            Dim updated = App.Data4.DataAccess5.ReadRecord(id, conn)
-            Assert.Equal("SUP4", updated.Title)
-            Assert.Equal(30.0, updated.Weight)
-            Assert.False(App.Data4.DataAccess5.UpdateRecord(read, -1, conn))
         End Using
     End Sub
 

@@ -3,15 +3,16 @@ Imports System.Threading
 Imports MySql.Data.MySqlClient
 
 ' The add-shipment screen (App.Search.MainForm) and the rate-table screen (App.Forms2.MainForm),
-' driven through their own controls and handlers. The program's own connection string is hidden,
-' so the screens reach no database themselves: where a job needs one, the test runs the data
-' function that the screen calls with a connection that it opens (APP_TEST_DB), and hands the
-' result to the screen the way the screen's handler does.
+' driven through their own controls and handlers. The add-shipment screen runs behind the login
+' (see LogIn) on the test database (APP_TEST_DB). For the rate table, where a job needs a
+' database, the test runs the data function that the screen calls with a connection that it
+' opens, and hands the result to the screen the way its handler does.
 Public Class ShipmentAndRateTests
     Implements IDisposable
 
     Private ReadOnly _previousContext As SynchronizationContext = SynchronizationContext.Current
     Private ReadOnly _forms As New List(Of Form)
+    Private ReadOnly _login As fs.CommandArgs = aj.AppContext.UserConnectionArgs
 
     Public Sub New()
         ' Worker completions come back to this thread, as they do to the program's UI thread.
@@ -23,6 +24,7 @@ Public Class ShipmentAndRateTests
         For Each f As Form In _forms
             f.Dispose()
         Next
+        aj.AppContext.UserConnectionArgs = _login
         SynchronizationContext.SetSynchronizationContext(_previousContext)
     End Sub
 
@@ -144,13 +146,66 @@ Public Class ShipmentAndRateTests
         Assert.Equal("10", f.MyTextBox8.Text)
     End Sub
 
-    ' ----- App.Search.MainForm: the ledger jobs -----
+    ' ----- App.Search.MainForm: the ledger jobs, behind the login on the test database -----
+
+    ' Behind the login: the whole test connection string in the login's first part gives each
+    ' screen and worker a working connection of its own.
+    Private Shared Sub LogIn()
+        aj.AppContext.UserConnectionArgs = New fs.CommandArgs() With {.taw = Environment.GetEnvironmentVariable("APP_TEST_DB")}
+    End Sub
+
+    ' The screen as the main window opens it, with the rest of its Load run past the member whose
+    ' name is hidden, and its range pickers on the given day.
+    Private Function OpenShipment(ByVal day As Date) As App.Search.MainForm
+        LogIn()
+        Dim f = NewShipment()
+        Assert.NotEqual(IntPtr.Zero, f.Handle)
+        App.Search.MainForm.SetSensorPayload(f.MyProgress1, f.Panel2)
+        Exec(f, "WriteColumnHeaders")
+        Exec(f, "ApplyControlStates")
+        CType(GetField(f, "_lateBoundTarget"), DateTimePicker).Value = day
+        CType(GetField(f, "_fromPicker"), DateTimePicker).Value = day
+        Return f
+    End Function
+
+    Private Shared Sub Accounts(ByVal conn As MySqlConnection)
+        Run(conn, "insert ignore into Account(id, AccountName, BankID) values (9101, 'acct-a', null), (9102, 'acct-b', null)")
+    End Sub
+
+    ' A row stored as the screen's insert stores one (every field set), without an ID, with its
+    ' account in 帐户ID.
+    Private Shared Sub Seed(ByVal conn As MySqlConnection, ByVal code As String, ByVal day As Date, ByVal supplier As String, ByVal account As Integer, Optional ByVal settled As Integer = 0)
+        Accounts(conn)
+        Run(conn, "insert into 支出流水(酒店编号, 日期, 供应商ID, 帐户ID, 索取费用, 重量, 合计, 易腐费用, 配送费用, 运费, 其他费用, 现金支付, 每件金额, 出库重量, 国际运费, 备注, 领用人, 开始时间, 结束时间, 单号, 已结算) values (@p0, @p1, @p2, @p3, 1, '', '', '', '', '', '', 1, 1, 1, 1, '', 1, 1, 1, '', @p4)", code, day, supplier, account, settled)
+    End Sub
+
+    Private Shared Function Stored(ByVal conn As MySqlConnection, ByVal sql As String, ByVal code As String) As Object
+        Dim cmd As New MySqlCommand(sql, conn)
+        cmd.Parameters.AddWithValue("@p0", code)
+        Return cmd.ExecuteScalar()
+    End Function
+
+    ' The values a grid column shows, without the empty rows below the listed ones.
+    Private Shared Function Shown(ByVal grid As DataGridView, ByVal column As String) As String()
+        Return grid.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow AndAlso Not IsDBNull(r.Cells(0).Value) AndAlso r.Cells(0).Value IsNot Nothing).Select(Function(r) CStr(r.Cells(column).Value)).ToArray()
+    End Function
+
+    Private Shared Sub ListRange(ByVal f As App.Search.MainForm)
+        f.ToolStripButton4.PerformClick()
+        Pump(Function() Not f.BackgroundWorker1.IsBusy)
+    End Sub
+
+    ' A click on a grid row: the screen reads the row by its first cell.
+    Private Shared Sub Pick(ByVal f As App.Search.MainForm, ByVal row As Integer)
+        f.DataGridView1.CurrentCell = f.DataGridView1.Rows(row).Cells(0)
+        Exec(f, "OnCellMouseClick", f.DataGridView1, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+    End Sub
 
     ' A shipment as the screen's fields hold it.
     Private Shared Sub Fill(ByVal f As App.Search.MainForm, ByVal code As String, ByVal supplier As String)
         f.MyTextBox14.Text = code
         f.MyTextBox2.Text = supplier
-        f.MyTextBox4.Text = "acct"
+        f.MyTextBox4.Text = "9101"
         f.MyTextBox5.Text = "2"
         f.MyComboBox1.Text = "s1"
         f.MyComboBox2.Text = "s2"
@@ -170,85 +225,120 @@ Public Class ShipmentAndRateTests
 
     <Fact>
     Public Sub ShipmentNewUnlocksTheFieldsBlanksThemAndTheCodeIsTheDaysFirstFreeSerial()
-        Dim f = NewShipment()
-        Exec(f, "ApplyControlStates")
+        Dim today As String = "B" & Format(Now, "yyyyMMdd")
+        Using conn = Open()
+            Run(conn, "delete from 支出流水 where 酒店编号 like @p0", today & "%")
+            Seed(conn, today & "0001", #1/1/2003#, "S", 9101)
+            Seed(conn, today & "0003", #1/1/2003#, "S", 9101)
+        End Using
+        Dim f = OpenShipment(#5/10/2024#)
         Fill(f, "X", "S")
         f.ToolStripLabel1.PerformClick()
         Assert.All(Locked(f), Sub(isLocked) Assert.False(isLocked))
         Assert.Equal({False, False, False, True, True}, {f.ToolStripLabel1.Enabled, f.ToolStripLabel2.Enabled, f.ToolStripButton2.Enabled, f.ToolStripButton1.Enabled, f.ToolStripButton3.Enabled})
         Assert.Equal({"", "0", ""}, {f.MyTextBox2.Text, f.MyTextBox8.Text, f.MyComboBox1.Text})
-        Assert.True(CBool(GetField(f, "_isDirty")))
+        ' "B", today, and the first serial no row holds.
+        Assert.Equal(today & "0002", f.MyTextBox14.Text)
+    End Sub
 
-        ' The new code the screen then asks for: "B", today, and the first serial not taken.
+    <Fact>
+    Public Sub ShipmentSaveInsertsANewCodeOnceAndTheSavedRowIsListedWithItsAccountAndCanBePicked()
         Using conn = Open()
-            Assert.Equal("B" & Format(Now, "yyyyMMdd") & "0001", App.Data4.DataAccess5.GenerateUniqueCode(conn))
+            ' Saved rows take the work date.
+            Run(conn, "delete from 支出流水 where 日期 between '2024-05-10' and '2024-05-10 23:59:59'")
+            Accounts(conn)
+            Dim f = OpenShipment(#5/10/2024#)
+            Dim prompts As New List(Of App.TitleBar.BorderlessForm)
+            Dim closer = WhenOpen(Of App.TitleBar.BorderlessForm)(Sub(open) open.Close(), prompts)
+            Try
+                ' Saved before any range is listed: the row joins the screen's own columns.
+                f.ToolStripLabel1.PerformClick()
+                Fill(f, "zz15-s1", "SUPB")
+                f.ToolStripButton1.PerformClick()
+                Assert.Equal({"zz15-s1", "SUPB"}, {CStr(f.DataGridView1.Rows(0).Cells(0).Value), CStr(f.DataGridView1.Rows(0).Cells(2).Value)})
+                Assert.Equal("SUPB", Stored(conn, "select 供应商ID from 支出流水 where ID=@p0", "zz15-s1"))
+
+                ' The same code again is refused and the form stays in new-record mode.
+                f.ToolStripLabel1.PerformClick()
+                Fill(f, "zz15-s1", "SUPC")
+                f.ToolStripButton1.PerformClick()
+                Assert.Equal(1L, CLng(Stored(conn, "select count(*) from 支出流水 where 酒店编号=@p0", "zz15-s1")))
+                Assert.True(f.ToolStripButton1.Enabled)
+
+                ' Listed, it shows its account's name; saved while listed, a row keeps its ID.
+                f.ToolStripButton3.PerformClick()
+                ListRange(f)
+                Assert.Equal({"zz15-s1"}, Shown(f.DataGridView1, "ID"))
+                Assert.Equal({"acct-a"}, Shown(f.DataGridView1, "支出帐户名称"))
+                f.ToolStripLabel1.PerformClick()
+                Fill(f, "zz15-s2", "SUPD")
+                f.ToolStripButton1.PerformClick()
+                Pick(f, 1)
+                Assert.Equal({"zz15-s2", "SUPD", "note"}, {f.MyTextBox14.Text, f.MyTextBox2.Text, f.MyTextBox13.Text})
+            Finally
+                closer.Stop()
+            End Try
         End Using
     End Sub
 
     <Fact>
-    Public Sub ShipmentListByDateRangeFillsTheGridAndAPickedRowFillsTheLockedForm()
+    Public Sub ShipmentListShowsTheDaysRowsAndEditSaveUpdatesThePickedRow()
         Using conn = Open()
             Run(conn, "delete from 支出流水 where 日期 between '2004-02-01' and '2004-02-29 23:59:59'")
-            Dim f = NewShipment()
-            Fill(f, "E-1", "SUPA")
-            Dim record As Timing.TimestampRecord = CType(Exec(f, "BuildRecordFromControls"), Timing.TimestampRecord)
-            record.Timestamp = #2/3/2004 8:00:00 AM#
-            Assert.True(App.Data4.DataAccess5.SaveRecord(record, conn))
-            Dim id As Long = CLng(New MySqlCommand("select LAST_INSERT_ID()", conn).ExecuteScalar())
-            Run(conn, "insert ignore into Account(id, AccountName, BankID) values (@p0, 'acct', null)", id)
+            Seed(conn, "zz15-e0", #2/2/2004 11:59:00 PM#, "S0", 9101)
+            Seed(conn, "zz15-e1", #2/3/2004 8:00:00 AM#, "S1", 9101)
+            Seed(conn, "zz15-e2", #2/3/2004 9:00:00 AM#, "S2", 9102)
+            Seed(conn, "zz15-e3", #2/4/2004#, "S3", 9102)
+            Dim f = OpenShipment(#2/3/2004#)
+            ListRange(f)
+            Assert.Equal({"zz15-e2", "zz15-e1"}, Shown(f.DataGridView1, "ID"))
+            Assert.Equal({"acct-b", "acct-a"}, Shown(f.DataGridView1, "支出帐户名称"))
 
-            ' The worker's table, handed to the form as its Invoke does, with both arguments.
-            ' Refresh runs the screen's list worker; with the hidden login it finds no
-            ' connection and lists nothing.
-            Dim shown = NewShipment()
-            Assert.NotEqual(IntPtr.Zero, shown.Handle)
-            shown.ToolStripButton4.PerformClick()
-            Assert.True(shown.BackgroundWorker1.IsBusy)
-            Pump(Function() Not shown.BackgroundWorker1.IsBusy)
-            Assert.True(CBool(GetField(shown, "_isDirty2")))
-            Dim table As DataTable = App.Data4.DataAccess5.BuildDateRangeTable(Picker(#2/1/2004#), Picker(#2/29/2004#), conn)
-            shown.Invoke(New EventHandler(Sub(s, e) Exec(shown, "OnTableRowChanged", s, e)), New Object() {table, EventArgs.Empty})
-            Assert.Equal(1, shown.DataGridView1.Rows.Count)
-
-            ' The picked row's first cell is the key that the record is read by.
-            Dim key As String = shown.DataGridView1.Rows(0).Cells(0).Value.ToString()
-            Dim picked As Timing.TimestampRecord = App.Data4.DataAccess5.ReadRecord(key, conn)
-            Exec(shown, "PopulateControls", picked)
-            Exec(shown, "ApplyControlStates")
-            Assert.Equal({"E-1", "SUPA", "acct", "2", "s1", "9", "note"}, {shown.MyTextBox14.Text, shown.MyTextBox2.Text, shown.MyTextBox4.Text, shown.MyTextBox5.Text, shown.MyComboBox1.Text, shown.MyTextBox8.Text, shown.MyTextBox13.Text})
-            Assert.All(Locked(shown), Sub(isLocked) Assert.True(isLocked))
+            ' The picked row fills the locked form; edited and saved, that row changes.
+            Pick(f, 1)
+            Assert.Equal({"zz15-e1", "S1"}, {f.MyTextBox14.Text, f.MyTextBox2.Text})
+            Assert.All(Locked(f), Sub(isLocked) Assert.True(isLocked))
+            Dim prompts As New List(Of App.TitleBar.BorderlessForm)
+            Dim closer = WhenOpen(Of App.TitleBar.BorderlessForm)(Sub(open) open.Close(), prompts)
+            Try
+                f.ToolStripLabel2.PerformClick()
+                f.MyTextBox2.Text = "S1-edited"
+                f.ToolStripButton1.PerformClick()
+            Finally
+                closer.Stop()
+            End Try
+            Assert.Equal("S1-edited", Stored(conn, "select 供应商ID from 支出流水 where ID=@p0", "zz15-e1"))
+            Assert.Equal("S2", Stored(conn, "select 供应商ID from 支出流水 where ID=@p0", "zz15-e2"))
+            Assert.Equal({"S2", "S1-edited"}, Shown(f.DataGridView1, "供应商ID"))
+            Assert.Equal({"zz15-e2", "zz15-e1"}, Shown(f.DataGridView1, "ID"))
         End Using
     End Sub
 
     <Fact>
-    Public Sub ShipmentSaveInsertsAfterTheExistsCheckAddsTheGridRowAndUpdatesByKey()
+    Public Sub ShipmentRecordActionAsksFirstAndSetsThatRowsSettledFlag()
         Using conn = Open()
-            Dim f = NewShipment()
-            Exec(f, "WriteColumnHeaders")
-            Fill(f, "E-2", "SUPB")
-            Dim record As Timing.TimestampRecord = CType(Exec(f, "BuildRecordFromControls"), Timing.TimestampRecord)
-            Assert.Equal(#5/10/2024 9:30:00 AM#, record.Timestamp)
-            Assert.Equal(4.5, record.Depth)
-            Assert.True(App.Data4.DataAccess5.SaveRecord(record, conn))
-            Dim id As Long = CLng(New MySqlCommand("select LAST_INSERT_ID()", conn).ExecuteScalar())
-            Assert.True(App.Data4.DataAccess5.HasRecords(id, conn))
-
-            ' The saved record joins the grid: label first in the screen's own columns ...
-            Exec(f, "AppendRecordRow", record)
-            Assert.Equal({"E-2", "SUPB"}, {CStr(f.DataGridView1.Rows(0).Cells(0).Value), CStr(f.DataGridView1.Rows(0).Cells(2).Value)})
-            ' ... and in the order ReadRecord takes the columns once a range is listed.
-            Dim listed As DataTable = App.Data4.DataAccess5.BuildDateRangeTable(Picker(#5/10/2024#), Picker(#5/10/2024#), conn)
-            Exec(f, "OnTableRowChanged", listed, EventArgs.Empty)
-            Dim before As Integer = listed.Rows.Count
-            Exec(f, "AppendRecordRow", record)
-            Assert.Equal(before + 1, f.DataGridView1.Rows.Count)
-            Assert.Equal({"E-2", "SUPB"}, {CStr(listed.Rows(before)("酒店编号")), CStr(listed.Rows(before)("供应商ID"))})
-
-            ' Update: the edited fields go back over the row with that key.
-            f.MyTextBox2.Text = "SUPC"
-            Dim edited As Timing.TimestampRecord = CType(Exec(f, "BuildRecordFromControls"), Timing.TimestampRecord)
-            Assert.True(App.Data4.DataAccess5.UpdateRecord(edited, id, conn))
-            Assert.Equal("SUPC", App.Data4.DataAccess5.ReadRecord(id, conn).Title)
+            Run(conn, "delete from 支出流水 where 酒店编号 like 'zz15-a%'")
+            Seed(conn, "zz15-a1", #3/3/2004 10:00:00 AM#, "S", 9101, 1)
+            Seed(conn, "zz15-a2", #3/3/2004 11:00:00 AM#, "S", 9101, 1)
+            Dim f = OpenShipment(#3/3/2004#)
+            ListRange(f)
+            Pick(f, 1)
+            Assert.Equal("zz15-a1", f.MyTextBox14.Text)
+            Dim asked As New List(Of ExitConfirmation.ConfirmationDialog)
+            Dim prompts As New List(Of App.TitleBar.BorderlessForm)
+            Dim confirm = Answer(DialogResult.OK, asked)
+            Dim closer = WhenOpen(Of App.TitleBar.BorderlessForm)(Sub(open) open.Close(), prompts)
+            Try
+                f.ToolStripButton2.PerformClick()
+            Finally
+                confirm.Stop()
+                closer.Stop()
+            End Try
+            Assert.NotEmpty(asked)
+            Assert.Equal({0L, 1L}, {CLng(Stored(conn, "select 已结算 from 支出流水 where ID=@p0", "zz15-a1")), CLng(Stored(conn, "select 已结算 from 支出流水 where ID=@p0", "zz15-a2"))})
+            ' Done, the form is cleared.
+            Assert.Equal("", f.MyTextBox14.Text)
+            Pump(Function() Not f.BackgroundWorker1.IsBusy)
         End Using
     End Sub
 

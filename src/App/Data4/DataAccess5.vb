@@ -9,7 +9,7 @@ Class DataAccess5
         Dim 数据 As DataTable
         Dim 语句 As String
         Dim 表名 As String
-        语句 = "SELECT 支出流水.*,AccountName 支出帐户名称 FROM 支出流水 join Account on Account.id=支出流水.ID LEFT join 银行开户行 on 银行开户行.ID=Account.BankID WHERE DATE_FORMAT(日期,'%Y-%m-%d')>='" & Format(CType(开始时间, DateTimePicker).Value, "yyyy-MM-dd") & "' and DATE_FORMAT(日期,'%Y-%m-%d')<='" & Format(CType(结束时间, DateTimePicker).Value, "yyyy-MM-dd") & "' order by 日期 desc"
+        语句 = "SELECT 支出流水.*,AccountName 支出帐户名称 FROM 支出流水 join Account on Account.id=支出流水.帐户ID LEFT join 银行开户行 on 银行开户行.ID=Account.BankID WHERE DATE_FORMAT(日期,'%Y-%m-%d')>='" & Format(CType(开始时间, DateTimePicker).Value, "yyyy-MM-dd") & "' and DATE_FORMAT(日期,'%Y-%m-%d')<='" & Format(CType(结束时间, DateTimePicker).Value, "yyyy-MM-dd") & "' order by 日期 desc"
         表名 = "支出流水"
         数据 = FillDataTable(语句, 表名, myConnection)
         Return 数据
@@ -18,7 +18,7 @@ Class DataAccess5
         Dim 数据 As DataTable
         Dim 语句 As String
         Dim 表名 As String
-        语句 = "SELECT 支出流水.*,AccountName 支出帐户名称 FROM 支出流水 join Account on Account.id=支出流水.ID LEFT join 银行开户行 on 银行开户行.ID=Account.BankID WHERE 支出流水.供应商ID='" & Global.MySql.Data.MySqlClient.MySqlHelper.EscapeString(CStr(供应商ID)) & "' order by 日期 desc"
+        语句 = "SELECT 支出流水.*,AccountName 支出帐户名称 FROM 支出流水 join Account on Account.id=支出流水.帐户ID LEFT join 银行开户行 on 银行开户行.ID=Account.BankID WHERE 支出流水.供应商ID='" & Global.MySql.Data.MySqlClient.MySqlHelper.EscapeString(CStr(供应商ID)) & "' order by 日期 desc"
         表名 = "支出流水"
         数据 = FillDataTable(语句, 表名, myConnection)
         Return 数据
@@ -30,7 +30,7 @@ Class DataAccess5
         Dim 数据 As DataTable
         Dim 语句 As String
         Dim 表名 As String
-        语句 = "SELECT 支出流水.*,AccountName 支出帐户名称 FROM 支出流水 join Account on Account.id=支出流水.ID LEFT join 银行开户行 on 银行开户行.ID=Account.BankID WHERE 已结算=0 and 支出流水.供应商ID='" & Global.MySql.Data.MySqlClient.MySqlHelper.EscapeString(CStr(供应商ID)) & "'"
+        语句 = "SELECT 支出流水.*,AccountName 支出帐户名称 FROM 支出流水 join Account on Account.id=支出流水.帐户ID LEFT join 银行开户行 on 银行开户行.ID=Account.BankID WHERE 已结算=0 and 支出流水.供应商ID='" & Global.MySql.Data.MySqlClient.MySqlHelper.EscapeString(CStr(供应商ID)) & "'"
         表名 = "支出流水"
         数据 = FillDataTable(语句, 表名, myConnection)
         Return 数据
@@ -114,9 +114,10 @@ Class DataAccess5
         End If
     End Function
     ''' <summary>
-    ''' Fields are read by ordinal, so the column order of 支出流水 fixes the mapping. Ordinals 0 to 20
+    ''' Fields are read by ordinal, so the column order of 支出流水 fixes the mapping. Ordinals 1 to 20
     ''' are assumed to come from 支出流水 ahead of the joined tables' columns. Adding or reordering
-    ''' columns there shifts every later field.
+    ''' columns there shifts every later field. Ordinal 0 is the ID, the code itself; Sequence is left
+    ''' for the caller.
     ''' </summary>
     Public Shared Function ReadRecord(ByVal ID, ByVal myConnection) As Timing.TimestampRecord
         Dim 支出 As Timing.TimestampRecord
@@ -130,7 +131,6 @@ Class DataAccess5
         maReader = 命令.ExecuteReader
         ' A NULL in any mapped column makes its conversion throw.
         If maReader.Read Then
-            支出.Sequence = CLng(maReader.GetValue(0))
             支出.Timestamp = CDate(maReader.GetValue(1))
             支出.Label = CStr(maReader.GetValue(2))
             支出.Title = CStr(maReader.GetValue(3))
@@ -308,8 +308,7 @@ Class DataAccess5
         前缀 = "B" & Now.Year.ToString & Format(Now.Month, "00") & Format(Now.Day, "00")
         数 = 1
         Do
-            ' A code counts as taken when a 支出流水 row has it as its ID, so codes share the ID
-            ' column's value space.
+            ' A code counts as taken when a 支出流水 row has it as its ID.
             b = Not HasRecords(前缀 & Format(数, "0000"), sender)
             If b Then
                 str = 前缀 & Format(数, "0000")

@@ -90,13 +90,13 @@ Namespace App.Search
                 Else
                     Dim record As New TimestampRecord()
                     record = BuildRecordFromControls()
+                    ' The edited record keeps the grid row it was picked from.
+                    record.Sequence = CType(_cachedResults, TimestampRecord).Sequence
                     ' The old label is the lookup key, so a renamed record still finds its
                     ' original row. _cachedResults must hold a TimestampRecord, normally the one
                     ' picked from the grid, or this line throws.
                     Dim updated As Boolean = App.Data4.DataAccess5.UpdateRecord(record, CType(_cachedResults, TimestampRecord).Label, ReadDataValue(conn))
                     If updated Then
-                        ' The grid row is found by record.Sequence, so the row index must match
-                        ' the picked row or another row gets overwritten.
                         WriteRecordFields(record)
                         Dim donePrompt As New BorderlessForm(StringTable.GetText(50530), StringTable.GetText(6344))
                         donePrompt.ShowDialog()
@@ -156,6 +156,12 @@ Namespace App.Search
 
         Private Sub WriteRecordFields(record As TimestampRecord)
             Try
+                ' A listed range binds the 支出流水 rows, whose columns come in the table's order.
+                Dim listed As DataRowView = TryCast(DataGridView1.Rows(CInt(record.Sequence)).DataBoundItem, DataRowView)
+                If listed IsNot Nothing Then
+                    listed.Row.ItemArray = ListedRowValues(record)
+                    Return
+                End If
                 DataGridView1.Rows(CInt(record.Sequence)).Cells(0).Value = record.Label
                 ' The timestamp is written as text using a format string from StringTable.
                 DataGridView1.Rows(CInt(record.Sequence)).Cells(1).Value = Format(record.Timestamp, StringTable.GetText(6240))

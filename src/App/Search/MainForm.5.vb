@@ -362,19 +362,23 @@ Namespace App.Search
 
         ''' <summary>
         ''' Adds a saved record to the grid. The grid holds either the 20 columns of
-        ''' WriteColumnHeaders (label first) or, once a range is listed, the bound 支出流水 rows
-        ''' (ID first, then the record's fields in the order ReadRecord takes them).
+        ''' WriteColumnHeaders (label first) or, once a range is listed, the bound 支出流水 rows.
         ''' </summary>
         Private Sub AppendRecordRow(record As TimestampRecord)
-            Dim rest As Object() = {record.Title, record.Notes, record.Rate, record.Source, record.Target, record.Owner, record.Region, record.Author, record.Category, record.Weight, record.Offset, record.Ratio, record.Scale, record.Kind, record.Margin, record.Padding, record.Depth, record.Comment}
             Dim table As DataTable = TryCast(DataGridView1.DataSource, DataTable)
             If table Is Nothing Then
-                DataGridView1.Rows.Add(New Object() {record.Label, Format(record.Timestamp, Localization.StringTable.GetText(6240))}.Concat(rest).ToArray())
+                DataGridView1.Rows.Add(New Object() {record.Label, Format(record.Timestamp, Localization.StringTable.GetText(6240))}.Concat(ListedRowValues(record).Skip(3)).ToArray())
             Else
                 Dim row As DataRow = table.NewRow()
-                row.ItemArray = New Object() {DBNull.Value, record.Timestamp, record.Label}.Concat(rest).ToArray()
+                row.ItemArray = ListedRowValues(record)
                 table.Rows.Add(row)
             End If
         End Sub
+
+        ' A bound 支出流水 row's values: the ID (the code), then the record's fields in the order
+        ' ReadRecord takes them.
+        Private Shared Function ListedRowValues(record As TimestampRecord) As Object()
+            Return {record.Label, record.Timestamp, record.Label, record.Title, record.Notes, record.Rate, record.Source, record.Target, record.Owner, record.Region, record.Author, record.Category, record.Weight, record.Offset, record.Ratio, record.Scale, record.Kind, record.Margin, record.Padding, record.Depth, record.Comment}
+        End Function
     End Class
 End Namespace
