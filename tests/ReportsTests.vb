@@ -125,18 +125,6 @@ Public Class ReportsTests
             Click(inquiries, inquiries.ToolStripButton4)
             Deliver(inquiries, "ShowData", "BackgroundWorker1_RunWorkerCompleted", Database.DataQueries.GetTableByDateRange(Field(inquiries, "dtpStart"), Field(inquiries, "dtpEnd"), conn))
             Assert.Equal(New String() {"Q4", "Q6"}, Column(inquiries.DataGridView1, "city").OrderBy(Function(s) s).ToArray())
-
-            Run(conn, "delete from 支出流水 where 日期 between '1997-06-01' and '1997-06-30 23:59:59'")
-            Payment(conn, #6/3/1997 11:00:00 PM#, "P3", "S", 1)
-            Payment(conn, #6/4/1997#, "P4", "S", 1)
-            Payment(conn, #6/6/1997 11:00:00 PM#, "P6", "S", 1)
-            Dim payments As ht.ReportForm = Screen(Of ht.ReportForm)()
-            Field(payments, "pdn_dtpicker1").Value = #6/4/1997#
-            Field(payments, "pdn_dtpicker2").Value = #6/6/1997#
-            Click(payments, payments.ToolStripButton4)
-            Deliver(payments, "toulist", "btaso", App.Data4.DataAccess5.BuildDateRangeTable(Field(payments, "pdn_dtpicker1"), Field(payments, "pdn_dtpicker2"), conn))
-            ' Newest first.
-            Assert.Equal(New String() {"P6", "P4"}, Column(payments.DataGridView1, "单号"))
         End Using
     End Sub
 
@@ -151,15 +139,6 @@ Public Class ReportsTests
             Click(inquiries, inquiries.ToolStripButton1)
             Deliver(inquiries, "ShowData", "BackgroundWorker2_RunWorkerCompleted", Database.DataQueries.GetTableByFilter(Field(inquiries, "MySheetNewName"), conn))
             Assert.Equal(New String() {"A"}, Column(inquiries.DataGridView1, "city"))
-
-            Run(conn, "delete from 支出流水 where 供应商ID in ('S''7','S7')")
-            Payment(conn, #7/1/1997#, "X", "S'7", 1)
-            Payment(conn, #7/2/1997#, "Y", "S7", 1)
-            Dim payments As ht.ReportForm = Screen(Of ht.ReportForm)()
-            payments.ToolStripTextBox1.Text = " S'7 "
-            Click(payments, payments.ToolStripButton1)
-            Deliver(payments, "toulist", "btaso2", App.Data4.DataAccess5.LoadFilteredTable(Field(payments, "s1"), conn))
-            Assert.Equal(New String() {"X"}, Column(payments.DataGridView1, "单号"))
         End Using
     End Sub
 

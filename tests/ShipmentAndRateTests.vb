@@ -2,11 +2,11 @@ Imports System.Reflection
 Imports System.Threading
 Imports MySql.Data.MySqlClient
 
-' The add-shipment screen (App.Search.MainForm) and the rate-table screen (App.Forms2.MainForm),
-' driven through their own controls and handlers. The add-shipment screen runs behind the login
-' (see LogIn) on the test database (APP_TEST_DB). For the rate table, where a job needs a
-' database, the test runs the data function that the screen calls with a connection that it
-' opens, and hands the result to the screen the way its handler does.
+' The add-shipment screen (App.Search.MainForm), the shipment records (ht.ReportForm) and the
+' rate-table screen (App.Forms2.MainForm), driven through their own controls and handlers. The
+' shipment screens run behind the login (see LogIn) on the test database (APP_TEST_DB). For the
+' rate table, where a job needs a database, the test runs the data function that the screen calls
+' with a connection that it opens, and hands the result to the screen the way its handler does.
 Public Class ShipmentAndRateTests
     Implements IDisposable
 
@@ -479,6 +479,82 @@ Public Class ShipmentAndRateTests
         Assert.Equal(2, lookups.Count)
         Assert.Single(products)
         Assert.Equal({"zz6-supplier", "zz6-account"}, {f.MyTextBox11.Text, f.MyTextBox12.Text})
+    End Sub
+
+    ' ----- ht.ReportForm: the shipment records, behind the login on the test database -----
+
+    ' The screen as the main window opens it; its Load lists today through its own worker.
+    Private Function OpenRecords() As ht.ReportForm
+        LogIn()
+        Dim f As New ht.ReportForm()
+        _forms.Add(f)
+        f.Show()
+        Idle(f)
+        Return f
+    End Function
+
+    Private Shared Sub Idle(ByVal f As ht.ReportForm)
+        Pump(Function() Not (f.BackgroundWorker1.IsBusy Or f.BackgroundWorker2.IsBusy Or f.BackgroundWorker3.IsBusy))
+    End Sub
+
+    <Fact>
+    Public Sub ShipmentRecordsListTodayOnOpeningAndThenTheDaysOnTheToolbar()
+        Using conn = Open()
+            Run(conn, "delete from 支出流水 where date(日期)=@p0 or 日期 between '1997-06-01' and '1997-06-30 23:59:59'", Today)
+            Seed(conn, "zz15-t1", Today.AddHours(8), "S", 9101)
+            Seed(conn, "zz15-t2", Today.AddHours(17), "S", 9102)
+            Seed(conn, "zz15-y", Today.AddMinutes(-1), "S", 9101)
+            Seed(conn, "zz15-3", #6/3/1997 11:59:00 PM#, "S", 9101)
+            Seed(conn, "zz15-4a", #6/4/1997#, "S", 9101)
+            Seed(conn, "zz15-4b", #6/4/1997 12:00:00 PM#, "S", 9102)
+            Seed(conn, "zz15-6", #6/6/1997 11:59:00 PM#, "S", 9102)
+            Seed(conn, "zz15-7", #6/7/1997#, "S", 9101)
+        End Using
+        Dim f = OpenRecords()
+        Assert.Equal({"zz15-t2", "zz15-t1"}, Shown(f.DataGridView1, "ID"))
+        Assert.Equal({"acct-b", "acct-a"}, Shown(f.DataGridView1, "支出帐户名称"))
+
+        ' Whole days from the first to the last, newest first.
+        CType(GetField(f, "pdn_dtpicker1"), DateTimePicker).Value = #6/4/1997 3:00:00 PM#
+        CType(GetField(f, "pdn_dtpicker2"), DateTimePicker).Value = #6/6/1997 3:00:00 PM#
+        f.ToolStripButton4.PerformClick()
+        Idle(f)
+        Assert.Equal({"zz15-6", "zz15-4b", "zz15-4a"}, Shown(f.DataGridView1, "ID"))
+        Assert.Equal({"acct-b", "acct-b", "acct-a"}, Shown(f.DataGridView1, "支出帐户名称"))
+    End Sub
+
+    <Fact>
+    Public Sub ShipmentRecordsOfTheSupplierInTheSearchBoxAreListed()
+        Using conn = Open()
+            Run(conn, "delete from 支出流水 where 供应商ID in ('S''7', 'S7')")
+            Seed(conn, "zz15-k1", #7/1/1997#, "S'7", 9101)
+            Seed(conn, "zz15-k2", #7/2/1997#, "S'7", 9102)
+            Seed(conn, "zz15-k3", #7/2/1997#, "S7", 9101)
+        End Using
+        Dim f = OpenRecords()
+        f.ToolStripTextBox1.Text = " S'7 "
+        f.ToolStripButton1.PerformClick()
+        Idle(f)
+        Assert.Equal({"zz15-k2", "zz15-k1"}, Shown(f.DataGridView1, "ID"))
+        Assert.Equal({"acct-b", "acct-a"}, Shown(f.DataGridView1, "支出帐户名称"))
+    End Sub
+
+    <Fact>
+    Public Sub ShipmentRecordsFilterListsTheUnsettledRowsItNames()
+        Using conn = Open()
+            Run(conn, "delete from 支出流水 where 供应商ID in ('S9', 'S8')")
+            Seed(conn, "zz15-u1", #8/1/1997#, "S9", 9102)
+            Seed(conn, "zz15-u2", #8/1/1997#, "S9", 9101, 1)
+            Seed(conn, "zz15-u3", #8/1/1997#, "S8", 9101)
+        End Using
+        Dim f = OpenRecords()
+        ' The fragments the filter joins around its values are hidden strings (""), so the
+        ' condition it hands over is the value typed alone, which the list takes as the supplier.
+        f.MyTextBox1.Text = "S9"
+        Click(f.Label8)
+        Idle(f)
+        Assert.Equal({"zz15-u1"}, Shown(f.DataGridView1, "ID"))
+        Assert.Equal({"acct-b"}, Shown(f.DataGridView1, "支出帐户名称"))
     End Sub
 
     ' ----- App.Forms2.MainForm: the rate table -----
