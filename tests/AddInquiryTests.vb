@@ -7,7 +7,7 @@ Imports App.State2
 ' The add-inquiry screen (Hardware.MainForm) and its three pickers (the lookup picker
 ' DataViewer.MainForm, the product picker App.Views.MainForm, the rate picker hb.DialogForm), driven
 ' through their own controls and handlers. Where a job needs the database, the test logs in
-' (NOTES.md, "Behind the login") and the screen and its workers open their own connections.
+' (README, "Behind the login") and the screen and its workers open their own connections.
 Public Class AddInquiryTests
     Implements IDisposable
 

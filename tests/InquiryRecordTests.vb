@@ -1,7 +1,7 @@
 Imports System.Threading
 
 ' The inquiry record (hx.ToolbarData), opened as the main window's menu opens it (a new screen,
-' shown), behind the login (NOTES.md, "Behind the login"): its own workers load phy through their
+' shown), behind the login (README, "Behind the login"): its own workers load phy through their
 ' own connections.
 Public Class InquiryRecordTests
     Implements IDisposable

@@ -3,12 +3,10 @@ Imports System.Threading
 Imports MySql.Data.MySqlClient
 
 ' The record screens (hx.ToolbarData: inquiries, whose loads InquiryRecordTests runs;
-' ht.ReportForm: payments) and the two statistics screens (DataReports.DataReportForm,
-' GridReports.ReportGridForm), driven through their own controls. The program's connection string is hidden, so a screen's own worker reaches no
-' database: where a job needs one, the test does what the worker does with a connection of its own
-' (APP_TEST_DB), calling the same data function with the screen's own inputs, and hands the result
-' to the screen as the worker would. The statistics tests log in instead (NOTES.md, "Behind the
-' login"), so those screens load on their own.
+' ht.ReportForm: payments, whose loads ShipmentAndRateTests runs) and the two statistics screens
+' (DataReports.DataReportForm, GridReports.ReportGridForm), driven through their own controls. The
+' statistics tests log in (see LogIn), so those screens load from the test database on their own;
+' the others hand the screens tables of their own.
 Public Class ReportsTests
     Implements IDisposable
 
@@ -90,15 +88,6 @@ Public Class ReportsTests
         Return closer
     End Function
 
-    ' A payment with its number in 单号 and its amounts in the columns the totals add up.
-    Private Shared Function Payment(ByVal conn As MySqlConnection, ByVal day As Date, ByVal no As String, ByVal supplier As String, ByVal amount As Double) As Long
-        Run(conn, "insert into 支出流水(日期,单号,供应商ID,索取费用,现金支付,每件金额,出库重量,国际运费,领用人,开始时间,结束时间) values(@p0,@p1,@p2,@p3,@p3*2,@p3*3,@p3*4,@p3*5,@p3*6,0,0)", day, no, supplier, amount)
-        Dim id As Long = CLng(New MySqlCommand("select LAST_INSERT_ID()", conn).ExecuteScalar())
-        ' The payment lists join Account on the payment's ID.
-        Run(conn, "replace into Account(id,AccountName,BankID) values(@p0,'acct',0)", id)
-        Return id
-    End Function
-
     ' The values shown in a column, without the empty filler row the screens add after a load.
     Private Shared Function Column(ByVal grid As DataGridView, ByVal name As String) As String()
         Return grid.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells(name).Value).
@@ -107,37 +96,6 @@ Public Class ReportsTests
 
     Private Shared Sub RaiseClick(ByVal c As Control)
         GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, New Object() {EventArgs.Empty})
-    End Sub
-
-    <Fact>
-    Public Sub PaymentsAreListedForTheDatesOnTheToolbar()
-        Using conn = Open()
-            Run(conn, "delete from 支出流水 where 日期 between '1997-06-01' and '1997-06-30 23:59:59'")
-            Payment(conn, #6/3/1997 11:00:00 PM#, "P3", "S", 1)
-            Payment(conn, #6/4/1997#, "P4", "S", 1)
-            Payment(conn, #6/6/1997 11:00:00 PM#, "P6", "S", 1)
-            Dim payments As ht.ReportForm = Screen(Of ht.ReportForm)()
-            Field(payments, "pdn_dtpicker1").Value = #6/4/1997#
-            Field(payments, "pdn_dtpicker2").Value = #6/6/1997#
-            Click(payments, payments.ToolStripButton4)
-            Deliver(payments, "toulist", "btaso", App.Data4.DataAccess5.BuildDateRangeTable(Field(payments, "pdn_dtpicker1"), Field(payments, "pdn_dtpicker2"), conn))
-            ' Newest first.
-            Assert.Equal(New String() {"P6", "P4"}, Column(payments.DataGridView1, "单号"))
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub PaymentsOfASupplierAreListedFromTheSearchBox()
-        Using conn = Open()
-            Run(conn, "delete from 支出流水 where 供应商ID in ('S''7','S7')")
-            Payment(conn, #7/1/1997#, "X", "S'7", 1)
-            Payment(conn, #7/2/1997#, "Y", "S7", 1)
-            Dim payments As ht.ReportForm = Screen(Of ht.ReportForm)()
-            payments.ToolStripTextBox1.Text = " S'7 "
-            Click(payments, payments.ToolStripButton1)
-            Deliver(payments, "toulist", "btaso2", App.Data4.DataAccess5.LoadFilteredTable(Field(payments, "s1"), conn))
-            Assert.Equal(New String() {"X"}, Column(payments.DataGridView1, "单号"))
-        End Using
     End Sub
 
     <Fact>
@@ -168,7 +126,7 @@ Public Class ReportsTests
 
     ' ----- The statistics screens, each loading through its own worker and connection -----
 
-    ' The whole test connection string in the login's first part, as NOTES.md tells; Dispose gives
+    ' The whole test connection string in the login's first part, as the README tells; Dispose gives
     ' back the login before.
     Private _login As fs.CommandArgs
 
