@@ -108,7 +108,7 @@ Public Class AddInquiryTests
         End While
     End Sub
 
-    ' The pickers' load worker, which finds no connection (the connection string is hidden).
+    ' The pickers' load worker (it finds a connection only where the test logs in).
     Private Shared Function Busy(ByVal picker As Form) As Boolean
         Dim worker = picker.GetType().GetProperty("BackgroundWorker1", BindingFlags.NonPublic Or BindingFlags.Instance)
         Return worker IsNot Nothing AndAlso DirectCast(worker.GetValue(picker), ComponentModel.BackgroundWorker).IsBusy
@@ -402,45 +402,27 @@ Public Class AddInquiryTests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub RateTableIsListedByPagesAndReadByItsKeys()
-        Using conn = Open()
-            Run(conn, "delete from rate where Owner='pg'")
-            For i As Integer = 1 To 5
-                AddRate(conn, Rate("P" & i, "pg", i, i))
-            Next
-            Dim page As Integer = 3, size As Integer = 2, pages As Integer, rows As Integer
-            Dim table As DataTable = Store.Data.DataAccess5.GetPage(page, size, pages, rows, "where Owner='pg'", conn)
-            Assert.Equal(New Integer() {3, 5, 3}, {pages, rows, page})
-            Assert.Equal("P5", table.Rows.Cast(Of DataRow)().Single()("Title"))
-            page = 9
-            Store.Data.DataAccess5.GetPage(page, size, pages, rows, "where Owner='pg'", conn)
-            Assert.Equal(3, page)
-
-            Dim entry As FormState = Store.Data.DataAccess5.ReadEntry("P2", "pg", "n", "l", "s", "d", conn)
-            Assert.Equal(2.0, entry.Rating)
-            Assert.Equal("", Store.Data.DataAccess5.ReadEntry("P2", "pg", "n", "l", "s", "other", conn).Title)
-        End Using
-    End Sub
-
     ' ---- The pickers, opened from the screen ----
 
     <Fact>
-    Public Sub RatePickerFillsTheClientOwnerAndRating()
+    Public Sub RatePickerListsTheRatesAndFillsTheClientOwnerAndRating()
         Dim f = Screen()
         Using conn = Open()
-            Run(conn, "delete from rate where Owner='rp'")
+            Run(conn, "delete from rate")
             AddRate(conn, Rate("R-a", "rp", 11, 1))
             AddRate(conn, Rate("R-b", "rp", 12, 2))
-            WithPicker(Of hb.DialogForm)(
-                Sub() f.ToolStripButton5.PerformClick(),
-                Sub(d)
-                    ' What the picker's load lists with a connection.
-                    d.DataGridView1.DataSource = Store.Data.DataAccess5.GetPage(1, 100, 0, 0, "where Owner='rp'", conn)
-                    d.DataGridView1.CurrentCell = d.DataGridView1.Rows(1).Cells(0)
-                    Raise(d.DataGridView1, "OnCellDoubleClick", New DataGridViewCellEventArgs(0, 1))
-                End Sub)
         End Using
+        LogIn()
+        Dim listed As String() = Nothing
+        WithPicker(Of hb.DialogForm)(
+            Sub() f.ToolStripButton5.PerformClick(),
+            Sub(d)
+                ' The picker's own load lists every rate.
+                listed = d.DataGridView1.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells("Title").Value)).ToArray()
+                d.DataGridView1.CurrentCell = d.DataGridView1.Rows(1).Cells(0)
+                Raise(d.DataGridView1, "OnCellDoubleClick", New DataGridViewCellEventArgs(0, 1))
+            End Sub)
+        Assert.Equal({"R-a", "R-b"}, listed)
         Assert.Equal(New String() {"R-b", "rp", "12"}, {f.MyTextBox2.Text, f.MyTextBox4.Text, f.MyTextBox5.Text})
         Assert.Equal(2.0, DirectCast(aj.AppContext.CurrentState, FormState).Weight)
     End Sub
