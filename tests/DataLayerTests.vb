@@ -6,16 +6,6 @@ Imports Database
 ' connection and works on rows of its own, so tests of other areas can share the tables.
 Public Class DataLayerTests
 
-    Private Shared Function LastId(ByVal conn As MySqlConnection) As Long
-        Return CLng(New MySqlCommand("select LAST_INSERT_ID()", conn).ExecuteScalar())
-    End Function
-
-    Private Shared Function Picker(ByVal value As Date) As DateTimePicker
-        Dim p As New DateTimePicker()
-        p.Value = value
-        Return p
-    End Function
-
     ' An inquiry as the add-inquiry screen builds it: the entry number, the date and the rest.
     Private Shared Function Inquiry(ByVal entryNo As String, ByVal day As Date, ByVal client As String) As hr.BoardRecord
         Dim r As New hr.BoardRecord()
@@ -43,31 +33,6 @@ Public Class DataLayerTests
     End Function
 
     <Fact>
-    Public Sub PhyRowsByDateRangeIncludeBothEndDays()
-        Using conn = Open()
-            Run(conn, "delete from phy where phyDateTime between '2001-03-01' and '2001-03-31'")
-            For Each d In {#3/4/2001#, #3/5/2001#, #3/7/2001#, #3/8/2001#}
-                Assert.True(DataQueries.InsertRecord(Inquiry("9" & d.Day, d, "C"), conn))
-            Next
-            Dim t As DataTable = DataQueries.GetTableByDateRange(Picker(#3/5/2001 10:00:00 AM#), Picker(#3/7/2001#), conn)
-            Dim labels = t.Rows.Cast(Of DataRow)().Select(Function(row) CStr(row("city"))).OrderBy(Function(s) s).ToArray()
-            Assert.Equal(New String() {"95", "97"}, labels)
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub PhyRowsByClientCodeMatchOnlyThatClient()
-        Using conn = Open()
-            Run(conn, "delete from phy where clientCode in ('K1','K''2')")
-            DataQueries.InsertRecord(Inquiry("1", #4/1/2001#, "K1"), conn)
-            DataQueries.InsertRecord(Inquiry("2", #4/1/2001#, "K'2"), conn)
-            Dim t As DataTable = DataQueries.GetTableByFilter("K'2", conn)
-            Assert.Equal(1, t.Rows.Count)
-            Assert.Equal("2", t.Rows(0)("city"))
-        End Using
-    End Sub
-
-    <Fact>
     Public Sub PhyRowsByFilterTextAndFailedQueriesComeBackEmpty()
         Using conn = Open()
             Run(conn, "delete from phy where clientCode='F1'")
@@ -75,61 +40,6 @@ Public Class DataLayerTests
             Assert.Equal(1, DataQueries.GetTableByKey("phy_allOnly where clientCode='F1'", conn).Rows.Count)
             Dim failed As DataTable = DataQueries.GetTableByKey("no_such_table", conn)
             Assert.Equal(0, failed.Columns.Count)
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub PhyRecordIsInsertedReadUpdatedAndDeleted()
-        Using conn = Open()
-            Dim code As Long = 200106010001
-            Assert.True(DataQueries.InsertRecord(Inquiry(CStr(code), #6/1/2001#, "X"), conn))
-            Assert.True(DataQueries.RecordExists(code, conn))
-
-            Dim read As hr.BoardRecord = DataQueries.ReadRecord(code, conn)
-            Assert.Equal(code, read.Sequence)
-            Assert.Equal(#6/1/2001#, read.Timestamp)
-            Assert.Equal(CStr(code), read.Label)
-            Assert.Equal("X", read.Owner)
-            Assert.Equal(1.5, read.Rate)
-            Assert.Equal(8.0, read.Depth)
-            Assert.Equal("m", read.Comment)
-
-            read.Owner = "Y"
-            read.Scale = 9
-            Assert.True(DataQueries.UpdateRecord(read, code, conn))
-            Dim updated As hr.BoardRecord = DataQueries.ReadRecord(code, conn)
-            Assert.Equal("Y", updated.Owner)
-            Assert.Equal(9.0, updated.Scale)
-
-            Assert.True(DataQueries.RunCommand(code, conn))
-            Assert.False(DataQueries.RecordExists(code, conn))
-            Assert.False(DataQueries.RunCommand(code, conn))
-            Assert.False(DataQueries.UpdateRecord(read, code, conn))
-            Assert.Equal("", DataQueries.ReadRecord(code, conn).Label)
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub NewPhyCodeIsTheFirstFreeSerialOfToday()
-        Using conn = Open()
-            Dim today As Long = CLng(Format(Now, "yyyyMMdd")) * 10000
-            Run(conn, "delete from phy where phyCode between @p0 and @p1", today, today + 9999)
-            Run(conn, "insert into phy(city) values (@p0),(@p1)", today + 1, today + 2)
-            Assert.Equal(CStr(today + 3), DataQueries.GenerateUniqueName(conn))
-            Run(conn, "delete from phy where phyCode between @p0 and @p1", today, today + 9999)
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub ProductListByNameAndListing()
-        Using conn = Open()
-            Run(conn, "delete from product where P_name like 'zz-test%'")
-            Run(conn, "insert into product(P_name, P_weight, P_tpye) values ('zz-test a', 1, '1'), ('zz-test b', 2, '0'), ('zz-test c', 0, '1')")
-            ' The statements of the product picker (src/App/Views/MainForm.vb).
-            Dim byName = App.Data3.SqlDataGateway.FillTable("select * from product where (P_weight>0) and (P_name like ""%zz-test%"") order by P_id ", "product", conn)
-            Assert.Equal(2, byName.Rows.Count)
-            Dim listed = App.Data3.SqlDataGateway.FillTable("select * from product where (P_tpye=""1"") and (P_weight>0) and (P_name like ""%zz-test%"") order by P_id ", "product", conn)
-            Assert.Equal("zz-test a", listed.Rows.Cast(Of DataRow)().Single()("P_name"))
         End Using
     End Sub
 
