@@ -36,8 +36,7 @@ Public Class AddInquiryTests
     Private ReadOnly _login As fs.CommandArgs = aj.AppContext.UserConnectionArgs
 
     Private Shared Sub LogIn()
-        aj.AppContext.UserConnectionArgs = New fs.CommandArgs()
-        aj.AppContext.UserConnectionArgs.taw = Environment.GetEnvironmentVariable("APP_TEST_DB")
+        TestDatabase.LogIn()
         aj.AppContext.CurrentTime = Now
     End Sub
 

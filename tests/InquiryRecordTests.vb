@@ -13,8 +13,7 @@ Public Class InquiryRecordTests
     Public Sub New()
         ' Worker completions come back to this thread, as they do to the program's UI thread.
         SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
-        aj.AppContext.UserConnectionArgs = New fs.CommandArgs()
-        aj.AppContext.UserConnectionArgs.taw = Environment.GetEnvironmentVariable("APP_TEST_DB")
+        LogIn()
         aj.AppContext.CurrentTime = Now
     End Sub
 

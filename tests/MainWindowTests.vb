@@ -191,8 +191,7 @@ Public Class MainWindowTests
             Run(conn, "insert into 支出流水(日期, 酒店编号, 索取费用, 现金支付) values ('2024-05-03 23:59:59', 'B202405030001', 0, 1000), ('2024-05-11 00:00:00', 'B202405110001', 0, 1000)")
         End Using
         Dim login As fs.CommandArgs = aj.AppContext.UserConnectionArgs
-        aj.AppContext.UserConnectionArgs = New fs.CommandArgs()
-        aj.AppContext.UserConnectionArgs.taw = Environment.GetEnvironmentVariable("APP_TEST_DB")
+        TestDatabase.LogIn()
         Try
             Dim window As MainForm = NewWindow()
             window.Show()

@@ -25,7 +25,7 @@ Public Class ReportsTests
             Next
         Finally
             SynchronizationContext.SetSynchronizationContext(_previousContext)
-            If _login IsNot Nothing Then aj.AppContext.UserConnectionArgs = _login
+            aj.AppContext.UserConnectionArgs = _login
         End Try
     End Sub
 
@@ -126,15 +126,8 @@ Public Class ReportsTests
 
     ' ----- The statistics screens, each loading through its own worker and connection -----
 
-    ' The whole test connection string in the login's first part, as the README tells; Dispose gives
-    ' back the login before.
-    Private _login As fs.CommandArgs
-
-    Private Sub LogIn()
-        _login = aj.AppContext.UserConnectionArgs
-        aj.AppContext.UserConnectionArgs = New fs.CommandArgs()
-        aj.AppContext.UserConnectionArgs.taw = Environment.GetEnvironmentVariable("APP_TEST_DB")
-    End Sub
+    ' The login before the tests log in (LogIn); Dispose gives it back.
+    Private ReadOnly _login As fs.CommandArgs = aj.AppContext.UserConnectionArgs
 
     ' Seven rows at the given times holding 100, 1, 2, 4, 8, 16 and 100 in the first summed column
     ' (@p1) and 2 to 6 times that in the other five; each has a distinct number (@p2).

@@ -147,12 +147,6 @@ Public Class ShipmentAndRateTests
 
     ' ----- App.Search.MainForm: the ledger jobs, behind the login on the test database -----
 
-    ' Behind the login: the whole test connection string in the login's first part gives each
-    ' screen and worker a working connection of its own.
-    Private Shared Sub LogIn()
-        aj.AppContext.UserConnectionArgs = New fs.CommandArgs() With {.taw = Environment.GetEnvironmentVariable("APP_TEST_DB")}
-    End Sub
-
     ' The screen as the main window opens it, with the rest of its Load run past the member whose
     ' name is hidden, and its range pickers on the given day.
     Private Function OpenShipment(ByVal day As Date) As App.Search.MainForm
