@@ -3,8 +3,9 @@
 -- Database.DataQueries.ReadRecord reads it, 支出流水 as App.Data4.DataAccess5.ReadRecord reads it.
 SET NAMES utf8mb4;
 
--- phyCode is the inquiry's entry number, which the add-inquiry screen's insert writes into city
--- and its other SQL (the number generator, the exists check, read, update, delete) keys on phyCode.
+-- phyCode is the inquiry's entry number, which the add-inquiry screen's insert and edit write
+-- into city and its other SQL (the number generator, the exists check, read, update, delete) keys
+-- on phyCode.
 CREATE TABLE phy (
   phyCode BIGINT NOT NULL,
   phyDateTime DATETIME,
@@ -30,6 +31,7 @@ CREATE TABLE phy (
 );
 
 CREATE TRIGGER phy_entryNumber BEFORE INSERT ON phy FOR EACH ROW SET NEW.phyCode = NEW.city;
+CREATE TRIGGER phy_entryNumberEdited BEFORE UPDATE ON phy FOR EACH ROW SET NEW.phyCode = NEW.city;
 
 -- The inquiry lists (the add-inquiry screen, the inquiry record): the screen's twenty columns in
 -- the order it writes and reads them, the entry number first and the day second, so that a date

@@ -293,8 +293,10 @@ Public Class AddInquiryTests
     Public Sub EditedInquiryIsSavedAndRewrittenInItsGridRow()
         Dim f = Listed()
         ClickRow(f, 2)
-        Dim entryNo As String = f.MyTextBox14.Text
         f.ToolStripLabel2.PerformClick()
+        ' The edit also changes the entry number.
+        Const entryNo As String = "200205069999"
+        f.MyTextBox14.Text = entryNo
         f.MyTextBox2.Text = "client T"
         Answer(True)
         f.ToolStripButton1.PerformClick()
@@ -303,6 +305,19 @@ Public Class AddInquiryTests
         Assert.Equal(6, f.DataGridView1.Rows.Count)
         Assert.True(f.MyTextBox2.ReadOnly)
         Assert.Equal(1, _messages)
+
+        ' Under its new number the inquiry opens, refuses a repeat and deletes.
+        ClickRow(f, 0)
+        ClickRow(f, 2)
+        Assert.Equal(New String() {entryNo, "client T"}, {f.MyTextBox14.Text, f.MyTextBox2.Text})
+        f.ToolStripLabel1.PerformClick()
+        f.MyTextBox14.Text = entryNo
+        f.ToolStripButton1.PerformClick()
+        Assert.Equal(2, _messages)
+        ClickRow(f, 2)
+        f.ToolStripButton2.PerformClick()
+        Pump(Function() Not f.BackgroundWorker1.IsBusy)
+        Assert.Equal(0L, Stored("select count(*) from phy where city=@p0", entryNo))
     End Sub
 
     <Fact>
