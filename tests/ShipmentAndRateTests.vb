@@ -265,7 +265,10 @@ Public Class ShipmentAndRateTests
                 Assert.Equal({"acct-a"}, Shown(f.DataGridView1, "支出帐户名称"))
                 f.ToolStripLabel1.PerformClick()
                 Fill(f, "zz15-s2", "SUPD")
+                f.MyTextBox4.Text = "9102"
                 f.ToolStripButton1.PerformClick()
+                Assert.Equal({"acct-a", "acct-b"}, Shown(f.DataGridView1, "支出帐户名称"))
+                Assert.Equal({"0", "0"}, Shown(f.DataGridView1, "已结算"))
                 Pick(f, 1)
                 Assert.Equal({"zz15-s2", "SUPD", "note"}, {f.MyTextBox14.Text, f.MyTextBox2.Text, f.MyTextBox13.Text})
             Finally
@@ -279,7 +282,7 @@ Public Class ShipmentAndRateTests
         Using conn = Open()
             Run(conn, "delete from 支出流水 where 日期 between '2004-02-01' and '2004-02-29 23:59:59'")
             Seed(conn, "zz15-e0", #2/2/2004 11:59:00 PM#, "S0", 9101)
-            Seed(conn, "zz15-e1", #2/3/2004 8:00:00 AM#, "S1", 9101)
+            Seed(conn, "zz15-e1", #2/3/2004 8:00:00 AM#, "S1", 9101, 1)
             Seed(conn, "zz15-e2", #2/3/2004 9:00:00 AM#, "S2", 9102)
             Seed(conn, "zz15-e3", #2/4/2004#, "S3", 9102)
             Dim f = OpenShipment(#2/3/2004#)
@@ -296,6 +299,7 @@ Public Class ShipmentAndRateTests
             Try
                 f.ToolStripLabel2.PerformClick()
                 f.MyTextBox2.Text = "S1-edited"
+                f.MyTextBox4.Text = "9102"
                 f.ToolStripButton1.PerformClick()
             Finally
                 closer.Stop()
@@ -304,6 +308,9 @@ Public Class ShipmentAndRateTests
             Assert.Equal("S2", Stored(conn, "select 供应商ID from 支出流水 where ID=@p0", "zz15-e2"))
             Assert.Equal({"S2", "S1-edited"}, Shown(f.DataGridView1, "供应商ID"))
             Assert.Equal({"zz15-e2", "zz15-e1"}, Shown(f.DataGridView1, "ID"))
+            ' The edited row shows its new account's name and keeps its settled flag.
+            Assert.Equal({"acct-b", "acct-b"}, Shown(f.DataGridView1, "支出帐户名称"))
+            Assert.Equal({"0", "1"}, Shown(f.DataGridView1, "已结算"))
         End Using
     End Sub
 

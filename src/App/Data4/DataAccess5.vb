@@ -296,6 +296,14 @@ Class DataAccess5
         End If
     End Function
     ''' <summary>
+    ''' The account name that the expense lists join in as 支出帐户名称; Nothing for an unknown account.
+    ''' </summary>
+    Public Shared Function ReadAccountName(ByVal 帐户ID, ByVal myConnection) As Object
+        Dim 命令 As New Global.MySql.Data.MySqlClient.MySqlCommand("select AccountName from Account where id=@ID", CType(myConnection, Global.MySql.Data.MySqlClient.MySqlConnection))
+        命令.Parameters.AddWithValue("@ID", 帐户ID)
+        Return 命令.ExecuteScalar()
+    End Function
+    ''' <summary>
     ''' Returns the first free code of the form "B", then the four-digit year, two-digit month and
     ''' two-digit day, then a four-digit serial. Serial 7 becomes "0007". Each probe is one query,
     ''' so a day with 40 codes already taken costs 41 queries.

@@ -159,7 +159,7 @@ Namespace App.Search
                 ' A listed range binds the 支出流水 rows, whose columns come in the table's order.
                 Dim listed As DataRowView = TryCast(DataGridView1.Rows(CInt(record.Sequence)).DataBoundItem, DataRowView)
                 If listed IsNot Nothing Then
-                    listed.Row.ItemArray = ListedRowValues(record)
+                    listed.Row.ItemArray = ListedRowValues(record).Concat(ListedRowTail(record, Nothing)).ToArray()
                     Return
                 End If
                 DataGridView1.Rows(CInt(record.Sequence)).Cells(0).Value = record.Label

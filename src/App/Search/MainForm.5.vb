@@ -370,7 +370,7 @@ Namespace App.Search
                 DataGridView1.Rows.Add(New Object() {record.Label, Format(record.Timestamp, Localization.StringTable.GetText(6240))}.Concat(ListedRowValues(record).Skip(3)).ToArray())
             Else
                 Dim row As DataRow = table.NewRow()
-                row.ItemArray = ListedRowValues(record)
+                row.ItemArray = ListedRowValues(record).Concat(ListedRowTail(record, 0)).ToArray()
                 table.Rows.Add(row)
             End If
         End Sub
@@ -379,6 +379,16 @@ Namespace App.Search
         ' ReadRecord takes them.
         Private Shared Function ListedRowValues(record As TimestampRecord) As Object()
             Return {record.Label, record.Timestamp, record.Label, record.Title, record.Notes, record.Rate, record.Source, record.Target, record.Owner, record.Region, record.Author, record.Category, record.Weight, record.Offset, record.Ratio, record.Scale, record.Kind, record.Margin, record.Padding, record.Depth, record.Comment}
+        End Function
+
+        ' The two columns a bound row has after those: 已结算 (Nothing keeps an edited row's) and the
+        ' name of the record's account (帐户ID), read on a connection of the screen's own.
+        Private Shared Function ListedRowTail(record As TimestampRecord, settled As Object) As Object()
+            Dim conn As New DataAccess2.ConnectionManager(fv.JobCatalog.JobMode.MySql)
+            ApplyItem(conn.MySqlClient, aj.AppContext.UserConnectionArgs)
+            IsReady(conn)
+            ListedRowTail = {settled, App.Data4.DataAccess5.ReadAccountName(record.Notes, ReadDataValue(conn))}
+            IsDataEnabled(conn)
         End Function
     End Class
 End Namespace
