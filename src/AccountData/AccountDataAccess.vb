@@ -18,8 +18,8 @@ Friend Class AccountDataAccess
     End Function
 
     ''' <summary>
-    ''' Any exception during Fill is swallowed. Callers then get an empty DataTable with no columns,
-    ''' the same shape as a failed query.
+    ''' Any exception during Fill is passed on to the caller, so a failed query is not returned
+    ''' as an empty DataTable.
     ''' </summary>
     Public Shared Function FillTable(ByVal sql As Object, ByVal title As Object, ByVal conn As Object) As DataTable
         Dim mDataAdapter = New MySqlDataAdapter
@@ -32,6 +32,7 @@ Friend Class AccountDataAccess
             ' The table is found by the same name given to Fill.
             mtable = mDatase.Tables(CStr(title))
         Catch ex As Exception
+            Throw
         End Try
         Return mtable
     End Function
