@@ -42,10 +42,14 @@ Partial Friend Class HighlightTabControl
                     Using selbrush = New SolidBrush(Color.FromArgb(51, 133, 255))
                         e.Graphics.FillRectangle(selbrush, tabRect)
                     End Using
-                    e.Graphics.DrawString(tabPage.Text, New Font(Localization.StringTable.GetString(5008), 10), Brushes.White, New PointF(tabRect.X + 18, tabRect.Y + 20))
+                    Using tabFont = New Font(Localization.StringTable.GetString(5008), 10)
+                        e.Graphics.DrawString(tabPage.Text, tabFont, Brushes.White, New PointF(tabRect.X + 18, tabRect.Y + 20))
+                    End Using
                 Else
                     e.Graphics.FillRectangle(Brush_bg, tabRect)
-                    e.Graphics.DrawString(tabPage.Text, New Font(Localization.StringTable.GetString(5008), 10), Brushes.White, New PointF(tabRect.X + 18, tabRect.Y + 20))
+                    Using tabFont = New Font(Localization.StringTable.GetString(5008), 10)
+                        e.Graphics.DrawString(tabPage.Text, tabFont, Brushes.White, New PointF(tabRect.X + 18, tabRect.Y + 20))
+                    End Using
                 End If
             Next tabPage
 
