@@ -195,6 +195,7 @@ Friend Class GradientPanel
             ' pressed face.
             Dim silverBrush As New SolidBrush(Color.Silver)
             g.FillRectangle(silverBrush, fillRect)
+            silverBrush.Dispose()
             ' Color.FromArgb throws when alpha leaves 0 to 255. With hover at 96, TopLevel and
             ' MaxLevel must stay between 96 and 255.
             gb = New Drawing2D.LinearGradientBrush(topRect, Color.White, Color.FromArgb(Me._topLevel - Me._hoverLevel, Me._accentColor), Drawing2D.LinearGradientMode.Vertical)
@@ -254,6 +255,22 @@ Friend Class GradientPanel
         textPath.AddString(Me._captionText, Me.Font.FontFamily, CInt(Me.Font.Style), Me.Font.Size, textRect, sf)
         g.FillPath(textBrush, textPath)
         e.Graphics.DrawImage(bmp, 0, 0)
+        innerPath.Dispose()
+        innerPen.Dispose()
+        middlePath.Dispose()
+        middlePen.Dispose()
+        borderPath.Dispose()
+        borderPen.Dispose()
+        solidBrush.Dispose()
+        gb.Dispose()
+        textBrush.Dispose()
+        textPath.Dispose()
+        sf.Dispose()
+        path.Dispose()
+        whiteBrush.Dispose()
+        outlinePen.Dispose()
+        g.Dispose()
+        bmp.Dispose()
     End Sub
 
     Private Sub OnTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles OnTimer.Tick
