@@ -106,11 +106,10 @@ Friend Class ImageTile
 #Region "鼠标事件"
     Private Sub ImageTile_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown, Label1.MouseDown, Panel2.MouseDown
         Me.BackgroundImage = GetPressedImage()
-        ' Stores the screen position of the origin of whichever control got the press, since e is
-        ' relative to that sender. Example: mouse at screen (500,300) with e at (60,20) gives
+        ' Stores the screen position of the tile's own origin, whichever control got the press.
+        ' Example: a press on the tile itself at (60,20) with the mouse at screen (500,300) gives
         ' (440,280).
-        ControlBaseMovePoint.X = MousePosition.X - e.X
-        ControlBaseMovePoint.Y = MousePosition.Y - e.Y
+        ControlBaseMovePoint = Me.PointToScreen(Point.Empty)
     End Sub
     Private Sub ImageTile_MouseEnter(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.MouseEnter, Label1.MouseEnter, Panel2.MouseEnter
         ' While selected, the active image replaces both hover and normal.
