@@ -74,6 +74,7 @@ Class SqlDataGateway
         datareader = mysqlcom.ExecuteReader()
 
 
+        Try
         If datareader.Read Then
             ' Columns are read by position, so the select list must keep this order; a DBNull in
             ' any column makes the conversion throw.
@@ -88,6 +89,9 @@ Class SqlDataGateway
             datareader.Close()
             Return dset
         End If
+        Finally
+            datareader.Close()
+        End Try
     End Function
 
     ''' <summary>
