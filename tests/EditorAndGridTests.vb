@@ -239,8 +239,8 @@ Public Class EditorAndGridTests
             Using f = Host(browser)
                 Dim table = browser.FillDataTable("SELECT id, name FROM browse_items ORDER BY id", "browse_items", conn)
                 Assert.Equal({"a", "b", "c"}, table.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("name"))))
-                ' A failing query gives an empty table instead of an error.
-                Assert.Equal(0, browser.FillDataTable("SELECT nope FROM browse_items", "browse_items", conn).Rows.Count)
+                ' A failing query is passed on, not returned as an empty table.
+                Assert.Throws(Of MySqlException)(Function() browser.FillDataTable("SELECT nope FROM browse_items", "browse_items", conn))
 
                 Dim loads = 0
                 AddHandler browser.LoadState, Sub() loads += 1

@@ -83,7 +83,7 @@ Partial Friend Class DataBrowserControl
             data = dataset.Tables(tableName)
             Return data
         Catch ex As Exception
-            Return data
+            Throw
         End Try
 
     End Function
