@@ -33,6 +33,7 @@ Friend Class MessageDialog 'MsgBox
     Private Shared MessageHeight As Integer = 0
     Private Shared ExtraHeight As Integer = 0
     Private Shared MessageFont As Font = New Font(Localization.StringTable.acbo(10920), 9.0!, FontStyle.Regular)
+    Private Shared ButtonFont As Font = New Font(Localization.StringTable.acbo(10940), 9.0!, FontStyle.Regular)
     Private Shared MouseOffset As Point
     Private Shared TitleSize As Size
     Private Shared MessageSize As Size
@@ -143,7 +144,7 @@ Friend Class MessageDialog 'MsgBox
             .Location = thePoint
             .Anchor = AnchorStyles.Bottom Or AnchorStyles.Left Or AnchorStyles.Right
             .TextAlign = ContentAlignment.MiddleCenter
-            .Font = New Font(Localization.StringTable.acbo(10940), 9.0!, FontStyle.Regular)
+            .Font = ButtonFont
             .FlatStyle = FlatStyle.Flat
             .Visible = True
             .Refresh()
@@ -370,6 +371,10 @@ Friend Class MessageDialog 'MsgBox
         WinMsg.Refresh()
         'Hiển thị MsgBox
         WinMsg.ShowDialog()
+        If WinMsg IsNot Nothing Then
+            WinMsg.Dispose()
+            WinMsg = Nothing
+        End If
         Return PressedResult
     End Function
 
@@ -496,6 +501,7 @@ Friend Class MessageDialog 'MsgBox
         End With
         Shadow.Dispose()
         HeaderPen.Dispose()
+        TextBrush.Dispose()
     End Sub
 
     ''' <summary>
