@@ -17,44 +17,44 @@ Partial Class MainForm
             query = ""
             If CompareStrings(TrimText(GetTextBoxText(ReadMyTextBox2(Me))), "", False) <> 0 Then
                 If CompareStrings(query, "", False) <> 0 Then
-                    query = CStr(ConcatFour(query, StringTable.GetString(57252), TrimText(GetTextBoxText(ReadMyTextBox2(Me))), StringTable.GetString(51694)))
+                    query = CStr(ConcatFour(query, StringTable.GetString(57252), SqlText(TrimText(GetTextBoxText(ReadMyTextBox2(Me)))), StringTable.GetString(51694)))
                 Else
-                    query = CStr(ConcatThree(StringTable.GetString(57298), TrimText(GetTextBoxText(ReadMyTextBox2(Me))), StringTable.GetString(51694)))
+                    query = CStr(ConcatThree(StringTable.GetString(57298), SqlText(TrimText(GetTextBoxText(ReadMyTextBox2(Me)))), StringTable.GetString(51694)))
                 End If
             End If
             If CompareStrings(TrimText(GetTextBoxText(ReadMyTextBox4(Me))), "", False) <> 0 Then
                 If CompareStrings(query, "", False) <> 0 Then
-                    query = CStr(ConcatFour(query, StringTable.GetString(57326), TrimText(GetTextBoxText(ReadMyTextBox4(Me))), StringTable.GetString(51694)))
+                    query = CStr(ConcatFour(query, StringTable.GetString(57326), SqlText(TrimText(GetTextBoxText(ReadMyTextBox4(Me)))), StringTable.GetString(51694)))
                 Else
-                    query = CStr(ConcatThree(StringTable.GetString(57362), TrimText(GetTextBoxText(ReadMyTextBox4(Me))), StringTable.GetString(51694)))
+                    query = CStr(ConcatThree(StringTable.GetString(57362), SqlText(TrimText(GetTextBoxText(ReadMyTextBox4(Me)))), StringTable.GetString(51694)))
                 End If
             End If
             If CompareStrings(TrimText(GetComboBoxText(ReadMyComboBox1(Me))), "", False) <> 0 Then
                 If CompareStrings(query, "", False) <> 0 Then
-                    query = CStr(ConcatFour(query, StringTable.GetString(50660), TrimText(GetComboBoxText(ReadMyComboBox1(Me))), StringTable.GetString(11528)))
+                    query = CStr(ConcatFour(query, StringTable.GetString(50660), SqlText(TrimText(GetComboBoxText(ReadMyComboBox1(Me)))), StringTable.GetString(11528)))
                 Else
-                    query = CStr(ConcatThree(StringTable.GetString(50682), TrimText(GetComboBoxText(ReadMyComboBox1(Me))), StringTable.GetString(11528)))
+                    query = CStr(ConcatThree(StringTable.GetString(50682), SqlText(TrimText(GetComboBoxText(ReadMyComboBox1(Me)))), StringTable.GetString(11528)))
                 End If
             End If
             If CompareStrings(TrimText(GetComboBoxText(ReadMyComboBox2(Me))), "", False) <> 0 Then
                 If CompareStrings(query, "", False) <> 0 Then
-                    query = CStr(ConcatFour(query, StringTable.GetString(50696), TrimText(GetComboBoxText(ReadMyComboBox2(Me))), StringTable.GetString(11528)))
+                    query = CStr(ConcatFour(query, StringTable.GetString(50696), SqlText(TrimText(GetComboBoxText(ReadMyComboBox2(Me)))), StringTable.GetString(11528)))
                 Else
-                    query = CStr(ConcatThree(StringTable.GetString(50718), TrimText(GetComboBoxText(ReadMyComboBox2(Me))), StringTable.GetString(11528)))
+                    query = CStr(ConcatThree(StringTable.GetString(50718), SqlText(TrimText(GetComboBoxText(ReadMyComboBox2(Me)))), StringTable.GetString(11528)))
                 End If
             End If
             If CompareStrings(TrimText(GetComboBoxText(ReadMyComboBox3(Me))), "", False) <> 0 Then
                 If CompareStrings(query, "", False) <> 0 Then
-                    query = CStr(ConcatFour(query, StringTable.GetString(50732), TrimText(GetComboBoxText(ReadMyComboBox3(Me))), StringTable.GetString(11528)))
+                    query = CStr(ConcatFour(query, StringTable.GetString(50732), SqlText(TrimText(GetComboBoxText(ReadMyComboBox3(Me)))), StringTable.GetString(11528)))
                 Else
-                    query = CStr(ConcatThree(StringTable.GetString(50758), TrimText(GetComboBoxText(ReadMyComboBox3(Me))), StringTable.GetString(11528)))
+                    query = CStr(ConcatThree(StringTable.GetString(50758), SqlText(TrimText(GetComboBoxText(ReadMyComboBox3(Me)))), StringTable.GetString(11528)))
                 End If
             End If
             If CompareStrings(TrimText(GetComboBoxText(ReadMyComboBox4(Me))), "", False) <> 0 Then
                 If CompareStrings(query, "", False) <> 0 Then
-                    query = CStr(ConcatFour(query, StringTable.GetString(50776), TrimText(GetComboBoxText(ReadMyComboBox4(Me))), StringTable.GetString(11528)))
+                    query = CStr(ConcatFour(query, StringTable.GetString(50776), SqlText(TrimText(GetComboBoxText(ReadMyComboBox4(Me)))), StringTable.GetString(11528)))
                 Else
-                    query = CStr(ConcatThree(StringTable.GetString(50802), TrimText(GetComboBoxText(ReadMyComboBox4(Me))), StringTable.GetString(11528)))
+                    query = CStr(ConcatThree(StringTable.GetString(50802), SqlText(TrimText(GetComboBoxText(ReadMyComboBox4(Me)))), StringTable.GetString(11528)))
                 End If
             End If
             If Not CompareStrings(query, "", False) = 0 Then
@@ -75,6 +75,10 @@ Partial Class MainForm
         End If
         HasValue(client)
     End Sub
+
+    Private Shared Function SqlText(ByVal value As String) As String
+        Return value.Replace("\", "\\").Replace("'", "''")
+    End Function
 
     Private Sub ClearFields(ByVal e As Object, ByVal o As System.EventArgs) Handles Label17.Click
         SetTextBoxText(ReadMyTextBox1(Me), "")
