@@ -88,6 +88,7 @@ Partial Friend Class MainForm
         Dim manager As ConnectionManager = New ConnectionManager(fv.JobCatalog.JobMode.Orders)
         ProcessTransformWith(manager.MySqlClient, aj.AppContext.UserConnectionArgs)
         QueryCheckSourceFirst(manager)
+        Try
 
         ' IsBusy True means the fields hold a new entry (set by Cancel), False means an existing
         ' entry is being edited (set by Refresh).
@@ -157,7 +158,9 @@ Partial Friend Class MainForm
             End If
         End If
 
+        Finally
         QueryCheckSourceSecond(manager)
+        End Try
     End Sub
 
     Private Sub HandleDataTableChanged(ByVal table As System.Data.DataTable, ByVal e As System.EventArgs)
@@ -170,6 +173,7 @@ Partial Friend Class MainForm
         Dim manager As ConnectionManager = New ConnectionManager(fv.JobCatalog.JobMode.Orders)
         ProcessTransformWith(manager.MySqlClient, aj.AppContext.UserConnectionArgs)
         QueryCheckSourceFirst(manager)
+        Try
 
         ' These are reset before every background run, so each reload requests with Mode 1 and
         ' Offset 0 regardless of the page shown before.
@@ -183,7 +187,9 @@ Partial Friend Class MainForm
         ' through an invoke rather than bound here.
         InvokeOnControl(Me, New EventHandler(AddressOf HandleDataTableChanged), New Object() {DataAccess5.GetPage(Mode, DelayMilliseconds, Offset, RetryCount, FilterText, QueryCheckSourceObject(manager)), EventArgs.Empty})
 
+        Finally
         QueryCheckSourceSecond(manager)
+        End Try
     End Sub
 
     Private Sub OnQueryCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted, BackgroundWorker2.RunWorkerCompleted
