@@ -31,7 +31,7 @@ Friend Class MySqlConnector
         port = portNumber
         ' The string is rebuilt from all five parts on each call, and the fields keep the last
         ' values passed.
-        connectionString = String.Format(Localization.StringTable.acbo(40868) & server & Localization.StringTable.acbo(40966) & port & Localization.StringTable.acbo(42256) & database & Localization.StringTable.acbo(40894) & userId & Localization.StringTable.acbo(42272) & (Localization.StringTable.acbo(42278) & password))
+        connectionString = Localization.StringTable.acbo(40868) & server & Localization.StringTable.acbo(40966) & port & Localization.StringTable.acbo(42256) & database & Localization.StringTable.acbo(40894) & userId & Localization.StringTable.acbo(42272) & (Localization.StringTable.acbo(42278) & password)
     End Sub
     ''' <summary>
     ''' Same result as the five-string overload, but the parts come from the command arguments.
@@ -42,7 +42,7 @@ Friend Class MySqlConnector
         userId = args.tay
         password = args.taz
         port = args.tba
-        connectionString = String.Format(Localization.StringTable.acbo(40868) & server & Localization.StringTable.acbo(40966) & port & Localization.StringTable.acbo(42256) & database & Localization.StringTable.acbo(40894) & userId & Localization.StringTable.acbo(42272) & (Localization.StringTable.acbo(42278) & password))
+        connectionString = Localization.StringTable.acbo(40868) & server & Localization.StringTable.acbo(40966) & port & Localization.StringTable.acbo(42256) & database & Localization.StringTable.acbo(40894) & userId & Localization.StringTable.acbo(42272) & (Localization.StringTable.acbo(42278) & password)
     End Sub
     Public Function TryOpen() As Boolean
         ' This replaces the reference without closing it, so call TryClose first if a connection

@@ -27,8 +27,7 @@ Namespace App.SqlServer
             userId = userName
             password = userPassword
             port = portNumber
-            ' Rebuilt from all five parts on each call. Unlike the MySQL connector, no
-            ' String.Format call is applied.
+            ' Rebuilt from all five parts on each call.
             connectionString = Localization.StringTable.acbo(42290) & server & Localization.StringTable.acbo(9188) & database & Localization.StringTable.acbo(42318) & port & Localization.StringTable.acbo(42356) & userId & Localization.StringTable.acbo(42378) & password & Localization.StringTable.acbo(42402)
         End Sub
         Public Function TryOpen() As Boolean
