@@ -121,8 +121,9 @@ Namespace App.Search
         Private Sub OnCellMouseClick(sender As Object, e As MouseEventArgs) Handles DataGridView1.CellMouseClick
             ' Any failure here, such as no current cell or an empty key cell, is dropped and the
             ' form stays as it was.
+            Dim conn As ConnectionManager = Nothing
             Try
-                Dim conn As New ConnectionManager(JobMode.MySql)
+                conn = New ConnectionManager(JobMode.MySql)
                 ApplyItem(conn.MySqlClient, AppContext.UserConnectionArgs)
                 Dim opened As Boolean = IsReady(conn)
                 If opened Then
@@ -149,8 +150,9 @@ Namespace App.Search
                         ToolStripButton3.Enabled = False
                     End If
                 End If
-                IsDataEnabled(conn)
             Catch ex As Exception
+            Finally
+                If conn IsNot Nothing Then IsDataEnabled(conn)
             End Try
         End Sub
 
