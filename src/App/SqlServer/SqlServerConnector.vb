@@ -31,8 +31,11 @@ Namespace App.SqlServer
             connectionString = Localization.StringTable.acbo(42290) & server & Localization.StringTable.acbo(9188) & database & Localization.StringTable.acbo(42318) & port & Localization.StringTable.acbo(42356) & userId & Localization.StringTable.acbo(42378) & password & Localization.StringTable.acbo(42402)
         End Sub
         Public Function TryOpen() As Boolean
-            ' The previous connection is replaced, not closed. An exception from the constructor
+            ' The previous connection is disposed before it is replaced. An exception from the constructor
             ' is not caught here.
+            If TypeOf Connection Is SqlClient.SqlConnection Then
+                CType(Connection, SqlClient.SqlConnection).Dispose()
+            End If
             Connection = New SqlClient.SqlConnection(connectionString)
             Try
                 CType(Connection, SqlClient.SqlConnection).Open()
