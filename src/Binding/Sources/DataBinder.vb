@@ -124,8 +124,9 @@ Namespace Binding.Sources
             MyBindingFlags = BindingFlags.Instance Or _
                                 BindingFlags.Public Or BindingFlags.GetProperty
 
-            ' Columns come from the first element's type, so the list must be non-empty and every
+            ' Columns come from the first element's type, so an empty list yields no columns and every
             ' element must expose properties with those names.
+            If List.Count = 0 Then Exit Sub
             Dim MyProperties As PropertyInfo() = List(0).GetType.GetProperties
             For Each MyProperty As PropertyInfo In MyProperties
                 DirectCast(Me.ColumnNames, ArrayList).Add(MyProperty.Name)
