@@ -86,7 +86,8 @@ Friend Class CalendarCard
         ' Each of the three parts has its own Try, so a failure in one still lets the others draw.
         Try
             Dim g As Graphics = e.Graphics
-            Dim size As SizeF = g.MeasureString(getMonth(), New Font("黄晶", 18, FontStyle.Bold))
+            Using monthFont As New Font("黄晶", 18, FontStyle.Bold)
+            Dim size As SizeF = g.MeasureString(getMonth(), monthFont)
             ' Horizontal centre: a 100-pixel-wide month on the 223-pixel panel gives X = 111.5 -
             ' 50 = 61.5.
             Dim X As Single = Panel2.Width / 2 - size.Width / 2
@@ -96,7 +97,8 @@ Friend Class CalendarCard
             drawFormat.LineAlignment = StringAlignment.Center
             Dim r As New RectangleF(X, Y, size.Width, size.Height)
             Using totalBrush As New SolidBrush(Color.Black)
-                g.DrawString(getMonth(), New Font("黄晶", 18, FontStyle.Bold), totalBrush, r, drawFormat)
+                g.DrawString(getMonth(), monthFont, totalBrush, r, drawFormat)
+            End Using
             End Using
 
         Catch ex As Exception
@@ -104,7 +106,8 @@ Friend Class CalendarCard
 
         Try
             Dim g As Graphics = e.Graphics
-            Dim size As SizeF = g.MeasureString(Now.Day.ToString, New Font("黄晶", 40, FontStyle.Bold))
+            Using dayFont As New Font("黄晶", 40, FontStyle.Bold)
+            Dim size As SizeF = g.MeasureString(Now.Day.ToString, dayFont)
             Dim X As Single = Me.Width / 2 - size.Width / 2
             ' Vertical centre of the body: with a 147-pixel panel and 60-pixel text, Y = 73.5 - 30
             ' = 43.5.
@@ -114,7 +117,8 @@ Friend Class CalendarCard
             drawFormat.LineAlignment = StringAlignment.Center
             Dim r As New RectangleF(X, Y, size.Width, size.Height)
             Using totalBrush As New SolidBrush(Color.Black)
-                g.DrawString(Now.Day.ToString, New Font("黄晶", 40, FontStyle.Bold), totalBrush, r, drawFormat)
+                g.DrawString(Now.Day.ToString, dayFont, totalBrush, r, drawFormat)
+            End Using
             End Using
 
         Catch ex As Exception
@@ -124,7 +128,8 @@ Friend Class CalendarCard
             Dim g As Graphics = e.Graphics
             ' DayOfWeek.ToString gives the English enum name, such as "Monday", whatever the
             ' current culture.
-            Dim size As SizeF = g.MeasureString(Now.DayOfWeek.ToString, New Font("黄晶", 15, FontStyle.Bold))
+            Using weekFont As New Font("黄晶", 15, FontStyle.Bold)
+            Dim size As SizeF = g.MeasureString(Now.DayOfWeek.ToString, weekFont)
             Dim X As Single = Me.Width / 2 - size.Width / 2
             ' Keeps the weekday 10 pixels above the bottom edge of the body.
             Dim Y As Single = Panel2.Height - size.Height - 10
@@ -133,7 +138,8 @@ Friend Class CalendarCard
             drawFormat.LineAlignment = StringAlignment.Center
             Dim r As New RectangleF(X, Y, size.Width, size.Height)
             Using totalBrush As New SolidBrush(Color.Black)
-                g.DrawString(Now.DayOfWeek.ToString, New Font("黄晶", 15, FontStyle.Bold), totalBrush, r, drawFormat)
+                g.DrawString(Now.DayOfWeek.ToString, weekFont, totalBrush, r, drawFormat)
+            End Using
             End Using
 
         Catch ex As Exception
