@@ -39,6 +39,7 @@ Class RecordComboBox
 
     Private Sub Me_MeasureItem(ByVal sender As Object, ByVal e As System.Windows.Forms.MeasureItemEventArgs)
         Dim gg As Graphics = Me.CreateGraphics
+        gg.Dispose()
     End Sub
 
     Private Sub Me_DrawItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs)
