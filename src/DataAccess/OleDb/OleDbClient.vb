@@ -17,7 +17,7 @@ Partial Friend Class OleDbClient
         db_conn_IP = text
         db_conn_account = account
         ' Both values are joined in as given, and the catalog is always master.
-        db_conn_text = "Data Source=" & db_conn_IP & ";Initial Catalog=master;User ID=" & db_conn_account & ";"
+        db_conn_text = "Provider=SQLOLEDB;Data Source=" & db_conn_IP & ";Initial Catalog=master;User ID=" & db_conn_account & ";"
     End Sub
 
     Public Function TryOpen() As Boolean
@@ -35,7 +35,7 @@ Partial Friend Class OleDbClient
     Public Function TryOpenWith(ByVal severstring As String, ByVal userstring As String) As Boolean
         Dim cnstr As String = ""
 
-        cnstr = "Data Source=" & severstring & ";Initial Catalog=master;User ID=" & userstring & ";"
+        cnstr = "Provider=SQLOLEDB;Data Source=" & severstring & ";Initial Catalog=master;User ID=" & userstring & ";"
 
         Connection = New OleDbConnection(cnstr)
         Try
