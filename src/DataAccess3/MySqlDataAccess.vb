@@ -25,17 +25,20 @@ Namespace DataAccess3
                 Return False
             End If
 
-            Dim isMoveNext As Boolean = MySqlDataAccess.ReadNext(dr)
-            While isMoveNext
-                rowIndex += 1
-                ' Preserve keeps the values already copied while the bound grows by one each pass.
-                ReDim Preserve rsColumns(CInt(rowIndex))
-                rsColumns(CInt(rowIndex)) = DirectCast(MySqlDataAccess.ToText(MySqlDataAccess.GetColumnValue(dr, 0)), String)
-                isMoveNext = MySqlDataAccess.ReadNext(dr)
-            End While
-            ' The reader is closed on both the empty and the filled path, so the connection can
-            ' run its next command.
-            MySqlDataAccess.CloseReader(dr)
+            Try
+                Dim isMoveNext As Boolean = MySqlDataAccess.ReadNext(dr)
+                While isMoveNext
+                    rowIndex += 1
+                    ' Preserve keeps the values already copied while the bound grows by one each pass.
+                    ReDim Preserve rsColumns(CInt(rowIndex))
+                    rsColumns(CInt(rowIndex)) = DirectCast(MySqlDataAccess.ToText(MySqlDataAccess.GetColumnValue(dr, 0)), String)
+                    isMoveNext = MySqlDataAccess.ReadNext(dr)
+                End While
+            Finally
+                ' The reader is closed on both the empty and the filled path, so the connection can
+                ' run its next command.
+                MySqlDataAccess.CloseReader(dr)
+            End Try
 
             Return True
         End Function
