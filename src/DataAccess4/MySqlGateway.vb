@@ -33,7 +33,7 @@ Class MySqlGateway
         Dim vl_commond As String
         Dim vl_tablename As String
 
-        vl_commond = "select [Get_Prize_ps] from Merchant Merchant where "
+        vl_commond = "select `Get_Prize_ps` from Merchant Merchant"
         vl_tablename = "s"
 
         QueryDataTable = FillDataTable(vl_commond, vl_tablename, conn)
@@ -93,6 +93,7 @@ Class MySqlGateway
         v_Command = New MySql.Data.MySqlClient.MySqlCommand(v_selectstring, conn)
 
         v_Reader = v_Command.ExecuteReader()
+        Try
         vl_firstrow = v_Reader.Read()
         If vl_firstrow Then
             result.Revision = CLng(v_Reader.GetValue(0))
@@ -103,6 +104,9 @@ Class MySqlGateway
             v_Reader.Close()
             ReadRecord = result
         End If
+        Finally
+            v_Reader.Close()
+        End Try
     End Function
     Public Shared Function UpdateRecord(ByVal tablevalue, ByVal conn) As Boolean
         Dim vl_selectstring As String
