@@ -56,7 +56,8 @@ Namespace DataExport
             Dim isExcel = extendfilename = StringTable.acbo(10740) Or extendfilename = StringTable.acbo(10752)
             If Not isExcel Then Return False
 
-            ' The workbook is HSSF whichever accepted ending was chosen.
+            ' The workbook is always HSSF, so the xlsx ending is replaced by the xls one.
+            If extendfilename = StringTable.acbo(10752) Then filename = Path.ChangeExtension(filename, StringTable.acbo(10740))
             Return WriteDataTableToXls(DirectCast(DirectCast(obj, DataGridView).DataSource, DataTable), filename)
         End Function
 
@@ -214,7 +215,7 @@ Namespace DataExport
             extension = Path.GetExtension(DirectCast(fileName, String))
 
             Try
-                If extension = StringTable.acbo(10794) Then
+                If String.Equals(extension, StringTable.acbo(10794), StringComparison.OrdinalIgnoreCase) Then
                     Try
                         Dim workbook As XSSFWorkbook
                         Dim fs As New FileStream(filePath, FileMode.Open, FileAccess.Read)
@@ -262,7 +263,7 @@ Namespace DataExport
                         Dim errorForm As New BorderlessForm(StringTable.acbo(10808) & ex.ToString(), StringTable.acbo(6344))
                         errorForm.ShowDialog()
                     End Try
-                ElseIf extension = StringTable.acbo(10740) Then
+                ElseIf String.Equals(extension, StringTable.acbo(10740), StringComparison.OrdinalIgnoreCase) Then
                     Try
                         Dim workbook As HSSFWorkbook
                         Dim fs As New FileStream(filePath, FileMode.Open, FileAccess.Read)
@@ -338,6 +339,7 @@ Namespace DataExport
             Next
 
             For rowIndex As Integer = 0 To grid.Rows.Count - 1
+                If grid.Rows(rowIndex).IsNewRow Then Continue For
                 newRow = table.NewRow()
                 For cellIndex As Integer = 0 To grid.Columns.Count - 1
                     newRow(cellIndex) = Convert.ToString(grid.Rows(rowIndex).Cells(cellIndex).Value)
