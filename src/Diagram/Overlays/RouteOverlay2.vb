@@ -54,7 +54,7 @@ Namespace Diagram.Overlays
             Dim x_line As Double = 0
             Dim X_Axis As Double = 0
 
-            Using pen_line As Pen = New Pen(Color.FromArgb(150, Color.OrangeRed), 4)
+            Using pen_line As Pen = New Pen(Color.FromArgb(150, Color.OrangeRed), 4), label_font As New Font(ziti, 9)
                 Dim intRb As Integer = arrayPoint.Count - 2
                 ' Each pass draws leg i to i+1 and rings node i; the last node gets only the total
                 ' box.
@@ -66,7 +66,7 @@ Namespace Diagram.Overlays
                     If i = 0 Then
                         g.FillRectangle(Brushes.White, New Rectangle(arrayPoint.Item(i).X + 3, arrayPoint.Item(i).Y, 35, 20))
                         g.DrawRectangle(Pens.DarkGray, New Rectangle(arrayPoint.Item(i).X + 3, arrayPoint.Item(i).Y, 35, 20))
-                        g.DrawString("长度 ", New Font(ziti, 9), Brushes.OrangeRed, New PointF(arrayPoint.Item(i).X + 6, arrayPoint.Item(i).Y + 2))
+                        g.DrawString("长度 ", label_font, Brushes.OrangeRed, New PointF(arrayPoint.Item(i).X + 6, arrayPoint.Item(i).Y + 2))
 
                         ' With exactly two nodes the only leg is also the last, so the total is
                         ' added and drawn here.
@@ -75,7 +75,7 @@ Namespace Diagram.Overlays
                             x_line += X_Axis
                             g.FillRectangle(Brushes.White, New Rectangle(arrayPoint.Item(i + 1).X + 3, arrayPoint.Item(i + 1).Y, 90, 20))
                             g.DrawRectangle(Pens.DarkGray, New Rectangle(arrayPoint.Item(i + 1).X + 3, arrayPoint.Item(i + 1).Y, 90, 20))
-                            g.DrawString(sx + Math.Round(x_line, 2).ToString + sx1, New Font(ziti, 9), Brushes.OrangeRed, New PointF(arrayPoint.Item(i + 1).X + 10, arrayPoint.Item(i + 1).Y + 2))
+                            g.DrawString(sx + Math.Round(x_line, 2).ToString + sx1, label_font, Brushes.OrangeRed, New PointF(arrayPoint.Item(i + 1).X + 10, arrayPoint.Item(i + 1).Y + 2))
                         End If
                     Else
                         ' Node i shows the length of the leg ending at it. Legs 3.2, 1.5 and 2.0
@@ -84,14 +84,14 @@ Namespace Diagram.Overlays
                         x_line += X_Axis
                         g.FillRectangle(Brushes.White, New Rectangle(arrayPoint.Item(i).X + 3, arrayPoint.Item(i).Y, 70, 20))
                         g.DrawRectangle(Pens.DarkGray, New Rectangle(arrayPoint.Item(i).X + 3, arrayPoint.Item(i).Y, 70, 20))
-                        g.DrawString(Math.Round(X_Axis, 2).ToString + sx1, New Font(ziti, 9), Brushes.OrangeRed, New PointF(arrayPoint.Item(i).X + 10, arrayPoint.Item(i).Y + 2))
+                        g.DrawString(Math.Round(X_Axis, 2).ToString + sx1, label_font, Brushes.OrangeRed, New PointF(arrayPoint.Item(i).X + 10, arrayPoint.Item(i).Y + 2))
 
                         If i = arrayPoint.Count - 2 Then
                             X_Axis = CoordinateConverter.Arrangement(GetNodes().Item(i), GetNodes().Item(i + 1))
                             x_line += X_Axis
                             g.FillRectangle(Brushes.White, New Rectangle(arrayPoint.Item(i + 1).X + 3, arrayPoint.Item(i + 1).Y, 100, 20))
                             g.DrawRectangle(Pens.DarkGray, New Rectangle(arrayPoint.Item(i + 1).X + 3, arrayPoint.Item(i + 1).Y, 100, 20))
-                            g.DrawString(sx + Math.Round(x_line, 2).ToString + sx1, New Font(ziti, 9), Brushes.OrangeRed, New PointF(arrayPoint.Item(i + 1).X + 10, arrayPoint.Item(i + 1).Y + 2))
+                            g.DrawString(sx + Math.Round(x_line, 2).ToString + sx1, label_font, Brushes.OrangeRed, New PointF(arrayPoint.Item(i + 1).X + 10, arrayPoint.Item(i + 1).Y + 2))
                         End If
                     End If
 
