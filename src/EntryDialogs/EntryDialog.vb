@@ -71,6 +71,7 @@ Partial Friend Class EntryDialog
         line.AddLine(New Point(CInt(Me.Width / 3 - 20 + 1), Me.Height - 40 - 1), New Point(0, Me.Height - 40 - 1))
         line.AddLine(New Point(0, 0), New Point(0, Me.Height - 40 - 1))
         e.Graphics.DrawPath(Pens.Gray, line)
+        line.Dispose()
     End Sub
 
     ''' <summary>
