@@ -44,7 +44,7 @@ Partial Class ConfirmationDialog
     End Sub
 
     Private Sub ConfirmationDialog_Load(sender As Object, e As System.EventArgs) Handles Me.Load
-        Me.CommandLink1.Focus()
+        Me.ActiveControl = Me.CommandLink1
     End Sub
 
     Private Sub Panel2_Paint(sender As Object, e As System.Windows.Forms.PaintEventArgs) Handles Panel2.Paint
@@ -101,6 +101,7 @@ Partial Class ConfirmationDialog
             ' title.
             .DrawString(Me.Text, Me.Font, foreBrush, point)
         End With
+        foreBrush.Dispose()
         earth.Dispose()
         pen.Dispose()
     End Sub
