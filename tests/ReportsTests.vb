@@ -67,11 +67,11 @@ Public Class ReportsTests
     End Sub
 
     ' Does what the worker's DoWork does, with the test's connection: binds the table through the
-    ' screen's Invoke, then lets the worker's completion handler run.
+    ' screen's Invoke, then lets the worker's completion handler run as after a DoWork that loaded.
     Private Shared Sub Deliver(ByVal f As Form, ByVal bind As String, ByVal completed As String, ByVal table As DataTable)
         Dim m As MethodInfo = f.GetType().GetMethod(bind, BindingFlags.NonPublic Or BindingFlags.Instance)
         f.Invoke([Delegate].CreateDelegate(GetType(Action(Of DataTable, EventArgs)), f, m), New Object() {table, EventArgs.Empty})
-        Invoke(f, completed, f, Nothing)
+        Invoke(f, completed, f, New System.ComponentModel.RunWorkerCompletedEventArgs(True, Nothing, False))
     End Sub
 
     ' Dismisses every message window of the given type as soon as it is open.

@@ -178,18 +178,21 @@ Class ReportGridForm
             ' the header record is fetched.
             Me.Invoke(New EventHandler(AddressOf SetData), New Object() {ValueBuilder.GetDetailTable(bosDatePicker, eosDatePicker, speedCalculator.GetMySqlConnection()), EventArgs.Empty})
             mainTable = ValueBuilder.GetHeaderRecord(bosDatePicker, eosDatePicker, speedCalculator.GetMySqlConnection())
+            e.Result = True
         End If
         speedCalculator.CheckConnectionState()
 
     End Sub
 
     ''' <summary>
-    ''' Runs on the UI thread after DoWork returns, so the header record and the bound table are in
-    ''' place before these steps.
+    ''' Runs on the UI thread after DoWork returns. When the load succeeded, the header record and
+    ''' the bound table are in place before these steps.
     ''' </summary>
     Private Sub BackgroundWorker1_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
-        SetTableHeader()
-        SetRowLayout()
+        If e.Error Is Nothing AndAlso CBool(e.Result) Then
+            SetTableHeader()
+            SetRowLayout()
+        End If
         MyProgress1.SetActive(False)
     End Sub
 
