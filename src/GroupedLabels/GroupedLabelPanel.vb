@@ -25,7 +25,14 @@ Friend Class GroupedLabelPanel
         Dim bEnum As Boolean
         Dim lTree As IOrderedEnumerable(Of KeyValuePair(Of String, List(Of String)))
 
+        Dim oldControls(Me.flpTable.Controls.Count - 1) As Windows.Forms.Control
+        Me.flpTable.Controls.CopyTo(oldControls, 0)
         Me.flpTable.Controls.Clear()
+        For Each oldCtl As Windows.Forms.Control In oldControls
+            Dim oldFont As Font = oldCtl.Font
+            oldCtl.Dispose()
+            If oldFont IsNot Me.flpTable.Font Then oldFont.Dispose()
+        Next
         Me.flpTable.BackColor = Color.White
         Me.flpTable.Padding = New Padding(3)
 
