@@ -8,8 +8,8 @@ Partial Class ImageButton
     Friend Event Selected As EventHandler
 
     ''' <summary>
-    ''' Screen position of the pressed control's top-left corner, taken on mouse down. For example,
-    ''' a cursor at (500, 300) with e at (20, 10) gives (480, 290).
+    ''' Screen position of the button's own top-left corner, taken on mouse down, whichever of its
+    ''' controls was pressed.
     ''' </summary>
     Private mDrawPoint As Point
 
@@ -23,13 +23,12 @@ Partial Class ImageButton
     End Sub
 
     ''' <summary>
-    ''' e.X and e.Y are relative to whichever control was pressed, so mDrawPoint is that control's
-    ''' origin.
+    ''' The inner label and panel sit inside the button, so the origin is the button's own, not
+    ''' that of the control pressed.
     ''' </summary>
     Private Sub UCFlatButtonB_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown, Label1.MouseDown, Panel2.MouseDown
         BackgroundImage = ActiveImage
-        mDrawPoint.X = Cursor.Position.X - e.X
-        mDrawPoint.Y = Cursor.Position.Y - e.Y
+        mDrawPoint = PointToScreen(Point.Empty)
     End Sub
 
 
