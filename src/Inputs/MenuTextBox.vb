@@ -205,7 +205,7 @@ Partial Friend Class MenuTextBox
         ' While the hint is displayed, Text holds the hint, so callers should read the value
         ' through this method. It returns an empty string when the last focus loss left the box
         ' empty and the box is not focused now.
-        If Not Me._hasInput And Not Me._isFocused Then
+        If Not Me._hasInput And Not Me._isFocused And Me._showHint Then
             Return ""
         End If
         Return Me.Text
@@ -243,14 +243,15 @@ Partial Friend Class MenuTextBox
 
     Private Sub OilChangeWhenHandled(ByVal sender As Object, ByVal e As EventArgs) Handles Me.HandleCreated
         If Not Me._showHint Then Return
-        ' With an empty hint, the current text is kept and drawn in black.
-        If Len(Me._hintText) > 0 Then
+        ' With an empty hint, or with text already set, the current text is kept and drawn in black.
+        If Len(Me._hintText) > 0 And (Len(Me.Text) = 0 Or (Me.Text = Me._hintText And Not Me._hasInput)) Then
             Me.Text = Me._hintText
             Me.ForeColor = Color.Silver
             Me._hintReady = True
         Else
             Me.Text = Me.Text
             Me.ForeColor = Color.Black
+            Me._hasInput = Len(Me.Text) > 0
         End If
     End Sub
 
@@ -308,8 +309,8 @@ Partial Friend Class MenuTextBox
                 End If
             Case TextDataType.Emial
                 inputText = Me.Text
-                ' The check runs on the text as it would read with the key appended at the end.
-                inputText = inputText & e.KeyChar.ToString()
+                ' The check runs on the text as it would read with the key in place of the selection.
+                inputText = inputText.Remove(Me.SelectionStart, Me.SelectionLength).Insert(Me.SelectionStart, e.KeyChar.ToString())
                 ' When the candidate fails CheckEmail, every printable key is refused. Backspace
                 ' and other control characters still pass.
                 If Not CheckEmail(inputText) Then
