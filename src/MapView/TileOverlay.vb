@@ -18,6 +18,7 @@ Friend Class TileOverlay
 	Dim __Failog_2 As Image
 	Dim __IsLoadding As Boolean
 	Dim __IsLoadFailed As Boolean
+	Dim __TileLock As New Object()
 
 	Shared Sub New()
 		Runtime2.Bootstrapper.acdy()
@@ -73,14 +74,16 @@ Friend Class TileOverlay
 		Set(ByVal value As gj.CacheMode)
 			' This is the only place the cached layers and both flags are cleared, so it is the
 			' only way a failed tile loads again.
-			If __RenderStyle <> value Then
-				__RenderStyle = value
-				__IsLoadding = False
-				__IsLoadFailed = False
-				__Failog = Nothing
-				__Failog_1 = Nothing
-				__Failog_2 = Nothing
-			End If
+			SyncLock __TileLock
+				If __RenderStyle <> value Then
+					__RenderStyle = value
+					__IsLoadding = False
+					__IsLoadFailed = False
+					__Failog = Nothing
+					__Failog_1 = Nothing
+					__Failog_2 = Nothing
+				End If
+			End SyncLock
 		End Set
 	End Property
 
@@ -199,55 +202,90 @@ Friend Class TileOverlay
 
 	Private Sub LoadMapTile()
 		Dim loader As New MapTiles.MapTileLoader()
-		' This runs on a pool thread and reads X, Y, zoom and mode when it runs, not when Render
+		' This runs on a pool thread and reads X, Y and zoom when it runs, not when Render
 		' queued it.
-		__Failog = loader.GetTile(X, Y, GetZoom(), DisplayMode, RenderStyle)
-		__IsLoadding = False
-		If __Failog Is Nothing Then
-			__IsLoadFailed = True
-		End If
+		Dim style As gj.CacheMode = RenderStyle
+		Dim tile As Image = loader.GetTile(X, Y, GetZoom(), gk.EndPoint.电子地图, style)
+		SyncLock __TileLock
+			If __RenderStyle <> style Then
+				Return
+			End If
+			__Failog = tile
+			__IsLoadding = False
+			If __Failog Is Nothing Then
+				__IsLoadFailed = True
+			End If
+		End SyncLock
 		' The repaint runs on the control's thread, and Invoke waits until it is handled.
 		BMapControl.Invoke(New Action(Sub() BMapControl.Invalidate()))
 	End Sub
 
 	Private Sub LoadRoadTile()
 		Dim loader As New MapTiles.MapTileLoader()
-		__Failog_2 = loader.GetTile(X, Y, GetZoom(), DisplayMode, RenderStyle)
-		__IsLoadding = False
-		If __Failog_2 Is Nothing Then
-			__IsLoadFailed = True
-		End If
+		Dim style As gj.CacheMode = RenderStyle
+		Dim tile As Image = loader.GetTile(X, Y, GetZoom(), gk.EndPoint.路网, style)
+		SyncLock __TileLock
+			If __RenderStyle <> style Then
+				Return
+			End If
+			__Failog_2 = tile
+			__IsLoadding = False
+			If __Failog_2 Is Nothing Then
+				__IsLoadFailed = True
+			End If
+		End SyncLock
 		BMapControl.Invoke(New Action(Sub() BMapControl.Invalidate()))
 	End Sub
 
 	Private Sub LoadSatelliteTile()
 		Dim loader As New MapTiles.MapTileLoader()
-		__Failog_1 = loader.GetTile(X, Y, GetZoom(), DisplayMode, RenderStyle)
-		__IsLoadding = False
-		If __Failog_1 Is Nothing Then
-			__IsLoadFailed = True
-		End If
+		Dim style As gj.CacheMode = RenderStyle
+		Dim tile As Image = loader.GetTile(X, Y, GetZoom(), gk.EndPoint.卫星影像, style)
+		SyncLock __TileLock
+			If __RenderStyle <> style Then
+				Return
+			End If
+			__Failog_1 = tile
+			__IsLoadding = False
+			If __Failog_1 Is Nothing Then
+				__IsLoadFailed = True
+			End If
+		End SyncLock
 		BMapControl.Invoke(New Action(Sub() BMapControl.Invalidate()))
 	End Sub
 
 	Private Sub LoadHybridSatelliteTile()
 		Dim loader As New MapTiles.MapTileLoader()
 		' The mode is passed explicitly because DisplayMode is 混合 here.
-		__Failog_1 = loader.GetTile(X, Y, GetZoom(), gk.EndPoint.卫星影像, RenderStyle)
-		__IsLoadding = False
-		If __Failog_1 Is Nothing Then
-			__IsLoadFailed = True
-		End If
+		Dim style As gj.CacheMode = RenderStyle
+		Dim tile As Image = loader.GetTile(X, Y, GetZoom(), gk.EndPoint.卫星影像, style)
+		SyncLock __TileLock
+			If __RenderStyle <> style Then
+				Return
+			End If
+			__Failog_1 = tile
+			__IsLoadding = False
+			If __Failog_1 Is Nothing Then
+				__IsLoadFailed = True
+			End If
+		End SyncLock
 		BMapControl.Invoke(New Action(Sub() BMapControl.Invalidate()))
 	End Sub
 
 	Private Sub LoadHybridRoadTile()
 		Dim loader As New MapTiles.MapTileLoader()
-		__Failog_2 = loader.GetTile(X, Y, GetZoom(), gk.EndPoint.路网, RenderStyle)
-		__IsLoadding = False
-		If __Failog_2 Is Nothing Then
-			__IsLoadFailed = True
-		End If
+		Dim style As gj.CacheMode = RenderStyle
+		Dim tile As Image = loader.GetTile(X, Y, GetZoom(), gk.EndPoint.路网, style)
+		SyncLock __TileLock
+			If __RenderStyle <> style Then
+				Return
+			End If
+			__Failog_2 = tile
+			__IsLoadding = False
+			If __Failog_2 Is Nothing Then
+				__IsLoadFailed = True
+			End If
+		End SyncLock
 		BMapControl.Invoke(New Action(Sub() BMapControl.Invalidate()))
 	End Sub
 
