@@ -106,6 +106,7 @@ Namespace Overlay
             g.SmoothingMode = SmoothingMode.HighQuality
             g.PixelOffsetMode = PixelOffsetMode.HighQuality
             Global.ImageLayout.LayoutHelper.DrawBorderedImage(g, Global.Properties.Resources2.GetImage3736(), Me.ClientRectangle, Rectangle.FromLTRB(border.X, border.Y, border.Width, border.Height), 1, 1)
+            g.Dispose()
             ' Throws if the format is not canonical or has no alpha channel.
             Dim invalidFormat As Boolean = Not Image.IsCanonicalPixelFormat(img.PixelFormat) Or Not Image.IsAlphaPixelFormat(img.PixelFormat)
             If invalidFormat Then
@@ -137,6 +138,7 @@ Namespace Overlay
                 End If
                 ae.lc.fce(IntPtr.Zero, screenDc)
                 ae.lc.fcf(memDc)
+                img.Dispose()
             End Try
         End Sub
 
