@@ -19,7 +19,8 @@ Friend Module GradientHelper
         ' endColor directly.
         Dim bmp As New Bitmap(1, bounds.Height)
         Dim g As Graphics = Graphics.FromImage(bmp)
-        g.FillRectangle(brush, New Rectangle(0, 0, 1, bounds.Height))
+        g.TranslateTransform(0, -bounds.Y)
+        g.FillRectangle(brush, New Rectangle(0, bounds.Y, 1, bounds.Height))
         Dim blend As New ColorBlend(4)
         blend.Colors(0) = bmp.GetPixel(0, 0)
         ' CInt rounds half to even. For a height of 30, rows 0, 10 and 29 are sampled. For a
