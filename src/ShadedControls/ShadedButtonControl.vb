@@ -40,6 +40,7 @@ Partial Class ShadedButtonControl
         End Get
         Set(value As ShadeStyle)
             _drawStyle = value
+            Invalidate()
         End Set
     End Property
 
@@ -124,6 +125,7 @@ Partial Class ShadedButtonControl
 
         Dim path As New GraphicsPath
         Dim matrix As New Matrix
+        Dim brush As New SolidBrush(ForeColor)
         ' Centres the 11-pixel-wide glyph. Width 21 gives 5. CInt rounds halves to even, so Width
         ' 20 gives 4 and Width 22 gives 6.
         Dim xsjx As Integer = CInt((Width - 11) / 2.0)
@@ -131,13 +133,13 @@ Partial Class ShadedButtonControl
         Dim ysxj As Integer = CInt((Height - 11) / 2.0 + 1)
 
         If _drawStyle = ShadeStyle.DropDown Then
-            gr.FillRectangle(New SolidBrush(ForeColor), xsjx, ysxj, 11, 2)
+            gr.FillRectangle(brush, xsjx, ysxj, 11, 2)
             path.AddPolygon(triangle)
             ' The bar fills rows ysxj and ysxj+1 and one row is left blank, so the arrow starts at
             ' ysxj+3.
             matrix.Translate(xsjx, ysxj + 3)
             path.Transform(matrix)
-            gr.FillPolygon(New SolidBrush(ForeColor), path.PathPoints)
+            gr.FillPolygon(brush, path.PathPoints)
         Else
             ' Every style other than DropDown draws the cross, which spans 0..10 by 0..8 before it
             ' is moved.
@@ -145,12 +147,15 @@ Partial Class ShadedButtonControl
             matrix.Translate(xsjx, ysxj)
             path.Transform(matrix)
             ' The outline adds the edge pixels that the fill alone can leave out.
-            gr.DrawPolygon(New Pen(ForeColor), path.PathPoints)
-            gr.FillPolygon(New SolidBrush(ForeColor), path.PathPoints)
+            Using pen As New Pen(ForeColor)
+                gr.DrawPolygon(pen, path.PathPoints)
+            End Using
+            gr.FillPolygon(brush, path.PathPoints)
         End If
 
         path.Dispose()
         matrix.Dispose()
+        brush.Dispose()
     End Sub
 
     Private Sub ShadedButtonControl_MouseEnter(sender As Object, e As EventArgs) Handles Me.MouseEnter
