@@ -137,7 +137,9 @@ Namespace Splitters
             End With
         End If
         ' OutlineColor defaults to Transparent, so no outline shows unless it is set.
-        e.Graphics.DrawRectangle(New Pen(OutlineColor), New Rectangle(0, 0, Width - 1, Height - 1))
+        Using outlinePen As New Pen(OutlineColor)
+            e.Graphics.DrawRectangle(outlinePen, New Rectangle(0, 0, Width - 1, Height - 1))
+        End Using
         disposeFullBrush = TypeOf brushFull Is IDisposable
         If disposeFullBrush Then brushFull.Dispose()
         disposeEmptyBrush = TypeOf brushEmpty Is IDisposable
