@@ -26,6 +26,7 @@ Class DatabaseHelper
             da.Fill(sds, CStr(tableName))
             ds = sds.Tables(CStr(tableName))
         Catch ex As Exception
+            Throw
         End Try
         Return ds
     End Function
@@ -37,7 +38,7 @@ Class DatabaseHelper
         Dim dr As MySql.Data.MySqlClient.MySqlDataReader
         Dim ifcg As Boolean
         Dim bool As Boolean
-        s = StringTable.acbo(17258) & CStr(ShouJiHao) & StringTable.acbo(11528)
+        s = StringTable.acbo(17258) & MySql.Data.MySqlClient.MySqlHelper.EscapeString(CStr(ShouJiHao)) & StringTable.acbo(11528)
         sql = aj.AppContext.ConnectionManager.GetMySqlConnection()
         cmd = New MySql.Data.MySqlClient.MySqlCommand(s, sql)
         dr = cmd.ExecuteReader()
@@ -60,7 +61,7 @@ Class DatabaseHelper
         Dim dr As MySql.Data.MySqlClient.MySqlDataReader
         Dim mu As New ba.Subscriber()
         Dim bool As Boolean
-        s = StringTable.acbo(17332) & CStr(ShouJiHao) & StringTable.acbo(11528)
+        s = StringTable.acbo(17332) & MySql.Data.MySqlClient.MySqlHelper.EscapeString(CStr(ShouJiHao)) & StringTable.acbo(11528)
         sql = aj.AppContext.ConnectionManager.GetMySqlConnection()
         cmd = New MySql.Data.MySqlClient.MySqlCommand(s, sql)
         dr = cmd.ExecuteReader()
@@ -83,7 +84,7 @@ Class DatabaseHelper
         Dim cmd As MySql.Data.MySqlClient.MySqlCommand
         Dim ifcg As Boolean
         Dim sql As MySql.Data.MySqlClient.MySqlConnection
-        s = StringTable.acbo(17778) & CStr(valuecs) & StringTable.acbo(11528)
+        s = StringTable.acbo(17778) & MySql.Data.MySqlClient.MySqlHelper.EscapeString(CStr(valuecs)) & StringTable.acbo(11528)
         sql = aj.AppContext.ConnectionManager.GetMySqlConnection()
         cmd = New MySql.Data.MySqlClient.MySqlCommand(s, sql)
 
@@ -184,7 +185,7 @@ Class DatabaseHelper
             Catch ex As Exception
 
             End Try
-            Return count
+            Throw
 
         End Try
     End Function
@@ -209,7 +210,7 @@ Class DatabaseHelper
             Catch ex As Exception
 
             End Try
-            Return count
+            Throw
 
         End Try
     End Function
@@ -234,7 +235,7 @@ Class DatabaseHelper
             Catch ex As Exception
 
             End Try
-            Return count
+            Throw
 
         End Try
     End Function
@@ -264,7 +265,7 @@ Class DatabaseHelper
         Dim cmd As MySql.Data.MySqlClient.MySqlCommand
         Dim dr As MySql.Data.MySqlClient.MySqlDataReader
         Dim bool As Boolean
-        s = StringTable.acbo(18296) & CStr(tableName) & StringTable.acbo(18372) & CStr(columnName) & StringTable.acbo(18398) & CStr(columnValue) & StringTable.acbo(18424) & Format(riqi, StringTable.acbo(6240)) & StringTable.acbo(11528)
+        s = StringTable.acbo(18296) & CStr(tableName) & StringTable.acbo(18372) & CStr(columnName) & StringTable.acbo(18398) & MySql.Data.MySqlClient.MySqlHelper.EscapeString(CStr(columnValue)) & StringTable.acbo(18424) & Format(riqi, StringTable.acbo(6240)) & StringTable.acbo(11528)
         cmd = New MySql.Data.MySqlClient.MySqlCommand(s, CType(connection, MySql.Data.MySqlClient.MySqlConnection))
         dr = cmd.ExecuteReader()
         bool = dr.Read()
