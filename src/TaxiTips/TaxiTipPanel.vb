@@ -9,7 +9,7 @@ Partial Friend Class TaxiTipPanel
 
     Public Sub New()
         InitializeComponent()
-        Me.SetStyle(ControlStyles.AllPaintingInWmPaint Or ControlStyles.OptimizedDoubleBuffer, True)
+        Me.SetStyle(ControlStyles.AllPaintingInWmPaint Or ControlStyles.OptimizedDoubleBuffer Or ControlStyles.ResizeRedraw, True)
         Me.UpdateStyles()
         tipLabel.BackColor = Color.White
         tipLabel.BorderStyle = BorderStyle.FixedSingle
