@@ -355,7 +355,10 @@ Namespace TextEditor
                 PlayBeep()
                 ShowMessageWithCaption(Localization.StringTable.GetString(37388), Localization.StringTable.GetString(37406))
                 ' On failure, the box is reset to the size of the current selection font.
-                SetControlHostText(GetFontSizeToolStripComboBox(Me), FloatToString(GetFontSizeInPoints(GetSelectionFont(GetEditorTextBox(Me)))))
+                Dim resetFont As Font = GetSelectionFont()
+                If resetFont IsNot Nothing Then
+                    SetControlHostText(GetFontSizeToolStripComboBox(Me), FloatToString(GetFontSizeInPoints(resetFont)))
+                End If
             End If
             Return False
         End Function
