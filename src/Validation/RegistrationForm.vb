@@ -35,9 +35,9 @@ Partial Friend Class RegistrationForm
                 seed = CInt(time_now.Ticks Mod 2147483647)
                 random = New System.Random(seed)
             End If
-            ' Split on the leading comma makes chars(0) empty, so indices start at 1. Next(61)+1
-            ' gives 1 to 61, and anything above 30 becomes 30.
-            index = random.Next(61) + 1
+            ' Split on the leading comma makes chars(0) empty, so indices start at 1.
+            ' Next(chars.Length - 1)+1 gives 1 to 30.
+            index = random.Next(chars.Length - 1) + 1
             If index > chars.Length - 1 Then
                 index = chars.Length - 1
             End If
@@ -64,6 +64,7 @@ Partial Friend Class RegistrationForm
         Dim chars() As Char
         Dim ms As System.IO.MemoryStream
         Dim lastIndex, i As Integer
+        Dim oldImage As System.Drawing.Image
         ' Each character gets 14 pixels of width but is drawn 12 pixels apart from x = 3. Four
         ' characters give a 56 x 21 image.
         imageWidth = code.Length * 14
@@ -83,9 +84,18 @@ Partial Friend Class RegistrationForm
                 graph.DrawString(chars(i).ToString, captchaFont, blackBrush, 3 + i * 12, 3.0!)
             End If
         Next
+        graph.Dispose()
+        captchaFont.Dispose()
+        blackBrush.Dispose()
+        redBrush.Dispose()
         ms = New System.IO.MemoryStream
         bmp.Save(ms, ImageFormat.Jpeg)
+        ms.Dispose()
+        oldImage = pictureBox2.Image
         pictureBox2.Image = bmp
+        If oldImage IsNot Nothing Then
+            oldImage.Dispose()
+        End If
     End Sub
 
     Private Sub pictureBox2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pictureBox2.Click
