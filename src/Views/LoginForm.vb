@@ -164,7 +164,16 @@ Friend Class LoginForm
         ' 将图片存入内存流
         Dim ms2 As New MemoryStream()
         bm1.Save(ms2, ImageFormat.Jpeg)
+        ms2.Dispose()
+        g1.Dispose()
+        Stringfont.Dispose()
+        blackBrush.Dispose()
+        redBrush.Dispose()
+        Dim oldImage As Image = Me.pictureBox2.Image
         Me.pictureBox2.Image = bm1
+        If oldImage IsNot Nothing Then
+            oldImage.Dispose()
+        End If
     End Sub
 
     Private Sub pictureBox2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pictureBox2.Click
@@ -202,7 +211,7 @@ Friend Class LoginForm
                 ' The button stays disabled while the login runs. Every failure path turns it back
                 ' on.
                 CrystalButton1.Enabled = False
-                BackgroundWorker2.RunWorkerAsync()
+                BackgroundWorker2.RunWorkerAsync(New String() {ImagedComboBox1.Text, MyTextBox1.Text})
             End If
         Else
             ShowPopup(Localization.StringTable.GetString(14944))
@@ -355,7 +364,8 @@ Friend Class LoginForm
     End Function
 
     Private Sub BackgroundWorker2_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker2.DoWork
-        aj.AppContext.UserConnectionArgs.SetCredentials(aj.AppContext.NormalizeText(ImagedComboBox1.Text.Trim()), aj.AppContext.NormalizeText(MyTextBox1.Text.Trim()))
+        Dim inputs() As String = CType(e.Argument, String())
+        aj.AppContext.UserConnectionArgs.SetCredentials(aj.AppContext.NormalizeText(inputs(0).Trim()), aj.AppContext.NormalizeText(inputs(1).Trim()))
         Dim Ams As DataAccess2.ConnectionManager = New DataAccess2.ConnectionManager(fv.JobCatalog.JobMode.UserLogin)
         Ams.MySqlClient.BuildConnectionString(aj.AppContext.UserConnectionArgs)
         If Ams.TestConnection() Then
@@ -431,6 +441,11 @@ Friend Class LoginForm
                     GetDynamicPassword(_captchaText)
                     CrystalButton1.Enabled = True
                 End If
+            Else
+                ShowPopup(Localization.StringTable.GetString(15126))
+                _captchaText = CreateValidateCode(4)
+                GetDynamicPassword(_captchaText)
+                CrystalButton1.Enabled = True
             End If
             Ams.CheckConnectionState()
         Else
