@@ -372,7 +372,7 @@ Partial Class ToolbarData
         Me.ToolStripButton1.Size = New System.Drawing.Size(66, 37)
         Me.ToolStripButton1.Text = "保存价格"
         Me.ToolStripButton1.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
-        Me.ToolStripButton1.ToolTipText = "预 览 打 印"
+        Me.ToolStripButton1.ToolTipText = "保存价格"
         '
         'ToolStripLabel3
         '
