@@ -61,6 +61,9 @@ Friend Class ToolbarData
     End Sub
 
     Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
+        If e.Error IsNot Nothing Then
+            MessageBox.Show(e.Error.Message)
+        End If
         MyPro()
         MyProgress1.SetActive(False)
     End Sub
@@ -224,6 +227,7 @@ Friend Class ToolbarData
             msg.ShowDialog()
             Exit Sub
         End If
+        If BackgroundWorker3.IsBusy Then Exit Sub
         filterSql = ""
         If RadioButton1.Checked Then
             filterSql = "" & Format(dtpStart.Value, "") & "" & Format(dtpEnd.Value, "") & ""
