@@ -107,7 +107,7 @@ Class RegistrationForm
                 Dim Ticks As Integer = CInt(time.Ticks Mod Integer.MaxValue)
                 rand = New Random(Ticks)
             End If
-            Dim t As Integer = rand.Next(61) + 1
+            Dim t As Integer = rand.Next(allCharArray.Length - 1) + 1
             If t > allCharArray.Length - 1 Then
                 t = allCharArray.Length - 1
             End If
@@ -155,7 +155,16 @@ Class RegistrationForm
         '创建流对象
         Dim ms As New MemoryStream()
         codeImage.Save(ms, System.Drawing.Imaging.ImageFormat.Jpeg)
+        ms.Dispose()
+        g.Dispose()
+        codeFont.Dispose()
+        textBrush.Dispose()
+        digitBrush.Dispose()
+        Dim oldImage As Image = pictureBox2.Image
         pictureBox2.Image = codeImage '图片放入控件
+        If oldImage IsNot Nothing Then
+            oldImage.Dispose()
+        End If
     End Sub
 
 
