@@ -121,8 +121,8 @@ Friend Class LoginForm
                 Dim seed As Integer = CInt(DateTime.Now.Ticks Mod 2147483647L)
                 rnd = New Random(seed)
             End If
-            ' This gives indices 1 to 61, clamped to the last entry, so entry 0 is never drawn.
-            Dim index As Integer = rnd.Next(61) + 1
+            ' This gives indices 1 to the last entry, so entry 0 is never drawn.
+            Dim index As Integer = rnd.Next(strarr.Length - 1) + 1
             If index > strarr.Length - 1 Then
                 index = strarr.Length - 1
             End If
