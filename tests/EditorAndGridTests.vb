@@ -255,7 +255,7 @@ Public Class EditorAndGridTests
             End Using
         End Using
     End Sub
-    Private Shared Function Typed(box As Selectors.SearchComboBox, ch As Char) As Boolean
+    Private Shared Function Typed(box As Control, ch As Char) As Boolean
         Dim e As New KeyPressEventArgs(ch)
         GetType(Control).GetMethod("OnKeyPress", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(box, {e})
         Return Not e.Handled
@@ -288,11 +288,22 @@ Public Class EditorAndGridTests
             ' An address part may not pass 255.
             box.TextKind = Inputs.MenuTextBox.TextDataType.Emial
             box.Text = "192.168.1.25"
+            box.SelectionStart = box.Text.Length
             Assert.True(Typed(box, "5"c))
             Assert.False(Typed(box, "6"c))
             Assert.False(Typed(box, "x"c))
+            ' A key typed over a selection replaces it.
+            box.SelectAll()
+            Assert.True(Typed(box, "6"c))
             box.TextKind = Inputs.MenuTextBox.TextDataType.Text
             Assert.True(Typed(box, "x"c))
+        End Using
+        ' The text box's own address filter does the same.
+        Dim address As New Inputs.MenuTextBox() With {.DataType = Inputs.MenuTextBox.TextDataType.Emial}
+        Using f = Host(address)
+            address.Text = "192.168.1.25"
+            address.SelectAll()
+            Assert.True(Typed(address, "6"c))
         End Using
     End Sub
 End Class

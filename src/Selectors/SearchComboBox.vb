@@ -271,10 +271,9 @@ Namespace Selectors
                     End If
 
                 Case TextDataType.Emial
-                    ' The candidate text is the current text with the key appended at the end, so
-                    ' the check assumes the caret is at the end.
+                    ' The candidate text is the current text with the key in place of the selection.
                     value = Me.Text
-                    value = value & e.KeyChar.ToString()
+                    value = value.Remove(Me.SelectionStart, Me.SelectionLength).Insert(Me.SelectionStart, e.KeyChar.ToString())
 
                     ' A key whose candidate fails the address check is dropped if it is printable.
                     If Not IsValidAddress(value) Then
