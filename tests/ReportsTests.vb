@@ -232,6 +232,9 @@ Public Class ReportsTests
                 Dim free As Integer = grid.Height - grid.ColumnHeadersHeight - n * grid.RowTemplate.Height
                 Assert.Equal(If(free < 0, 10, free - 2), filler.Height)
             Next
+            ' A reload whose connection test failed bound nothing, so no second filler is added.
+            Invoke(job.Item1, "BackgroundWorker1_RunWorkerCompleted", job.Item1, New System.ComponentModel.RunWorkerCompletedEventArgs(Nothing, Nothing, False))
+            Assert.Equal(41, grid.Rows.Count)
             grid.Rows(40).Selected = True
             Assert.Equal(0, grid.SelectedRows.Count)
         Next

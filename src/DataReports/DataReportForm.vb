@@ -100,18 +100,21 @@ Class DataReportForm
             ' connection test fails, the grid and saveparams keep their previous values.
             Me.Invoke(New EventHandler(AddressOf MygridBind), New Object() {hm.DataResolver.xnu(dates, datei, f.GetMySqlConnection), EventArgs.Empty})
             saveparams = hm.DataResolver.xnw(dates, datei, f.GetMySqlConnection)
+            e.Result = True
         End If
         f.CheckConnectionState()
     End Sub
 
     ''' <summary>
-    ''' This runs on the UI thread after DoWork, so saveparams is already set when setheader reads
-    ''' it.
+    ''' This runs on the UI thread after DoWork. When the load succeeded, saveparams is already set
+    ''' when setheader reads it.
     ''' </summary>
     Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles LoadWorker.RunWorkerCompleted
-        setheader()
+        If e.Error Is Nothing AndAlso CBool(e.Result) Then
+            setheader()
 
-        kkps()
+            kkps()
+        End If
 
         Me.MyProgress1.SetActive(False)
     End Sub

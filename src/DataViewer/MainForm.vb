@@ -155,6 +155,7 @@ Friend Class MainForm
         Dim connected As Boolean = d.TestConnection()
         If connected Then
             Me.Invoke(New EventHandler(AddressOf ShowTable), New Object() {App.Data2.DataAccess5.QueryTableWithKey(queryKey, d.GetMySqlConnection()), EventArgs.Empty})
+            e.Result = True
         End If
         d.CheckConnectionState()
     End Sub
@@ -165,7 +166,7 @@ Friend Class MainForm
             MessageBox.Show(e.Error.Message)
             Exit Sub
         End If
-        货物输入()
+        If CBool(e.Result) Then 货物输入()
     End Sub
 
     Private Sub ShowTable(ByVal table As DataTable, ByVal e As EventArgs)

@@ -110,13 +110,14 @@ Partial Class ReportForm
 
         If nowd = True Then
             Me.Invoke(New EventHandler(AddressOf toulist), New Object() {App.Data4.DataAccess5.BuildDateRangeTable(pdn_dtpicker1, pdn_dtpicker2, getd.GetMySqlConnection()), EventArgs.Empty})
+            e.Result = True
         End If
 
         getd.CheckConnectionState()
     End Sub
 
     Private Sub btaso(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
-        dtm()
+        If e.Error Is Nothing AndAlso CBool(e.Result) Then dtm()
         MyProgress1.SetActive(False)
     End Sub
 
@@ -132,13 +133,14 @@ Partial Class ReportForm
 
         If nowd = True Then
             Me.Invoke(New EventHandler(AddressOf toulist), New Object() {App.Data4.DataAccess5.LoadFilteredTable(s1, getd.GetMySqlConnection()), EventArgs.Empty})
+            e.Result = True
         End If
 
         getd.CheckConnectionState()
     End Sub
 
     Private Sub btaso2(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker2.RunWorkerCompleted
-        dtm()
+        If e.Error Is Nothing AndAlso CBool(e.Result) Then dtm()
         MyProgress1.SetActive(False)
     End Sub
 
@@ -154,13 +156,14 @@ Partial Class ReportForm
 
         If nowd = True Then
             Me.Invoke(New EventHandler(AddressOf toulist), New Object() {App.Data4.DataAccess5.LoadTableByKey(pdn_s1, getd.GetMySqlConnection()), EventArgs.Empty})
+            e.Result = True
         End If
 
         getd.CheckConnectionState()
     End Sub
 
     Private Sub btaso3(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker3.RunWorkerCompleted
-        dtm()
+        If e.Error Is Nothing AndAlso CBool(e.Result) Then dtm()
         MyProgress1.SetActive(False)
     End Sub
 

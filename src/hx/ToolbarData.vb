@@ -56,6 +56,7 @@ Friend Class ToolbarData
         conn.MySqlClient.BuildConnectionString(Global.aj.AppContext.UserConnectionArgs)
         If conn.TestConnection() Then
             Me.Invoke(New EventHandler(AddressOf ShowData), New Object() {DataQueries.GetTableByDateRange(dtpStart, dtpEnd, conn.GetMySqlConnection()), EventArgs.Empty})
+            e.Result = True
         End If
         conn.CheckConnectionState()
     End Sub
@@ -64,7 +65,7 @@ Friend Class ToolbarData
         If e.Error IsNot Nothing Then
             MessageBox.Show(e.Error.Message)
         End If
-        MyPro()
+        If e.Error Is Nothing AndAlso CBool(e.Result) Then MyPro()
         MyProgress1.SetActive(False)
     End Sub
 
@@ -127,6 +128,7 @@ Friend Class ToolbarData
         conn.MySqlClient.BuildConnectionString(Global.aj.AppContext.UserConnectionArgs)
         If conn.TestConnection() Then
             Me.Invoke(New EventHandler(AddressOf ShowData), New Object() {DataQueries.GetTableByFilter(MySheetNewName, conn.GetMySqlConnection()), EventArgs.Empty})
+            e.Result = True
         End If
         conn.CheckConnectionState()
     End Sub
@@ -135,7 +137,7 @@ Friend Class ToolbarData
         If e.Error IsNot Nothing Then
             MessageBox.Show(e.Error.Message)
         End If
-        MyPro()
+        If e.Error Is Nothing AndAlso CBool(e.Result) Then MyPro()
         MyProgress1.SetActive(False)
     End Sub
 
@@ -210,6 +212,7 @@ Friend Class ToolbarData
         conn.MySqlClient.BuildConnectionString(Global.aj.AppContext.UserConnectionArgs)
         If conn.TestConnection() Then
             Me.Invoke(New EventHandler(AddressOf ShowData), New Object() {DataQueries.GetTableByKey(filterSql, conn.GetMySqlConnection()), EventArgs.Empty})
+            e.Result = True
         End If
         conn.CheckConnectionState()
     End Sub
@@ -218,7 +221,7 @@ Friend Class ToolbarData
         If e.Error IsNot Nothing Then
             MessageBox.Show(e.Error.Message)
         End If
-        MyPro()
+        If e.Error Is Nothing AndAlso CBool(e.Result) Then MyPro()
         MyProgress1.SetActive(False)
     End Sub
 
