@@ -147,8 +147,11 @@ Namespace RouteOverlay
                                             g.FillPath(brush, path)
                                             Dim p As Pen = Pens.LightGray
                                             g.DrawPath(p, path)
+                                            path.Dispose()
 
-                                            g.DrawString(texts, New Font("微软雅黑", 9), Brushes.Black, New PointF(DrawPoint1.X - size.Width / 2, DrawPoint1.Y - size.Height - 25 - 5))
+                                            Using labelFont As New Font("微软雅黑", 9)
+                                                g.DrawString(texts, labelFont, Brushes.Black, New PointF(DrawPoint1.X - size.Width / 2, DrawPoint1.Y - size.Height - 25 - 5))
+                                            End Using
 
                                             Dim StartPoint As Bitmap
                                             If Cstrue = 0 Then
