@@ -112,44 +112,44 @@ Namespace App.Search
                 Dim condition As String = ""
                 If Trim(MyTextBox2.Text) <> "" Then
                     If condition <> "" Then
-                        condition = condition & Localization.StringTable.GetString(57252) & Trim(MyTextBox2.Text) & Localization.StringTable.GetString(51694)
+                        condition = condition & Localization.StringTable.GetString(57252) & SqlText(Trim(MyTextBox2.Text)) & Localization.StringTable.GetString(51694)
                     Else
-                        condition = Localization.StringTable.GetString(57298) & Trim(MyTextBox2.Text) & Localization.StringTable.GetString(51694)
+                        condition = Localization.StringTable.GetString(57298) & SqlText(Trim(MyTextBox2.Text)) & Localization.StringTable.GetString(51694)
                     End If
                 End If
                 If Trim(MyTextBox4.Text) <> "" Then
                     If condition <> "" Then
-                        condition = condition & Localization.StringTable.GetString(57326) & Trim(MyTextBox4.Text) & Localization.StringTable.GetString(51694)
+                        condition = condition & Localization.StringTable.GetString(57326) & SqlText(Trim(MyTextBox4.Text)) & Localization.StringTable.GetString(51694)
                     Else
-                        condition = Localization.StringTable.GetString(57362) & Trim(MyTextBox4.Text) & Localization.StringTable.GetString(51694)
+                        condition = Localization.StringTable.GetString(57362) & SqlText(Trim(MyTextBox4.Text)) & Localization.StringTable.GetString(51694)
                     End If
                 End If
                 If Trim(MyComboBox1.Text) <> "" Then
                     If condition <> "" Then
-                        condition = condition & Localization.StringTable.GetString(50660) & Trim(MyComboBox1.Text) & Localization.StringTable.GetString(11528)
+                        condition = condition & Localization.StringTable.GetString(50660) & SqlText(Trim(MyComboBox1.Text)) & Localization.StringTable.GetString(11528)
                     Else
-                        condition = Localization.StringTable.GetString(50682) & Trim(MyComboBox1.Text) & Localization.StringTable.GetString(11528)
+                        condition = Localization.StringTable.GetString(50682) & SqlText(Trim(MyComboBox1.Text)) & Localization.StringTable.GetString(11528)
                     End If
                 End If
                 If Trim(MyComboBox2.Text) <> "" Then
                     If condition <> "" Then
-                        condition = condition & Localization.StringTable.GetString(50696) & Trim(MyComboBox2.Text) & Localization.StringTable.GetString(11528)
+                        condition = condition & Localization.StringTable.GetString(50696) & SqlText(Trim(MyComboBox2.Text)) & Localization.StringTable.GetString(11528)
                     Else
-                        condition = Localization.StringTable.GetString(50718) & Trim(MyComboBox2.Text) & Localization.StringTable.GetString(11528)
+                        condition = Localization.StringTable.GetString(50718) & SqlText(Trim(MyComboBox2.Text)) & Localization.StringTable.GetString(11528)
                     End If
                 End If
                 If Trim(MyComboBox3.Text) <> "" Then
                     If condition <> "" Then
-                        condition = condition & Localization.StringTable.GetString(50732) & Trim(MyComboBox3.Text) & Localization.StringTable.GetString(11528)
+                        condition = condition & Localization.StringTable.GetString(50732) & SqlText(Trim(MyComboBox3.Text)) & Localization.StringTable.GetString(11528)
                     Else
-                        condition = Localization.StringTable.GetString(50758) & Trim(MyComboBox3.Text) & Localization.StringTable.GetString(11528)
+                        condition = Localization.StringTable.GetString(50758) & SqlText(Trim(MyComboBox3.Text)) & Localization.StringTable.GetString(11528)
                     End If
                 End If
                 If Trim(MyComboBox4.Text) <> "" Then
                     If condition <> "" Then
-                        condition = condition & Localization.StringTable.GetString(50776) & Trim(MyComboBox4.Text) & Localization.StringTable.GetString(11528)
+                        condition = condition & Localization.StringTable.GetString(50776) & SqlText(Trim(MyComboBox4.Text)) & Localization.StringTable.GetString(11528)
                     Else
-                        condition = Localization.StringTable.GetString(50802) & Trim(MyComboBox4.Text) & Localization.StringTable.GetString(11528)
+                        condition = Localization.StringTable.GetString(50802) & SqlText(Trim(MyComboBox4.Text)) & Localization.StringTable.GetString(11528)
                     End If
                 End If
                 If condition <> "" Then
@@ -170,6 +170,10 @@ Namespace App.Search
             End If
             IsDataEnabled(db)
         End Sub
+
+        Private Shared Function SqlText(ByVal value As String) As String
+            Return value.Replace("\", "\\").Replace("'", "''")
+        End Function
 
         Public Sub New()
             InitializeComponent()
