@@ -1,7 +1,7 @@
 Imports System.ComponentModel
 Imports System.Reflection
 
-' The dialogs that the main window's menus open (issue 9), each driven through its own controls
+' The dialogs that the main window's menus open, each driven through its own controls
 ' the way the user drives it. Message windows that a dialog opens are answered from a timer.
 Public Class DialogsTests
 

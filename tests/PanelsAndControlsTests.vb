@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Reflection
 Imports Newtonsoft.Json.Linq
 
-' The route and place panels, the small controls, dialogs and helpers (issue 11), each driven
+' The route and place panels, the small controls, dialogs and helpers, each driven
 ' through its own members the way a host window would.
 Public Class PanelsAndControlsTests
 
