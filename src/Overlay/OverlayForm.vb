@@ -12,8 +12,8 @@ Namespace Overlay
             Public Shared Sub AddWindowStyleFlags(window As Object)
                 ' Window must be a Control, or DirectCast throws InvalidCastException. The value
                 ' read here is OR-ed with the two flags below, so existing style bits are kept.
-                Dim style As Integer = ae.lc.fbz(New HandleRef(window, DirectCast(window, Control).Handle).Handle, -16)
-                ae.lc.fca(New HandleRef(window, DirectCast(window, Control).Handle).Handle, -16, style Or 524288 Or 131072)
+                Dim style As Integer = ae.NativeMethods.GetWindowLong(New HandleRef(window, DirectCast(window, Control).Handle).Handle, -16)
+                ae.NativeMethods.SetWindowLong(New HandleRef(window, DirectCast(window, Control).Handle).Handle, -16, style Or 524288 Or 131072)
             End Sub
         End Class
 
@@ -91,10 +91,10 @@ Namespace Overlay
         End Sub
 
         Private Sub MakeClickThrough()
-            Dim exStyle As Integer = ae.lc.fbz(Me.Handle, -20)
+            Dim exStyle As Integer = ae.NativeMethods.GetWindowLong(Me.Handle, -20)
             ' This replaces the whole extended style instead of OR-ing into it. 524320 is 524288 +
             ' 32, so it keeps the bit that CreateParams adds.
-            Dim result As Integer = ae.lc.fca(Me.Handle, -20, 524320)
+            Dim result As Integer = ae.NativeMethods.SetWindowLong(Me.Handle, -20, 524320)
         End Sub
 
         Public Sub UpdateLayeredBitmap()
@@ -113,31 +113,31 @@ Namespace Overlay
                 Throw New ApplicationException(Localization.StringTable.acbo(10554))
             End If
             Dim oldBitmap As IntPtr = IntPtr.Zero
-            Dim screenDc As IntPtr = ae.lc.fcc(IntPtr.Zero)
+            Dim screenDc As IntPtr = ae.NativeMethods.GetDC(IntPtr.Zero)
             Dim hBitmap As IntPtr = IntPtr.Zero
-            Dim memDc As IntPtr = ae.lc.fcb(screenDc)
+            Dim memDc As IntPtr = ae.NativeMethods.CreateCompatibleDC(screenDc)
             Try
-                Dim ptDst As New ae.lc.lf(Me.Left, Me.Top)
-                Dim windowSize As New ae.lc.ld(Me.Width, Me.Height)
-                Dim blend As New ae.lc.le()
-                Dim ptSrc As New ae.lc.lf(0, 0)
+                Dim ptDst As New ae.NativeMethods.POINT(Me.Left, Me.Top)
+                Dim windowSize As New ae.NativeMethods.SIZE(Me.Width, Me.Height)
+                Dim blend As New ae.NativeMethods.BLENDFUNCTION()
+                Dim ptSrc As New ae.NativeMethods.POINT(0, 0)
                 hBitmap = img.GetHbitmap(Color.FromArgb(0))
-                oldBitmap = ae.lc.fcd(memDc, hBitmap)
-                blend.fcs = 0
+                oldBitmap = ae.NativeMethods.SelectObject(memDc, hBitmap)
+                blend.BlendOp = 0
                 ' Byte.Parse throws unless the localized text is an integer from 0 to 255.
-                blend.fcu = Byte.Parse(Localization.StringTable.acbo(10598))
-                blend.fcv = 1
-                blend.fct = 0
-                ae.lc.fch(Me.Handle, screenDc, ptDst, windowSize, memDc, ptSrc, 0, blend, 2)
+                blend.SourceConstantAlpha = Byte.Parse(Localization.StringTable.acbo(10598))
+                blend.AlphaFormat = 1
+                blend.BlendFlags = 0
+                ae.NativeMethods.UpdateLayeredWindow(Me.Handle, screenDc, ptDst, windowSize, memDc, ptSrc, 0, blend, 2)
             Finally
                 ' If GetHbitmap threw, hBitmap is still Zero and oldBitmap was never set, so this
                 ' restore is skipped.
                 If hBitmap <> IntPtr.Zero Then
-                    ae.lc.fcd(memDc, oldBitmap)
-                    ae.lc.fcg(hBitmap)
+                    ae.NativeMethods.SelectObject(memDc, oldBitmap)
+                    ae.NativeMethods.DeleteObject(hBitmap)
                 End If
-                ae.lc.fce(IntPtr.Zero, screenDc)
-                ae.lc.fcf(memDc)
+                ae.NativeMethods.ReleaseDC(IntPtr.Zero, screenDc)
+                ae.NativeMethods.DeleteDC(memDc)
                 img.Dispose()
             End Try
         End Sub
