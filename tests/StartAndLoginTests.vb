@@ -75,10 +75,10 @@ Public Class StartAndLoginTests
             ' The worker signs in to the database with the typed account and password.
             Dim args As fs.CommandArgs = aj.AppContext.UserConnectionArgs
             Dim watch As Stopwatch = Stopwatch.StartNew()
-            While args.tay <> "user" AndAlso watch.ElapsedMilliseconds < 5000
+            While args.UserId <> "user" AndAlso watch.ElapsedMilliseconds < 5000
                 Thread.Sleep(10)
             End While
-            Assert.Equal({"user", "secret"}, {args.tay, args.taz})
+            Assert.Equal({"user", "secret"}, {args.UserId, args.Password})
             args.SetCredentials("", "")
         End Using
     End Sub

@@ -12,7 +12,7 @@ Friend Module TestDatabase
     ' Behind the login (README): the whole connection string in the login's first part gives each
     ' screen and worker a working connection of its own. The caller gives back the login before.
     Sub LogIn()
-        aj.AppContext.UserConnectionArgs = New fs.CommandArgs() With {.taw = Environment.GetEnvironmentVariable("APP_TEST_DB")}
+        aj.AppContext.UserConnectionArgs = New fs.CommandArgs() With {.Server = Environment.GetEnvironmentVariable("APP_TEST_DB")}
     End Sub
 
     Sub Run(ByVal conn As MySqlConnection, ByVal sql As String, ParamArray values() As Object)

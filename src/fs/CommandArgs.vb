@@ -3,15 +3,15 @@ Namespace fs
     ''' The parts of a database login: server, database, user, password and port.
     ''' </summary>
     Friend Class CommandArgs
-        Public taw As String = ""
-        Public tax As String = ""
-        Public tay As String = ""
-        Public taz As String = ""
-        Public tba As String = ""
+        Public Server As String = ""
+        Public Database As String = ""
+        Public UserId As String = ""
+        Public Password As String = ""
+        Public Port As String = ""
 
         Public Sub SetCredentials(ByVal user As String, ByVal pw As String)
-            tay = user
-            taz = pw
+            UserId = user
+            Password = pw
         End Sub
     End Class
 End Namespace

@@ -37,11 +37,11 @@ Friend Class MySqlConnector
     ''' Same result as the five-string overload, but the parts come from the command arguments.
     ''' </summary>
     Public Sub BuildConnectionString(ByVal args As fs.CommandArgs)
-        server = args.taw
-        database = args.tax
-        userId = args.tay
-        password = args.taz
-        port = args.tba
+        server = args.Server
+        database = args.Database
+        userId = args.UserId
+        password = args.Password
+        port = args.Port
         connectionString = Localization.StringTable.acbo(40868) & server & Localization.StringTable.acbo(40966) & port & Localization.StringTable.acbo(42256) & database & Localization.StringTable.acbo(40894) & userId & Localization.StringTable.acbo(42272) & (Localization.StringTable.acbo(42278) & password)
     End Sub
     Public Function TryOpen() As Boolean
