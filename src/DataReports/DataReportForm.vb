@@ -98,8 +98,8 @@ Class DataReportForm
         If upd Then
             ' DoWork runs off the UI thread, so the grid is bound through Invoke. If the
             ' connection test fails, the grid and saveparams keep their previous values.
-            Me.Invoke(New EventHandler(AddressOf MygridBind), New Object() {hm.DataResolver.xnu(dates, datei, f.GetMySqlConnection), EventArgs.Empty})
-            saveparams = hm.DataResolver.xnw(dates, datei, f.GetMySqlConnection)
+            Me.Invoke(New EventHandler(AddressOf MygridBind), New Object() {hm.DataResolver.GetDetailTable(dates, datei, f.GetMySqlConnection), EventArgs.Empty})
+            saveparams = hm.DataResolver.GetHeaderRecord(dates, datei, f.GetMySqlConnection)
             e.Result = True
         End If
         f.CheckConnectionState()

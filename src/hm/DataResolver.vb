@@ -12,7 +12,7 @@ Namespace hm
         ''' Rows whose date falls on the start day, the end day or between, oldest first. On a
         ''' failure an empty table comes back, as from the other readers.
         ''' </summary>
-        Public Shared Function xnu(ByVal startPicker As Object, ByVal endPicker As Object, ByVal connection As MySqlConnection) As DataTable
+        Public Shared Function GetDetailTable(ByVal startPicker As Object, ByVal endPicker As Object, ByVal connection As MySqlConnection) As DataTable
             Return FillRange("select cast(phyDateTime as char) phyDateTime,city,province,country,phyOrderNo,phyBillno,YSBillNo,clientCode,subject,unit,Amount1,field1,field2,field3,field4,Amount2,ClientPrice,KLPrice,LMPrice,OtherPrice from phy where phyDateTime>=?from and phyDateTime<?until order by phyDateTime", "phy", DayOf(startPicker), DayOf(endPicker).AddDays(1), connection)
         End Function
 
@@ -21,7 +21,7 @@ Namespace hm
         ''' Offset, Ratio and Scale (field1 to field4) and Margin (ClientPrice). No rows, or a
         ''' failure, give zeros.
         ''' </summary>
-        Public Shared Function xnw(ByVal startPicker As Object, ByVal endPicker As Object, ByVal connection As MySqlConnection) As hr.BoardRecord
+        Public Shared Function GetHeaderRecord(ByVal startPicker As Object, ByVal endPicker As Object, ByVal connection As MySqlConnection) As hr.BoardRecord
             Dim totals As New hr.BoardRecord
             ReadTotals("select coalesce(sum(phyOrderNo),0),coalesce(sum(field1),0),coalesce(sum(field2),0),coalesce(sum(field3),0),coalesce(sum(field4),0),coalesce(sum(ClientPrice),0) from phy where phyDateTime>=?from and phyDateTime<?until", totals, DayOf(startPicker), DayOf(endPicker).AddDays(1), connection)
             Return totals
