@@ -35,20 +35,20 @@ Public Class MapTests
     Public Sub ScreenPointsFollowTheProjection()
         Dim center As New cd.GeoPoint(116.4, 39.9)
         Dim view As New Size(300, 200)
-        Assert.Equal(New Point(150, 100), ce.CoordinateConverter.ixo(center, center, 7, view))
+        Assert.Equal(New Point(150, 100), ce.CoordinateConverter.ToViewPoint(center, center, 7, view))
         ' One tile (256 px) at zoom 7 spans 360 / 2^7 degrees of longitude.
-        Assert.Equal(New Point(406, 100), ce.CoordinateConverter.ixo(New cd.GeoPoint(116.4 + 360 / 128, 39.9), center, 7, view))
+        Assert.Equal(New Point(406, 100), ce.CoordinateConverter.ToViewPoint(New cd.GeoPoint(116.4 + 360 / 128, 39.9), center, 7, view))
         ' North is up on the screen, while world Y grows northward from the world's bottom edge.
-        Assert.True(ce.CoordinateConverter.ixo(New cd.GeoPoint(116.4, 41.0), center, 7, view).Y < 100)
-        Assert.Equal(New PointF(256, 256), ce.CoordinateConverter.ixq(New cd.GeoPoint(0, 0), 1))
-        Assert.True(ce.CoordinateConverter.ixq(New cd.GeoPoint(0, 40), 1).Y > 256)
+        Assert.True(ce.CoordinateConverter.ToViewPoint(New cd.GeoPoint(116.4, 41.0), center, 7, view).Y < 100)
+        Assert.Equal(New PointF(256, 256), ce.CoordinateConverter.ToWorldPixel(New cd.GeoPoint(0, 0), 1))
+        Assert.True(ce.CoordinateConverter.ToWorldPixel(New cd.GeoPoint(0, 40), 1).Y > 256)
     End Sub
 
     <Fact>
     Public Sub DistanceIsGreatCircleKilometres()
-        Assert.InRange(ce.CoordinateConverter.ixn(New cd.GeoPoint(0, 0), New cd.GeoPoint(1, 0)), 111.31, 111.33)
+        Assert.InRange(ce.CoordinateConverter.DistanceKm(New cd.GeoPoint(0, 0), New cd.GeoPoint(1, 0)), 111.31, 111.33)
         ' Beijing to Shanghai.
-        Assert.InRange(ce.CoordinateConverter.ixn(New cd.GeoPoint(116.404, 39.915), New cd.GeoPoint(121.473, 31.23)), 1060, 1080)
+        Assert.InRange(ce.CoordinateConverter.DistanceKm(New cd.GeoPoint(116.404, 39.915), New cd.GeoPoint(121.473, 31.23)), 1060, 1080)
     End Sub
 
     <Fact>

@@ -88,7 +88,7 @@ Friend Class TileOverlay
 	End Property
 
 	Public Overrides Sub Render(ByVal g As Graphics, ByVal center As cd.GeoPoint, ByVal zoom As Integer, ByVal size As Size)
-		Dim centerPoint As PointF = ce.CoordinateConverter.ixq(center, zoom)
+		Dim centerPoint As PointF = ce.CoordinateConverter.ToWorldPixel(center, zoom)
 		' Y + 1 gives the tile's top edge because screen Y is flipped below. For X=2, Y=3 the
 		' origin is (512, 1024).
 		Dim tileOrigin As New PointF(X * 256, (Y + 1) * 256)

@@ -20,8 +20,8 @@ Namespace Rendering
         Public Overrides Sub Render(e As Graphics, origin As GeoPoint, nMode As Integer, DrawWindow As Size)
             e.SmoothingMode = SmoothingMode.HighQuality
 
-            Dim pt1 As Point = CoordinateConverter.ixo(Start, origin, nMode, DrawWindow)
-            Dim pt2 As Point = CoordinateConverter.ixo([End], origin, nMode, DrawWindow)
+            Dim pt1 As Point = CoordinateConverter.ToViewPoint(Start, origin, nMode, DrawWindow)
+            Dim pt2 As Point = CoordinateConverter.ToViewPoint([End], origin, nMode, DrawWindow)
 
             ' Abs and Min keep the rectangle's size non-negative whichever corner the user picked
             ' first, e.g. (100,50) and (40,90) give X 40, Y 50, width 60, height 40.
@@ -44,10 +44,10 @@ Namespace Rendering
 
             ' The four sides are measured separately, each between corner points built from the
             ' two points' coordinates.
-            Dim leftLength As Double = CoordinateConverter.ixn(Start, New GeoPoint(Start.ixa(), [End].ixc()))
-            Dim topLength As Double = CoordinateConverter.ixn(Start, New GeoPoint([End].ixa(), Start.ixc()))
-            Dim bottomLength As Double = CoordinateConverter.ixn(New GeoPoint(Start.ixa(), [End].ixc()), [End])
-            Dim rightLength As Double = CoordinateConverter.ixn(New GeoPoint([End].ixa(), Start.ixc()), [End])
+            Dim leftLength As Double = CoordinateConverter.DistanceKm(Start, New GeoPoint(Start.Longitude(), [End].Latitude()))
+            Dim topLength As Double = CoordinateConverter.DistanceKm(Start, New GeoPoint([End].Longitude(), Start.Latitude()))
+            Dim bottomLength As Double = CoordinateConverter.DistanceKm(New GeoPoint(Start.Longitude(), [End].Latitude()), [End])
+            Dim rightLength As Double = CoordinateConverter.DistanceKm(New GeoPoint([End].Longitude(), Start.Latitude()), [End])
 
             Using font As New Font(StringTable.acbo(5008), 9)
                 ' Each label box is 60 by 20 pixels; pt1.Y 50 and pt2.Y 90 put this box's top at

@@ -75,8 +75,8 @@ Namespace RouteOverlay
                                             '遍历线段
                                             stParam = New cd.GeoPoint(Double.Parse(arguStr(i - 1).Split(",")(0)), Double.Parse(arguStr(i - 1).Split(",")(1)))
                                             enParam = New cd.GeoPoint(Double.Parse(arguStr(i).Split(",")(0)), Double.Parse(arguStr(i).Split(",")(1)))
-                                            DrawPoint1 = ce.CoordinateConverter.ixo(stParam, param, scale, SpaceRect)
-                                            DrawPoint2 = ce.CoordinateConverter.ixo(enParam, param, scale, SpaceRect)
+                                            DrawPoint1 = ce.CoordinateConverter.ToViewPoint(stParam, param, scale, SpaceRect)
+                                            DrawPoint2 = ce.CoordinateConverter.ToViewPoint(enParam, param, scale, SpaceRect)
                                             Dim rect As Rectangle = New Rectangle(New Point(0, 0), SpaceRect)
                                             ' A segment is drawn when either end lies in the view.
                                             ' Rectangle.Contains leaves out the right and bottom
@@ -113,8 +113,8 @@ Namespace RouteOverlay
                                     stParam = New cd.GeoPoint(Double.Parse(ArgumentStr(i - 1).Split(",")(0)), Double.Parse(ArgumentStr(i - 1).Split(",")(1)))
                                     enParam = New cd.GeoPoint(Double.Parse(ArgumentStr(i).Split(",")(0)), Double.Parse(ArgumentStr(i).Split(",")(1)))
 
-                                    DrawPoint1 = ce.CoordinateConverter.ixo(stParam, param, scale, SpaceRect)
-                                    DrawPoint2 = ce.CoordinateConverter.ixo(enParam, param, scale, SpaceRect)
+                                    DrawPoint1 = ce.CoordinateConverter.ToViewPoint(stParam, param, scale, SpaceRect)
+                                    DrawPoint2 = ce.CoordinateConverter.ToViewPoint(enParam, param, scale, SpaceRect)
                                     Dim rect = New Rectangle(New Point(0, 0), SpaceRect)
                                     If rect.Contains(DrawPoint1) OrElse rect.Contains(DrawPoint2) Then
                                         '在范围内
@@ -191,13 +191,13 @@ Namespace RouteOverlay
                         ' needs at least one parseable point.
                         For Each LngLatList As JObject In GetRoute().Item("Points")
                             stParam = New cd.GeoPoint(Double.Parse(LngLatList.Item("Start").Item("Lng").ToString), Double.Parse(LngLatList.Item("Start").Item("Lat").ToString))
-                            DrawPoint1 = ce.CoordinateConverter.ixo(stParam, param, scale, SpaceRect) '起点
+                            DrawPoint1 = ce.CoordinateConverter.ToViewPoint(stParam, param, scale, SpaceRect) '起点
                             Dim arguStr As String() = LngLatList.Item("LngLatArray").ToString.Split(";") '点串
                             For i As Integer = 0 To arguStr.Length - 1
                                 '遍历线段
                                 If i = 0 Then
                                     enParam = New cd.GeoPoint(Double.Parse(arguStr(i).Split(",")(0)), Double.Parse(arguStr(i).Split(",")(1)))
-                                    DrawPoint2 = ce.CoordinateConverter.ixo(enParam, param, scale, SpaceRect)
+                                    DrawPoint2 = ce.CoordinateConverter.ToViewPoint(enParam, param, scale, SpaceRect)
                                     Dim rect = New Rectangle(New Point(0, 0), SpaceRect)
                                     If rect.Contains(DrawPoint1) OrElse rect.Contains(DrawPoint2) Then
                                         '在范围内
@@ -208,8 +208,8 @@ Namespace RouteOverlay
                                     enParam = New cd.GeoPoint(Double.Parse(arguStr(i).Split(",")(0)), Double.Parse(arguStr(i).Split(",")(1)))
                                     ' From i = 1 on, the segment starts at the previous array
                                     ' point, not at Start.
-                                    DrawPoint1 = ce.CoordinateConverter.ixo(stParam, param, scale, SpaceRect)
-                                    DrawPoint2 = ce.CoordinateConverter.ixo(enParam, param, scale, SpaceRect)
+                                    DrawPoint1 = ce.CoordinateConverter.ToViewPoint(stParam, param, scale, SpaceRect)
+                                    DrawPoint2 = ce.CoordinateConverter.ToViewPoint(enParam, param, scale, SpaceRect)
                                     Dim rect = New Rectangle(New Point(0, 0), SpaceRect)
                                     If rect.Contains(DrawPoint1) OrElse rect.Contains(DrawPoint2) Then
                                         '在范围内
@@ -222,7 +222,7 @@ Namespace RouteOverlay
                             ' to End.
                             DrawPoint1 = DrawPoint2
                             enParam = New cd.GeoPoint(Double.Parse(LngLatList.Item("End").Item("Lng").ToString), Double.Parse(LngLatList.Item("End").Item("Lat").ToString))
-                            DrawPoint2 = ce.CoordinateConverter.ixo(enParam, param, scale, SpaceRect) '终点
+                            DrawPoint2 = ce.CoordinateConverter.ToViewPoint(enParam, param, scale, SpaceRect) '终点
                             Dim st = New Rectangle(New Point(0, 0), SpaceRect)
                             If st.Contains(DrawPoint1) OrElse st.Contains(DrawPoint2) Then
                                 '在范围内
@@ -239,13 +239,13 @@ Namespace RouteOverlay
                         .LineJoin = Drawing2D.LineJoin.Round
                         For Each LngLatList As JObject In GetRoute().Item("Points")
                             stParam = New cd.GeoPoint(Double.Parse(LngLatList.Item("Start").Item("Lng").ToString), Double.Parse(LngLatList.Item("Start").Item("Lat").ToString))
-                            DrawPoint1 = ce.CoordinateConverter.ixo(stParam, param, scale, SpaceRect) '起点
+                            DrawPoint1 = ce.CoordinateConverter.ToViewPoint(stParam, param, scale, SpaceRect) '起点
                             Dim arguStr As String() = LngLatList.Item("LngLatArray").ToString.Split(";") '点串
                             For i As Integer = 0 To arguStr.Length - 1
                                 '遍历线段
                                 If i = 0 Then
                                     enParam = New cd.GeoPoint(Double.Parse(arguStr(i).Split(",")(0)), Double.Parse(arguStr(i).Split(",")(1)))
-                                    DrawPoint2 = ce.CoordinateConverter.ixo(enParam, param, scale, SpaceRect)
+                                    DrawPoint2 = ce.CoordinateConverter.ToViewPoint(enParam, param, scale, SpaceRect)
                                     Dim rect = New Rectangle(New Point(0, 0), SpaceRect)
                                     If rect.Contains(DrawPoint1) OrElse rect.Contains(DrawPoint2) Then
                                         '在范围内
@@ -254,8 +254,8 @@ Namespace RouteOverlay
                                 Else
                                     stParam = New cd.GeoPoint(Double.Parse(arguStr(i - 1).Split(",")(0)), Double.Parse(arguStr(i - 1).Split(",")(1)))
                                     enParam = New cd.GeoPoint(Double.Parse(arguStr(i).Split(",")(0)), Double.Parse(arguStr(i).Split(",")(1)))
-                                    DrawPoint1 = ce.CoordinateConverter.ixo(stParam, param, scale, SpaceRect)
-                                    DrawPoint2 = ce.CoordinateConverter.ixo(enParam, param, scale, SpaceRect)
+                                    DrawPoint1 = ce.CoordinateConverter.ToViewPoint(stParam, param, scale, SpaceRect)
+                                    DrawPoint2 = ce.CoordinateConverter.ToViewPoint(enParam, param, scale, SpaceRect)
                                     Dim rect = New Rectangle(New Point(0, 0), SpaceRect)
                                     If rect.Contains(DrawPoint1) OrElse rect.Contains(DrawPoint2) Then
                                         '在范围内
@@ -265,7 +265,7 @@ Namespace RouteOverlay
                             Next
                             DrawPoint1 = DrawPoint2
                             enParam = New cd.GeoPoint(Double.Parse(LngLatList.Item("End").Item("Lng").ToString), Double.Parse(LngLatList.Item("End").Item("Lat").ToString))
-                            DrawPoint2 = ce.CoordinateConverter.ixo(enParam, param, scale, SpaceRect) '终点
+                            DrawPoint2 = ce.CoordinateConverter.ToViewPoint(enParam, param, scale, SpaceRect) '终点
                             Dim st = New Rectangle(New Point(0, 0), SpaceRect)
                             If st.Contains(DrawPoint1) OrElse st.Contains(DrawPoint2) Then
                                 '在范围内
@@ -289,8 +289,8 @@ Namespace RouteOverlay
                             stParam = New cd.GeoPoint(Double.Parse(ArgumentStr(i - 1).Split(",")(0)), Double.Parse(ArgumentStr(i - 1).Split(",")(1)))
                             enParam = New cd.GeoPoint(Double.Parse(ArgumentStr(i).Split(",")(0)), Double.Parse(ArgumentStr(i).Split(",")(1)))
 
-                            DrawPoint1 = ce.CoordinateConverter.ixo(stParam, param, scale, SpaceRect)
-                            DrawPoint2 = ce.CoordinateConverter.ixo(enParam, param, scale, SpaceRect)
+                            DrawPoint1 = ce.CoordinateConverter.ToViewPoint(stParam, param, scale, SpaceRect)
+                            DrawPoint2 = ce.CoordinateConverter.ToViewPoint(enParam, param, scale, SpaceRect)
                             Dim rect As Rectangle = New Rectangle(New Point(0, 0), SpaceRect)
                             If rect.Contains(DrawPoint1) OrElse rect.Contains(DrawPoint2) Then
                                 '在范围内

@@ -14,14 +14,14 @@ Namespace cd
         ''' <summary>
         ''' Longitude (the map's X).
         ''' </summary>
-        Public Function ixa() As Double
+        Public Function Longitude() As Double
             Return _lng
         End Function
 
         ''' <summary>
         ''' Latitude (the map's Y).
         ''' </summary>
-        Public Function ixc() As Double
+        Public Function Latitude() As Double
             Return _lat
         End Function
     End Class

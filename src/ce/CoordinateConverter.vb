@@ -14,16 +14,16 @@ Namespace ce
 
         Private Shared Sub WorldPixel(ByVal point As GeoPoint, ByVal zoom As Integer, ByRef x As Double, ByRef y As Double)
             Dim worldSize As Double = 256 * Math.Pow(2, zoom)
-            Dim lat As Double = Math.Max(-MaxLatitude, Math.Min(MaxLatitude, point.ixc()))
+            Dim lat As Double = Math.Max(-MaxLatitude, Math.Min(MaxLatitude, point.Latitude()))
             Dim sinLat As Double = Math.Sin(lat * Math.PI / 180)
-            x = (point.ixa() + 180) / 360 * worldSize
+            x = (point.Longitude() + 180) / 360 * worldSize
             y = (0.5 + Math.Log((1 + sinLat) / (1 - sinLat)) / (4 * Math.PI)) * worldSize
         End Sub
 
         ''' <summary>
         ''' The point's world pixel at the zoom level.
         ''' </summary>
-        Public Shared Function ixq(ByVal point As GeoPoint, ByVal zoom As Integer) As PointF
+        Public Shared Function ToWorldPixel(ByVal point As GeoPoint, ByVal zoom As Integer) As PointF
             Dim x, y As Double
             WorldPixel(point, zoom, x, y)
             Return New PointF(CSng(x), CSng(y))
@@ -32,7 +32,7 @@ Namespace ce
         ''' <summary>
         ''' Where the point lies in a view of the given size centred on center at the zoom level.
         ''' </summary>
-        Public Shared Function ixo(ByVal point As GeoPoint, ByVal center As GeoPoint, ByVal zoom As Integer, ByVal view As Size) As Point
+        Public Shared Function ToViewPoint(ByVal point As GeoPoint, ByVal center As GeoPoint, ByVal zoom As Integer, ByVal view As Size) As Point
             Dim px, py, cx, cy As Double
             WorldPixel(point, zoom, px, py)
             WorldPixel(center, zoom, cx, cy)
@@ -40,27 +40,27 @@ Namespace ce
         End Function
 
         Public Shared Function ShapePointToTempPoint(ByVal point As GeoPoint, ByVal center As GeoPoint, ByVal zoom As Integer, ByVal view As Size) As Point
-            Return ixo(point, center, zoom, view)
+            Return ToViewPoint(point, center, zoom, view)
         End Function
 
         Public Shared Function Arrangement(ByVal point As GeoPoint, ByVal center As GeoPoint, ByVal zoom As Integer, ByVal view As Size) As Point
-            Return ixo(point, center, zoom, view)
+            Return ToViewPoint(point, center, zoom, view)
         End Function
 
         ''' <summary>
         ''' The great-circle distance between two points, in kilometres.
         ''' </summary>
-        Public Shared Function ixn(ByVal a As GeoPoint, ByVal b As GeoPoint) As Double
-            Dim lat1 As Double = a.ixc() * Math.PI / 180
-            Dim lat2 As Double = b.ixc() * Math.PI / 180
+        Public Shared Function DistanceKm(ByVal a As GeoPoint, ByVal b As GeoPoint) As Double
+            Dim lat1 As Double = a.Latitude() * Math.PI / 180
+            Dim lat2 As Double = b.Latitude() * Math.PI / 180
             Dim dLat As Double = lat2 - lat1
-            Dim dLng As Double = (b.ixa() - a.ixa()) * Math.PI / 180
+            Dim dLng As Double = (b.Longitude() - a.Longitude()) * Math.PI / 180
             Dim h As Double = Math.Sin(dLat / 2) ^ 2 + Math.Cos(lat1) * Math.Cos(lat2) * Math.Sin(dLng / 2) ^ 2
             Return 2 * EarthRadiusKm * Math.Asin(Math.Min(1, Math.Sqrt(h)))
         End Function
 
         Public Shared Function Arrangement(ByVal a As GeoPoint, ByVal b As GeoPoint) As Double
-            Return ixn(a, b)
+            Return DistanceKm(a, b)
         End Function
     End Class
 End Namespace

@@ -74,7 +74,7 @@ Namespace q
 
         Private Sub InfoBox_Paint(ByVal sender As Object, ByVal e As PaintEventArgs) Handles Me.Paint
             Dim view As Size = ClientSize
-            Dim center As PointF = ce.CoordinateConverter.ixq(Me.Center, ZoomLevel)
+            Dim center As PointF = ce.CoordinateConverter.ToWorldPixel(Me.Center, ZoomLevel)
             Dim last As Integer = CInt(Math.Pow(2, ZoomLevel)) - 1
             Dim minX As Integer = Math.Max(0, CInt(Math.Floor((center.X - view.Width / 2) / 256)))
             Dim maxX As Integer = Math.Min(last, CInt(Math.Floor((center.X + view.Width / 2) / 256)))
