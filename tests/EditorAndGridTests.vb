@@ -90,7 +90,7 @@ Public Class EditorAndGridTests
         Return target.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(target, args)
     End Function
 
-    Private Shared Function GroupedGrid(group As el.rf) As ek.GridControl
+    Private Shared Function GroupedGrid(group As el.RowGroup) As ek.GridControl
         Dim grid As New ek.GridControl()
         grid.Columns.Add("Name", "Name")
         grid.Columns.Add("City", "City")
@@ -107,7 +107,7 @@ Public Class EditorAndGridTests
 
     <Fact>
     Public Sub GridGlyphClickCollapsesAndOpensTheGroup()
-        Dim group As New el.rf With {.Text = "Group"}
+        Dim group As New el.RowGroup With {.Text = "Group"}
         Dim grid = GroupedGrid(group)
         Using f = Host(grid)
             Dim h = grid.GetRowDisplayRectangle(0, False).Height
@@ -127,7 +127,7 @@ Public Class EditorAndGridTests
 
     <Fact>
     Public Sub BinderFlattensAGridAndSortsItsRows()
-        Dim grid = GroupedGrid(New el.rf With {.Text = "Group"})
+        Dim grid = GroupedGrid(New el.RowGroup With {.Text = "Group"})
         Using f = Host(grid)
             Dim binder As New Binding.Sources.DataBinder(grid, "")
             Assert.Equal({"Name", "City"}, DirectCast(binder.ColumnNames, ArrayList).Cast(Of String)())

@@ -12,17 +12,17 @@ Friend Class DataItemRow
     ''' <summary>
     ''' Hidden, so the forms designer does not write this value into generated code.
     ''' </summary>
-    <System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)> Public Property DataItem As el.rf
+    <System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)> Public Property DataItem As el.RowGroup
     <System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)> Public Property IsExpanded As Boolean
 
 
     Sub New()
         MyClass.New(Nothing, False)
     End Sub
-    Sub New(ByVal item As el.rf)
+    Sub New(ByVal item As el.RowGroup)
         MyClass.New(item, False)
     End Sub
-    Sub New(ByVal item As el.rf, ByVal expanded As Boolean)
+    Sub New(ByVal item As el.RowGroup, ByVal expanded As Boolean)
         MyBase.New()
         DataItem = item
         IsExpanded = expanded
@@ -34,13 +34,15 @@ Friend Class DataItemRow
         If IsExpanded Then
             Return MyBase.GetState(rowIndex)
         End If
-        Dim isSelectedItem As Boolean
+        Dim isCollapsed As Boolean
         If Not DataItem Is Nothing Then
-            isSelectedItem = DataItem.__nfb2b4d345d7507cc68ccfc51()
+            isCollapsed = DataItem.IsCollapsed()
         Else
-            isSelectedItem = False
+            isCollapsed = False
         End If
-        If isSelectedItem Then
+        If isCollapsed Then
+            ' Only the Selected flag is kept, so a row of a collapsed group is neither visible nor
+            ' displayed.
             Return MyBase.GetState(rowIndex) And DataGridViewElementStates.Selected
         Else
             Return MyBase.GetState(rowIndex)
@@ -88,13 +90,13 @@ Friend Class DataItemRow
                 graphics.FillRectangle(lineBrush, rowBounds.Left + leftOffset - dgv.HorizontalScrollingOffset + columnsWidth - 1, rowBounds.Top, 1, rowBounds.Height)
             End If
 
-            If DataItem.__nfb2b4d345d7507cc68ccfc51() Then
-                If dgv.acmi IsNot Nothing Then
-                    graphics.DrawImage(dgv.acmi, rowBounds.Left + leftOffset - dgv.HorizontalScrollingOffset + 4, rowBounds.Bottom - 18, 11, 11)
+            If DataItem.IsCollapsed() Then
+                If dgv.CollapsedGlyph IsNot Nothing Then
+                    graphics.DrawImage(dgv.CollapsedGlyph, rowBounds.Left + leftOffset - dgv.HorizontalScrollingOffset + 4, rowBounds.Bottom - 18, 11, 11)
                 End If
             Else
-                If dgv.acmh IsNot Nothing Then
-                    graphics.DrawImage(dgv.acmh, rowBounds.Left + leftOffset - dgv.HorizontalScrollingOffset + 4, rowBounds.Bottom - 18, 11, 11)
+                If dgv.ExpandedGlyph IsNot Nothing Then
+                    graphics.DrawImage(dgv.ExpandedGlyph, rowBounds.Left + leftOffset - dgv.HorizontalScrollingOffset + 4, rowBounds.Bottom - 18, 11, 11)
                 End If
             End If
 

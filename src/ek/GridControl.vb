@@ -7,10 +7,10 @@ Namespace ek
         Inherits DataGridView
 
         ''' <summary>
-        ''' Glyphs drawn on a header row: acmi while its group is collapsed, acmh while it is open.
+        ''' Glyphs drawn on a header row: CollapsedGlyph while its group is collapsed, ExpandedGlyph while it is open.
         ''' </summary>
-        Public acmi As Image
-        Public acmh As Image
+        Public CollapsedGlyph As Image
+        Public ExpandedGlyph As Image
 
         Public Sub New()
             MyBase.New()
@@ -22,7 +22,7 @@ Namespace ek
             If e.RowIndex < 0 Then Return
             Dim header As GridRows.DataItemRow = TryCast(Rows(e.RowIndex), GridRows.DataItemRow)
             If header Is Nothing OrElse Not header.HitsExpandGlyph(e) Then Return
-            Dim group As el.rf = header.DataItem
+            Dim group As el.RowGroup = header.DataItem
             ' A collapsed group's rows report themselves hidden (DataItemRow.GetState), so they are
             ' hidden before the flag is set and shown after it is cleared.
             If Not group.Collapsed Then SetGroupRowsVisible(group, False)
@@ -31,7 +31,7 @@ Namespace ek
             InvalidateRow(e.RowIndex)
         End Sub
 
-        Private Sub SetGroupRowsVisible(ByVal group As el.rf, ByVal visible As Boolean)
+        Private Sub SetGroupRowsVisible(ByVal group As el.RowGroup, ByVal visible As Boolean)
             For Each row As DataGridViewRow In Rows
                 Dim item As GridRows.DataItemRow = TryCast(row, GridRows.DataItemRow)
                 If item IsNot Nothing AndAlso item.DataItem Is group AndAlso Not item.IsExpanded AndAlso Not item.IsNewRow Then

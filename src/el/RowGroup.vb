@@ -3,15 +3,15 @@ Namespace el
     ''' A group of rows in an ek.GridControl: the caption its header row (GridRows.DataItemRow)
     ''' draws, and whether the group is collapsed.
     ''' </summary>
-    Friend Class rf
+    Friend Class RowGroup
         Public Text As String
         Public Collapsed As Boolean
 
         ''' <summary>
-        ''' True while the group is collapsed: its header shows the grid's acmi glyph and its other
+        ''' True while the group is collapsed: its header shows the grid's CollapsedGlyph and its other
         ''' rows are hidden.
         ''' </summary>
-        Public Function __nfb2b4d345d7507cc68ccfc51() As Boolean
+        Public Function IsCollapsed() As Boolean
             Return Collapsed
         End Function
     End Class
