@@ -11,7 +11,7 @@ Class LegacyInterop
     ''' <summary>
     ''' Reads one key of an INI file section, or the default when the key is absent.
     ''' </summary>
-    Public Shared Function fok(ByVal iniFile As String, ByVal section As String, ByVal key As String, ByVal defaultValue As String) As String
+    Public Shared Function ReadIniValue(ByVal iniFile As String, ByVal section As String, ByVal key As String, ByVal defaultValue As String) As String
         Dim buffer As String = New String(ChrW(0), 1024)
         Dim length As Integer = GetPrivateProfileString(section, key, defaultValue, buffer, buffer.Length, iniFile)
         Return buffer.Substring(0, length)

@@ -48,10 +48,10 @@ Friend Class SettingsLoader
 
         Try
             ' Each setting falls back to "" when it is absent.
-            Dim strMode1 As String = CStr(Native.LegacyInterop.fok(Application.StartupPath & Localization.StringTable.acbo(11096), Localization.StringTable.acbo(11122), Localization.StringTable.acbo(13740), ""))
-            Dim strPath1 As String = CStr(Native.LegacyInterop.fok(Application.StartupPath & Localization.StringTable.acbo(11096), Localization.StringTable.acbo(11122), Localization.StringTable.acbo(13766), ""))
-            Dim strMode2 As String = CStr(Native.LegacyInterop.fok(Application.StartupPath & Localization.StringTable.acbo(11096), Localization.StringTable.acbo(11122), Localization.StringTable.acbo(13786), ""))
-            Dim strPath2 As String = CStr(Native.LegacyInterop.fok(Application.StartupPath & Localization.StringTable.acbo(11096), Localization.StringTable.acbo(11122), Localization.StringTable.acbo(13814), ""))
+            Dim strMode1 As String = Native.LegacyInterop.ReadIniValue(Application.StartupPath & Localization.StringTable.acbo(11096), Localization.StringTable.acbo(11122), Localization.StringTable.acbo(13740), "")
+            Dim strPath1 As String = Native.LegacyInterop.ReadIniValue(Application.StartupPath & Localization.StringTable.acbo(11096), Localization.StringTable.acbo(11122), Localization.StringTable.acbo(13766), "")
+            Dim strMode2 As String = Native.LegacyInterop.ReadIniValue(Application.StartupPath & Localization.StringTable.acbo(11096), Localization.StringTable.acbo(11122), Localization.StringTable.acbo(13786), "")
+            Dim strPath2 As String = Native.LegacyInterop.ReadIniValue(Application.StartupPath & Localization.StringTable.acbo(11096), Localization.StringTable.acbo(11122), Localization.StringTable.acbo(13814), "")
             Dim strDefault As String
 
             ' When this value matches, a fixed file under the startup folder is used and the
