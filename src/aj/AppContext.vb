@@ -29,7 +29,7 @@ Namespace aj
         Public Shared ContactAddress As String = ""
         Public Shared fqj As String = ""
         Public Shared fql As String = ""
-        Public Shared fqm As Object
+        Public Shared SharedKey As Object
 
         ' What the rate, product and lookup pickers leave for the screen that opened them.
         Public Shared CurrentState As Object
@@ -38,10 +38,10 @@ Namespace aj
 
         ' The audio engine is ready; the two alert-sound handles and their play results.
         Public Shared AudioReady As Boolean
-        Public Shared frf As Integer
-        Public Shared frg As Integer
-        Public Shared frh As Integer
-        Public Shared fri As Integer
+        Public Shared FirstSoundHandle As Integer
+        Public Shared SecondSoundHandle As Integer
+        Public Shared FirstPlayResult As Integer
+        Public Shared SecondPlayResult As Integer
 
         ''' <summary>
         ''' Clears what a previous sign-in left, before the login screen starts its checks.

@@ -7,7 +7,7 @@ Namespace an
         End Enum
 
         <Flags>
-        Public Enum ly
+        Public Enum StreamFlags
             None = 0
         End Enum
 
@@ -18,19 +18,19 @@ Namespace an
         End Function
 
         ''' <summary>Opens a sound file as a stream; returns its handle, or 0 when the file is missing.</summary>
-        Public Shared Function gdp(ByVal path As String, ByVal flags As ly, ByVal offset As Long, ByVal length As Long) As Integer
+        Public Shared Function OpenStream(ByVal path As String, ByVal flags As StreamFlags, ByVal offset As Long, ByVal length As Long) As Integer
             If Not IO.File.Exists(path) Then Return 0
             _nextHandle += 1
             Return _nextHandle
         End Function
 
         ''' <summary>Plays a stream; returns non-zero for a handle it gave out.</summary>
-        Public Shared Function gdt(ByVal channel As Integer, ByVal handle As Integer) As Integer
+        Public Shared Function PlayStream(ByVal channel As Integer, ByVal handle As Integer) As Integer
             Return If(handle > 0 AndAlso handle <= _nextHandle, 1, 0)
         End Function
 
         ''' <summary>Frees a stream.</summary>
-        Public Shared Sub gdv(ByVal handle As Integer)
+        Public Shared Sub FreeStream(ByVal handle As Integer)
         End Sub
     End Class
 End Namespace

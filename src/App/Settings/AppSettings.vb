@@ -5,10 +5,10 @@ Namespace App.Settings
     ''' </summary>
     Friend Class AppSettings
         Public Shared Function GetSharedKey() As String
-            Return CStr(aj.AppContext.fqm)
+            Return CStr(aj.AppContext.SharedKey)
         End Function
         Public Shared Sub SetSharedKey(ByVal value As Object)
-            aj.AppContext.fqm = value
+            aj.AppContext.SharedKey = value
             My.Settings.Save()
         End Sub
         Public Shared Function GetServiceKey() As String

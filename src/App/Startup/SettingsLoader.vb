@@ -11,19 +11,19 @@ Friend Class SettingsLoader
     Public Shared Function ReleaseHandles() As Boolean
 
         Try
-            ' frf is passed to gdv only when frh is nonzero.
-            Dim blnFirst As Boolean = aj.AppContext.frh <> 0
+            ' FirstSoundHandle is passed to FreeStream only when FirstPlayResult is nonzero.
+            Dim blnFirst As Boolean = aj.AppContext.FirstPlayResult <> 0
             If blnFirst Then
-                an.AudioSystem.gdv(aj.AppContext.frf)
+                an.AudioSystem.FreeStream(aj.AppContext.FirstSoundHandle)
             End If
         Catch ex As Exception
 
         End Try
 
         Try
-            Dim blnSecond As Boolean = aj.AppContext.fri <> 0
+            Dim blnSecond As Boolean = aj.AppContext.SecondPlayResult <> 0
             If blnSecond Then
-                an.AudioSystem.gdv(aj.AppContext.frg)
+                an.AudioSystem.FreeStream(aj.AppContext.SecondSoundHandle)
             End If
         Catch ex As Exception
 
@@ -34,7 +34,7 @@ Friend Class SettingsLoader
     End Function
 
     ''' <summary>
-    ''' Returns False without touching any handle when fre is off.
+    ''' Returns False without touching any handle when AudioReady is off.
     ''' </summary>
     Public Shared Function LoadSettings() As Boolean
 
@@ -43,7 +43,7 @@ Friend Class SettingsLoader
             Return False
         End If
 
-        ' Passes the current handles to gdv before frf and frg are overwritten below.
+        ' Passes the current handles to FreeStream before FirstSoundHandle and SecondSoundHandle are overwritten below.
         ReleaseHandles()
 
         Try
@@ -58,12 +58,12 @@ Friend Class SettingsLoader
             ' configured path is ignored.
             If strMode1 = Localization.StringTable.acbo(6380) Then
                 strDefault = Application.StartupPath & Localization.StringTable.acbo(13836)
-                aj.AppContext.frf = an.AudioSystem.gdp(strDefault, CType(304, an.AudioSystem.ly), 0, 0)
+                aj.AppContext.FirstSoundHandle = an.AudioSystem.OpenStream(strDefault, CType(304, an.AudioSystem.StreamFlags), 0, 0)
             Else
-                ' A failure here is swallowed, so frf keeps its prior value and the second sound
+                ' A failure here is swallowed, so FirstSoundHandle keeps its prior value and the second sound
                 ' still loads.
                 Try
-                    aj.AppContext.frf = an.AudioSystem.gdp(strPath1, CType(304, an.AudioSystem.ly), 0, 0)
+                    aj.AppContext.FirstSoundHandle = an.AudioSystem.OpenStream(strPath1, CType(304, an.AudioSystem.StreamFlags), 0, 0)
                 Catch ex As Exception
 
                 End Try
@@ -71,10 +71,10 @@ Friend Class SettingsLoader
 
             If strMode2 = Localization.StringTable.acbo(6380) Then
                 strDefault = Application.StartupPath & Localization.StringTable.acbo(13870)
-                aj.AppContext.frg = an.AudioSystem.gdp(strDefault, CType(304, an.AudioSystem.ly), 0, 0)
+                aj.AppContext.SecondSoundHandle = an.AudioSystem.OpenStream(strDefault, CType(304, an.AudioSystem.StreamFlags), 0, 0)
             Else
                 Try
-                    aj.AppContext.frg = an.AudioSystem.gdp(strPath2, CType(304, an.AudioSystem.ly), 0, 0)
+                    aj.AppContext.SecondSoundHandle = an.AudioSystem.OpenStream(strPath2, CType(304, an.AudioSystem.StreamFlags), 0, 0)
                 Catch ex As Exception
 
                 End Try
@@ -95,8 +95,8 @@ Friend Class SettingsLoader
         End If
 
         Try
-            ' frh is what ReleaseHandles later checks before releasing frf.
-            aj.AppContext.frh = an.AudioSystem.gdt(-1, aj.AppContext.frf)
+            ' FirstPlayResult is what ReleaseHandles later checks before releasing FirstSoundHandle.
+            aj.AppContext.FirstPlayResult = an.AudioSystem.PlayStream(-1, aj.AppContext.FirstSoundHandle)
             Return True
         Catch ex As Exception
             Return False
@@ -112,7 +112,7 @@ Friend Class SettingsLoader
         End If
 
         Try
-            aj.AppContext.fri = an.AudioSystem.gdt(-1, aj.AppContext.frg)
+            aj.AppContext.SecondPlayResult = an.AudioSystem.PlayStream(-1, aj.AppContext.SecondSoundHandle)
             Return True
         Catch ex As Exception
             Return False
