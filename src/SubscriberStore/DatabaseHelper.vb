@@ -245,12 +245,12 @@ Class DatabaseHelper
         Dim s As String = ""
         Dim columns As String = ""
         Dim ds As DataTable
-        Dim last As Integer = ba.Subscriber.hhl.Length - 1
+        Dim last As Integer = ba.Subscriber.ColumnNames.Length - 1
         For intX As Integer = 1 To last
             If intX <> last Then
-                columns = columns & ba.Subscriber.hhl(intX) & StringTable.acbo(9188)
+                columns = columns & ba.Subscriber.ColumnNames(intX) & StringTable.acbo(9188)
             Else
-                columns = columns & ba.Subscriber.hhl(intX)
+                columns = columns & ba.Subscriber.ColumnNames(intX)
             End If
         Next
         s = StringTable.acbo(16314) & columns & StringTable.acbo(18222) & Format(CType(startPicker, DateTimePicker).Value, StringTable.acbo(6240)) & StringTable.acbo(15610) & Format(CType(endPicker, DateTimePicker).Value, StringTable.acbo(6240)) & StringTable.acbo(11528)
@@ -305,12 +305,12 @@ Class DatabaseHelper
         Dim Saves As New ba.Subscriber()
         Dim t As Type = GetType(ba.Subscriber)
         Dim columns As String = ""
-        Dim last As Integer = ba.Subscriber.hhl.Length - 1
+        Dim last As Integer = ba.Subscriber.ColumnNames.Length - 1
         For intX As Integer = 0 To last
             If intX <> last Then
-                columns = columns & ba.Subscriber.hhl(intX) & StringTable.acbo(9188)
+                columns = columns & ba.Subscriber.ColumnNames(intX) & StringTable.acbo(9188)
             Else
-                columns = columns & ba.Subscriber.hhl(intX)
+                columns = columns & ba.Subscriber.ColumnNames(intX)
             End If
         Next
         Dim s As String = StringTable.acbo(16314) & columns & StringTable.acbo(18452) & CStr(key) & StringTable.acbo(11528)
@@ -318,7 +318,7 @@ Class DatabaseHelper
         Dim dr As MySql.Data.MySqlClient.MySqlDataReader = cmd.ExecuteReader()
         If dr.Read() Then
             For intX As Integer = 0 To last
-                t.GetProperty(ba.Subscriber.hhm(intX)).SetValue(Saves, dr.GetValue(intX), Nothing)
+                t.GetProperty(ba.Subscriber.PropertyNames(intX)).SetValue(Saves, dr.GetValue(intX), Nothing)
             Next
         End If
         dr.Close()
@@ -333,29 +333,29 @@ Class DatabaseHelper
         Dim cmd As MySql.Data.MySqlClient.MySqlCommand
         Dim ifcg As Boolean
         Dim params() As MySql.Data.MySqlClient.MySqlParameter
-        Dim last As Integer = ba.Subscriber.hhl.Length - 1
+        Dim last As Integer = ba.Subscriber.ColumnNames.Length - 1
         For intX As Integer = 1 To last
             If intX <> last Then
-                columns = columns & ba.Subscriber.hhl(intX) & StringTable.acbo(9188)
-                paramNames = paramNames & StringTable.acbo(16508) & ba.Subscriber.hhl(intX) & StringTable.acbo(9188)
+                columns = columns & ba.Subscriber.ColumnNames(intX) & StringTable.acbo(9188)
+                paramNames = paramNames & StringTable.acbo(16508) & ba.Subscriber.ColumnNames(intX) & StringTable.acbo(9188)
             Else
-                columns = columns & ba.Subscriber.hhl(intX)
-                paramNames = paramNames & StringTable.acbo(16508) & ba.Subscriber.hhl(intX)
+                columns = columns & ba.Subscriber.ColumnNames(intX)
+                paramNames = paramNames & StringTable.acbo(16508) & ba.Subscriber.ColumnNames(intX)
             End If
         Next
         s = StringTable.acbo(18514) & columns & StringTable.acbo(16552) & paramNames & StringTable.acbo(16574)
         params = New MySql.Data.MySqlClient.MySqlParameter(last - 1) {}
         For intX As Integer = 1 To last
-            If ba.Subscriber.hhn(intX) = StringTable.acbo(16580) Then
-                params(intX - 1) = New MySql.Data.MySqlClient.MySqlParameter(StringTable.acbo(16508) & ba.Subscriber.hhl(intX), MySql.Data.MySqlClient.MySqlDbType.DateTime)
-            ElseIf ba.Subscriber.hhn(intX) = StringTable.acbo(15356) Then
-                params(intX - 1) = New MySql.Data.MySqlClient.MySqlParameter(StringTable.acbo(16508) & ba.Subscriber.hhl(intX), MySql.Data.MySqlClient.MySqlDbType.VarChar)
-            ElseIf ba.Subscriber.hhn(intX) = StringTable.acbo(16588) Then
-                params(intX - 1) = New MySql.Data.MySqlClient.MySqlParameter(StringTable.acbo(16508) & ba.Subscriber.hhl(intX), MySql.Data.MySqlClient.MySqlDbType.Int32)
-            ElseIf ba.Subscriber.hhn(intX) = StringTable.acbo(16598) Then
-                params(intX - 1) = New MySql.Data.MySqlClient.MySqlParameter(StringTable.acbo(16508) & ba.Subscriber.hhl(intX), MySql.Data.MySqlClient.MySqlDbType.Decimal)
-            ElseIf ba.Subscriber.hhn(intX) = StringTable.acbo(16608) Then
-                params(intX - 1) = New MySql.Data.MySqlClient.MySqlParameter(StringTable.acbo(16508) & ba.Subscriber.hhl(intX), MySql.Data.MySqlClient.MySqlDbType.MediumBlob)
+            If ba.Subscriber.ColumnTypes(intX) = StringTable.acbo(16580) Then
+                params(intX - 1) = New MySql.Data.MySqlClient.MySqlParameter(StringTable.acbo(16508) & ba.Subscriber.ColumnNames(intX), MySql.Data.MySqlClient.MySqlDbType.DateTime)
+            ElseIf ba.Subscriber.ColumnTypes(intX) = StringTable.acbo(15356) Then
+                params(intX - 1) = New MySql.Data.MySqlClient.MySqlParameter(StringTable.acbo(16508) & ba.Subscriber.ColumnNames(intX), MySql.Data.MySqlClient.MySqlDbType.VarChar)
+            ElseIf ba.Subscriber.ColumnTypes(intX) = StringTable.acbo(16588) Then
+                params(intX - 1) = New MySql.Data.MySqlClient.MySqlParameter(StringTable.acbo(16508) & ba.Subscriber.ColumnNames(intX), MySql.Data.MySqlClient.MySqlDbType.Int32)
+            ElseIf ba.Subscriber.ColumnTypes(intX) = StringTable.acbo(16598) Then
+                params(intX - 1) = New MySql.Data.MySqlClient.MySqlParameter(StringTable.acbo(16508) & ba.Subscriber.ColumnNames(intX), MySql.Data.MySqlClient.MySqlDbType.Decimal)
+            ElseIf ba.Subscriber.ColumnTypes(intX) = StringTable.acbo(16608) Then
+                params(intX - 1) = New MySql.Data.MySqlClient.MySqlParameter(StringTable.acbo(16508) & ba.Subscriber.ColumnNames(intX), MySql.Data.MySqlClient.MySqlDbType.MediumBlob)
             End If
         Next
         cmd = New MySql.Data.MySqlClient.MySqlCommand(s, CType(connection, MySql.Data.MySqlClient.MySqlConnection))
@@ -364,7 +364,7 @@ Class DatabaseHelper
         End If
         Dim t As Type = GetType(ba.Subscriber)
         For intX As Integer = 1 To last
-            params(intX - 1).Value = t.GetProperty(ba.Subscriber.hhm(intX)).GetValue(value, Nothing)
+            params(intX - 1).Value = t.GetProperty(ba.Subscriber.PropertyNames(intX)).GetValue(value, Nothing)
         Next
         If cmd.ExecuteNonQuery > 0 Then
             ifcg = True
@@ -381,27 +381,27 @@ Class DatabaseHelper
         Dim cmd As MySql.Data.MySqlClient.MySqlCommand
         Dim ifcg As Boolean
         Dim params() As MySql.Data.MySqlClient.MySqlParameter
-        Dim last As Integer = ba.Subscriber.hhl.Length - 1
+        Dim last As Integer = ba.Subscriber.ColumnNames.Length - 1
         For intX As Integer = 1 To last
             If intX <> last Then
-                assignments = assignments & ba.Subscriber.hhl(intX) & StringTable.acbo(16616) & ba.Subscriber.hhl(intX) & StringTable.acbo(9188)
+                assignments = assignments & ba.Subscriber.ColumnNames(intX) & StringTable.acbo(16616) & ba.Subscriber.ColumnNames(intX) & StringTable.acbo(9188)
             Else
-                assignments = assignments & ba.Subscriber.hhl(intX) & StringTable.acbo(16616) & ba.Subscriber.hhl(intX)
+                assignments = assignments & ba.Subscriber.ColumnNames(intX) & StringTable.acbo(16616) & ba.Subscriber.ColumnNames(intX)
             End If
         Next
         s = StringTable.acbo(18562) & assignments & StringTable.acbo(18614) & CStr(key) & StringTable.acbo(11528)
         params = New MySql.Data.MySqlClient.MySqlParameter(last - 1) {}
         For intX As Integer = 1 To last
-            If ba.Subscriber.hhn(intX) = StringTable.acbo(16580) Then
-                params(intX - 1) = New MySql.Data.MySqlClient.MySqlParameter(StringTable.acbo(16508) & ba.Subscriber.hhl(intX), MySql.Data.MySqlClient.MySqlDbType.DateTime)
-            ElseIf ba.Subscriber.hhn(intX) = StringTable.acbo(15356) Then
-                params(intX - 1) = New MySql.Data.MySqlClient.MySqlParameter(StringTable.acbo(16508) & ba.Subscriber.hhl(intX), MySql.Data.MySqlClient.MySqlDbType.VarChar)
-            ElseIf ba.Subscriber.hhn(intX) = StringTable.acbo(16588) Then
-                params(intX - 1) = New MySql.Data.MySqlClient.MySqlParameter(StringTable.acbo(16508) & ba.Subscriber.hhl(intX), MySql.Data.MySqlClient.MySqlDbType.Int32)
-            ElseIf ba.Subscriber.hhn(intX) = StringTable.acbo(16598) Then
-                params(intX - 1) = New MySql.Data.MySqlClient.MySqlParameter(StringTable.acbo(16508) & ba.Subscriber.hhl(intX), MySql.Data.MySqlClient.MySqlDbType.Decimal)
-            ElseIf ba.Subscriber.hhn(intX) = StringTable.acbo(16608) Then
-                params(intX - 1) = New MySql.Data.MySqlClient.MySqlParameter(StringTable.acbo(16508) & ba.Subscriber.hhl(intX), MySql.Data.MySqlClient.MySqlDbType.MediumBlob)
+            If ba.Subscriber.ColumnTypes(intX) = StringTable.acbo(16580) Then
+                params(intX - 1) = New MySql.Data.MySqlClient.MySqlParameter(StringTable.acbo(16508) & ba.Subscriber.ColumnNames(intX), MySql.Data.MySqlClient.MySqlDbType.DateTime)
+            ElseIf ba.Subscriber.ColumnTypes(intX) = StringTable.acbo(15356) Then
+                params(intX - 1) = New MySql.Data.MySqlClient.MySqlParameter(StringTable.acbo(16508) & ba.Subscriber.ColumnNames(intX), MySql.Data.MySqlClient.MySqlDbType.VarChar)
+            ElseIf ba.Subscriber.ColumnTypes(intX) = StringTable.acbo(16588) Then
+                params(intX - 1) = New MySql.Data.MySqlClient.MySqlParameter(StringTable.acbo(16508) & ba.Subscriber.ColumnNames(intX), MySql.Data.MySqlClient.MySqlDbType.Int32)
+            ElseIf ba.Subscriber.ColumnTypes(intX) = StringTable.acbo(16598) Then
+                params(intX - 1) = New MySql.Data.MySqlClient.MySqlParameter(StringTable.acbo(16508) & ba.Subscriber.ColumnNames(intX), MySql.Data.MySqlClient.MySqlDbType.Decimal)
+            ElseIf ba.Subscriber.ColumnTypes(intX) = StringTable.acbo(16608) Then
+                params(intX - 1) = New MySql.Data.MySqlClient.MySqlParameter(StringTable.acbo(16508) & ba.Subscriber.ColumnNames(intX), MySql.Data.MySqlClient.MySqlDbType.MediumBlob)
             End If
         Next
         cmd = New MySql.Data.MySqlClient.MySqlCommand(s, CType(connection, MySql.Data.MySqlClient.MySqlConnection))
@@ -410,7 +410,7 @@ Class DatabaseHelper
         End If
         Dim t As Type = GetType(ba.Subscriber)
         For intX As Integer = 1 To last
-            params(intX - 1).Value = t.GetProperty(ba.Subscriber.hhm(intX)).GetValue(value, Nothing)
+            params(intX - 1).Value = t.GetProperty(ba.Subscriber.PropertyNames(intX)).GetValue(value, Nothing)
         Next
         If cmd.ExecuteNonQuery > 0 Then
             ifcg = True
