@@ -403,7 +403,7 @@ Public Class PanelsAndControlsTests
             p.SetStepSource(source)
             p.SetStepTarget(target)
             Dim changed As New List(Of String)
-            AddHandler p.StateChanged, Sub(e) changed.Add(e.ijw())
+            AddHandler p.StateChanged, Sub(e) changed.Add(e.GetTitle())
             Dim completed As Integer
             AddHandler p.Completed, Sub(r) completed += 1
             Raise(target.label1, "OnClick", EventArgs.Empty)

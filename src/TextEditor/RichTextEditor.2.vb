@@ -135,7 +135,7 @@ Namespace TextEditor
         End Sub
 
         Friend Shared Function GetEventArgsValue(args As Object) As Object
-            Return DirectCast(args, fn.EditorEventArgs).sdb()
+            Return DirectCast(args, fn.EditorEventArgs).GetSnippet()
         End Function
 
         ''' <summary>

@@ -15,7 +15,7 @@ Namespace bo
         ''' <summary>
         ''' The title shown for the item.
         ''' </summary>
-        Public Function ijw() As String
+        Public Function GetTitle() As String
             Return _title
         End Function
     End Class

@@ -1,10 +1,10 @@
 Namespace eu
     ''' <summary>
     ''' One dot of the scrolling progress bar. Each dot trails the one before it; a dot that has
-    ''' run past the right edge counts itself once in ptb, and ptd puts it back at the start.
+    ''' run past the right edge counts itself once in PassedCount, and Reset puts it back at the start.
     ''' </summary>
     Friend Class ScrollItem
-        Public Shared ptb As Integer
+        Public Shared PassedCount As Integer
 
         Private ReadOnly _index As Integer
         Private _passed As Boolean
@@ -13,13 +13,13 @@ Namespace eu
             _index = index
         End Sub
 
-        Public Sub ptc(ByVal e As PaintEventArgs, ByVal offset As Single, ByVal index As Integer, ByVal width As Integer, ByVal height As Integer)
+        Public Sub Draw(ByVal e As PaintEventArgs, ByVal offset As Single, ByVal index As Integer, ByVal width As Integer, ByVal height As Integer)
             Dim size As Single = height
             Dim x As Single = offset - index * (size * 2)
             If x > width Then
                 If Not _passed Then
                     _passed = True
-                    ptb += 1
+                    PassedCount += 1
                 End If
                 Return
             End If
@@ -29,9 +29,9 @@ Namespace eu
             End Using
         End Sub
 
-        Public Sub ptd()
+        Public Sub Reset()
             _passed = False
-            ptb = 0
+            PassedCount = 0
         End Sub
     End Class
 End Namespace

@@ -13,7 +13,7 @@ Namespace fn
             KeyArgs = e
         End Sub
 
-        Public Function sdb() As String
+        Public Function GetSnippet() As String
             Return Snippet
         End Function
     End Class

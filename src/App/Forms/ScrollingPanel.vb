@@ -30,15 +30,15 @@ Namespace App.Forms
             Dim index, itemIndex As Integer
 
             For index = 0 To lastIndex
-                items(index).ptc(e, scrollOffset, index, Me.Width, Me.Height)
+                items(index).Draw(e, scrollOffset, index, Me.Width, Me.Height)
             Next
 
-            ' Once the shared ptb reaches 4, the offset restarts from 0 and every item gets ptd.
-            If eu.ScrollItem.ptb >= 4 Then
+            ' Once the shared PassedCount reaches 4, the offset restarts from 0 and every item gets Reset.
+            If eu.ScrollItem.PassedCount >= 4 Then
                 scrollOffset = 0.0F
 
                 For itemIndex = 0 To items.Length - 1
-                    Me.items(itemIndex).ptd()
+                    Me.items(itemIndex).Reset()
                 Next
 
             Else

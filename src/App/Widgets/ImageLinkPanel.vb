@@ -41,7 +41,7 @@ Friend Class ImageLinkPanel
     Private Sub ImageLinkPanel_Load(sender As Object, e As EventArgs) Handles Me.Load
 
         ' Data must be set before Load; the title is not refreshed later.
-        label1.Text = Data.ijw()
+        label1.Text = Data.GetTitle()
     End Sub
 
 
