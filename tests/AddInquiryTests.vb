@@ -176,8 +176,8 @@ Public Class AddInquiryTests
             Next
         End Using
         Dim f = Screen()
-        DirectCast(Field(f, "_savedFilter"), DateTimePicker).Value = #5/4/2002 3:00:00 PM#
-        DirectCast(Field(f, "aacr"), DateTimePicker).Value = #5/6/2002 8:00:00 AM#
+        DirectCast(Field(f, "_startPicker"), DateTimePicker).Value = #5/4/2002 3:00:00 PM#
+        DirectCast(Field(f, "_endPicker"), DateTimePicker).Value = #5/6/2002 8:00:00 AM#
         f.ToolStripButton4.PerformClick()
         Pump(Function() Not f.BackgroundWorker1.IsBusy)
         Return f

@@ -11,11 +11,11 @@ Partial Class MainForm
 
     Private Sub HandleFormLoad(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Dim firstDay As Date
-        ' Both filter bounds come from this one date, so it must be read from _savedFilter before
+        ' Both filter bounds come from this one date, so it must be read from _startPicker before
         ' the next line overwrites that same property.
-        firstDay = ToDateValue(FormatText(GetObjectValueCopy(LateGetValue(_savedFilter, Nothing, Localization.StringTable.GetText(42496), New Object() {}, Nothing, Nothing, Nothing)), Localization.StringTable.GetText(5832)))
-        SetLateProperty(_savedFilter, Nothing, Localization.StringTable.GetText(42496), New Object() {ConcatStrings(DateToText(firstDay), Localization.StringTable.GetText(5856))}, Nothing, Nothing)
-        SetLateProperty(aacr, Nothing, Localization.StringTable.GetText(42496), New Object() {ConcatStrings(DateToText(firstDay), Localization.StringTable.GetText(5878))}, Nothing, Nothing)
+        firstDay = ToDateValue(FormatText(GetObjectValueCopy(LateGetValue(_startPicker, Nothing, Localization.StringTable.GetText(42496), New Object() {}, Nothing, Nothing, Nothing)), Localization.StringTable.GetText(5832)))
+        SetLateProperty(_startPicker, Nothing, Localization.StringTable.GetText(42496), New Object() {ConcatStrings(DateToText(firstDay), Localization.StringTable.GetText(5856))}, Nothing, Nothing)
+        SetLateProperty(_endPicker, Nothing, Localization.StringTable.GetText(42496), New Object() {ConcatStrings(DateToText(firstDay), Localization.StringTable.GetText(5878))}, Nothing, Nothing)
         SetWorkerValue(ReadProgress1(Me), GetPanel2(Me))
         ApplyColumnCaptions()
         EnableControlsForMode()

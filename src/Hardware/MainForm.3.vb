@@ -8,24 +8,24 @@ Namespace Hardware
 Partial Friend Class MainForm
     Inherits Form
 
-    Private _savedFilter As Object = New DateTimePicker()
-    Private aacr As Object = New DateTimePicker()
+    Private _startPicker As Object = New DateTimePicker()
+    Private _endPicker As Object = New DateTimePicker()
     Private _dataLoaded As Boolean = False
 
     Public Sub New()
         InitializeComponent()
         ' The fields are typed As Object, so properties are set late-bound by name and the picker
         ' is cast back to Control for the host.
-        CallByName(_savedFilter, StringTable.acbo(53324), CallType.Set, DateTimePickerFormat.Custom)
-        CallByName(_savedFilter, StringTable.acbo(53340), CallType.Set, StringTable.acbo(53368))
-        CallByName(_savedFilter, StringTable.acbo(6110), CallType.Set, 155)
-        InsertToolStripItem(GetToolStripItems(GetToolStrip1(Me)), 1, New ToolStripControlHost(CType(_savedFilter, Control)))
-        CallByName(aacr, StringTable.acbo(53324), CallType.Set, DateTimePickerFormat.Custom)
-        CallByName(aacr, StringTable.acbo(53340), CallType.Set, StringTable.acbo(53368))
-        CallByName(aacr, StringTable.acbo(6110), CallType.Set, 155)
+        CallByName(_startPicker, StringTable.acbo(53324), CallType.Set, DateTimePickerFormat.Custom)
+        CallByName(_startPicker, StringTable.acbo(53340), CallType.Set, StringTable.acbo(53368))
+        CallByName(_startPicker, StringTable.acbo(6110), CallType.Set, 155)
+        InsertToolStripItem(GetToolStripItems(GetToolStrip1(Me)), 1, New ToolStripControlHost(CType(_startPicker, Control)))
+        CallByName(_endPicker, StringTable.acbo(53324), CallType.Set, DateTimePickerFormat.Custom)
+        CallByName(_endPicker, StringTable.acbo(53340), CallType.Set, StringTable.acbo(53368))
+        CallByName(_endPicker, StringTable.acbo(6110), CallType.Set, 155)
         ' This insert runs after the one at index 1, so index 3 counts that earlier picker.
         ' Swapping the two inserts would change where each picker lands.
-        InsertToolStripItem(GetToolStripItems(GetToolStrip1(Me)), 3, New ToolStripControlHost(CType(aacr, Control)))
+        InsertToolStripItem(GetToolStripItems(GetToolStrip1(Me)), 3, New ToolStripControlHost(CType(_endPicker, Control)))
     End Sub
 
     Private Sub HandleKeyDownCalculate(sender As Object, e As KeyEventArgs) Handles MyTextBox9.KeyUp
@@ -216,7 +216,7 @@ Partial Friend Class MainForm
         If CheckEntryValid(connection) Then
             ' The table is built on the worker thread and handed to OnDataTableChanged through
             ' InvokeOnControl, not bound to the grid here.
-            InvokeOnControl(Me, New EventHandler(AddressOf OnDataTableChanged), New Object() {LookupValue(CType(_savedFilter, DateTimePicker), CType(aacr, DateTimePicker), GetEntryValue(connection)), EventArgs.Empty})
+            InvokeOnControl(Me, New EventHandler(AddressOf OnDataTableChanged), New Object() {LookupValue(CType(_startPicker, DateTimePicker), CType(_endPicker, DateTimePicker), GetEntryValue(connection)), EventArgs.Empty})
         End If
         CanProceed(connection)
     End Sub
