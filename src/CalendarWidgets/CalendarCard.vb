@@ -87,18 +87,18 @@ Friend Class CalendarCard
         Try
             Dim g As Graphics = e.Graphics
             Using monthFont As New Font("黄晶", 18, FontStyle.Bold)
-            Dim size As SizeF = g.MeasureString(getMonth(), monthFont)
-            ' Horizontal centre: a 100-pixel-wide month on the 223-pixel panel gives X = 111.5 -
-            ' 50 = 61.5.
-            Dim X As Single = Panel2.Width / 2 - size.Width / 2
-            Dim Y As Single = 5
-            Dim drawFormat As New StringFormat
-            drawFormat.Alignment = StringAlignment.Center
-            drawFormat.LineAlignment = StringAlignment.Center
-            Dim r As New RectangleF(X, Y, size.Width, size.Height)
-            Using totalBrush As New SolidBrush(Color.Black)
-                g.DrawString(getMonth(), monthFont, totalBrush, r, drawFormat)
-            End Using
+                Dim size As SizeF = g.MeasureString(getMonth(), monthFont)
+                ' Horizontal centre: a 100-pixel-wide month on the 223-pixel panel gives X = 111.5 -
+                ' 50 = 61.5.
+                Dim X As Single = Panel2.Width / 2 - size.Width / 2
+                Dim Y As Single = 5
+                Dim drawFormat As New StringFormat
+                drawFormat.Alignment = StringAlignment.Center
+                drawFormat.LineAlignment = StringAlignment.Center
+                Dim r As New RectangleF(X, Y, size.Width, size.Height)
+                Using totalBrush As New SolidBrush(Color.Black)
+                    g.DrawString(getMonth(), monthFont, totalBrush, r, drawFormat)
+                End Using
             End Using
 
         Catch ex As Exception
@@ -107,18 +107,18 @@ Friend Class CalendarCard
         Try
             Dim g As Graphics = e.Graphics
             Using dayFont As New Font("黄晶", 40, FontStyle.Bold)
-            Dim size As SizeF = g.MeasureString(Now.Day.ToString, dayFont)
-            Dim X As Single = Me.Width / 2 - size.Width / 2
-            ' Vertical centre of the body: with a 147-pixel panel and 60-pixel text, Y = 73.5 - 30
-            ' = 43.5.
-            Dim Y As Single = Panel2.Height / 2 - size.Height / 2
-            Dim drawFormat As New StringFormat
-            drawFormat.Alignment = StringAlignment.Center
-            drawFormat.LineAlignment = StringAlignment.Center
-            Dim r As New RectangleF(X, Y, size.Width, size.Height)
-            Using totalBrush As New SolidBrush(Color.Black)
-                g.DrawString(Now.Day.ToString, dayFont, totalBrush, r, drawFormat)
-            End Using
+                Dim size As SizeF = g.MeasureString(Now.Day.ToString, dayFont)
+                Dim X As Single = Me.Width / 2 - size.Width / 2
+                ' Vertical centre of the body: with a 147-pixel panel and 60-pixel text, Y = 73.5 - 30
+                ' = 43.5.
+                Dim Y As Single = Panel2.Height / 2 - size.Height / 2
+                Dim drawFormat As New StringFormat
+                drawFormat.Alignment = StringAlignment.Center
+                drawFormat.LineAlignment = StringAlignment.Center
+                Dim r As New RectangleF(X, Y, size.Width, size.Height)
+                Using totalBrush As New SolidBrush(Color.Black)
+                    g.DrawString(Now.Day.ToString, dayFont, totalBrush, r, drawFormat)
+                End Using
             End Using
 
         Catch ex As Exception
@@ -129,17 +129,17 @@ Friend Class CalendarCard
             ' DayOfWeek.ToString gives the English enum name, such as "Monday", whatever the
             ' current culture.
             Using weekFont As New Font("黄晶", 15, FontStyle.Bold)
-            Dim size As SizeF = g.MeasureString(Now.DayOfWeek.ToString, weekFont)
-            Dim X As Single = Me.Width / 2 - size.Width / 2
-            ' Keeps the weekday 10 pixels above the bottom edge of the body.
-            Dim Y As Single = Panel2.Height - size.Height - 10
-            Dim drawFormat As New StringFormat
-            drawFormat.Alignment = StringAlignment.Center
-            drawFormat.LineAlignment = StringAlignment.Center
-            Dim r As New RectangleF(X, Y, size.Width, size.Height)
-            Using totalBrush As New SolidBrush(Color.Black)
-                g.DrawString(Now.DayOfWeek.ToString, weekFont, totalBrush, r, drawFormat)
-            End Using
+                Dim size As SizeF = g.MeasureString(Now.DayOfWeek.ToString, weekFont)
+                Dim X As Single = Me.Width / 2 - size.Width / 2
+                ' Keeps the weekday 10 pixels above the bottom edge of the body.
+                Dim Y As Single = Panel2.Height - size.Height - 10
+                Dim drawFormat As New StringFormat
+                drawFormat.Alignment = StringAlignment.Center
+                drawFormat.LineAlignment = StringAlignment.Center
+                Dim r As New RectangleF(X, Y, size.Width, size.Height)
+                Using totalBrush As New SolidBrush(Color.Black)
+                    g.DrawString(Now.DayOfWeek.ToString, weekFont, totalBrush, r, drawFormat)
+                End Using
             End Using
 
         Catch ex As Exception

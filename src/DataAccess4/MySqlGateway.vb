@@ -94,16 +94,16 @@ Class MySqlGateway
 
         v_Reader = v_Command.ExecuteReader()
         Try
-        vl_firstrow = v_Reader.Read()
-        If vl_firstrow Then
-            result.Revision = CLng(v_Reader.GetValue(0))
-            result.Label = CStr(v_Reader.GetValue(1))
-            v_Reader.Close()
-            ReadRecord = result
-        Else
-            v_Reader.Close()
-            ReadRecord = result
-        End If
+            vl_firstrow = v_Reader.Read()
+            If vl_firstrow Then
+                result.Revision = CLng(v_Reader.GetValue(0))
+                result.Label = CStr(v_Reader.GetValue(1))
+                v_Reader.Close()
+                ReadRecord = result
+            Else
+                v_Reader.Close()
+                ReadRecord = result
+            End If
         Finally
             v_Reader.Close()
         End Try

@@ -75,20 +75,20 @@ Class SqlDataGateway
 
 
         Try
-        If datareader.Read Then
-            ' Columns are read by position, so the select list must keep this order; a DBNull in
-            ' any column makes the conversion throw.
-            dset.Id = CLng(datareader.GetValue(0))
-            dset.FirstValue = CStr(datareader.GetValue(1))
-            dset.SecondValue = CStr(datareader.GetValue(2))
-            dset.ThirdValue = CStr(datareader.GetValue(3))
-            dset.FourthValue = CStr(datareader.GetValue(4))
-            datareader.Close()
-            Return dset
-        Else
-            datareader.Close()
-            Return dset
-        End If
+            If datareader.Read Then
+                ' Columns are read by position, so the select list must keep this order; a DBNull in
+                ' any column makes the conversion throw.
+                dset.Id = CLng(datareader.GetValue(0))
+                dset.FirstValue = CStr(datareader.GetValue(1))
+                dset.SecondValue = CStr(datareader.GetValue(2))
+                dset.ThirdValue = CStr(datareader.GetValue(3))
+                dset.FourthValue = CStr(datareader.GetValue(4))
+                datareader.Close()
+                Return dset
+            Else
+                datareader.Close()
+                Return dset
+            End If
         Finally
             datareader.Close()
         End Try

@@ -90,76 +90,76 @@ Partial Friend Class MainForm
         QueryCheckSourceFirst(manager)
         Try
 
-        ' IsBusy True means the fields hold a new entry (set by Cancel), False means an existing
-        ' entry is being edited (set by Refresh).
-        If IsBusy Then
-            Dim current As FormState = New FormState()
-            current = CaptureState()
+            ' IsBusy True means the fields hold a new entry (set by Cancel), False means an existing
+            ' entry is being edited (set by Refresh).
+            If IsBusy Then
+                Dim current As FormState = New FormState()
+                current = CaptureState()
 
-            ' Trim makes a whitespace-only Title or Owner count as missing.
-            If Trim(current.Title) = "" Or Trim(current.Owner) = "" Then
-                Dim missing As BorderlessForm = New BorderlessForm(StringTable.GetString(50456), StringTable.GetString(6344))
-                ShowFormDialog(missing)
-            ElseIf DataAccess5.RunTsmRule(current.Title, current.Owner, current.Note, current.Label, current.Source, current.Description, QueryCheckSourceObject(manager)) Then
-                Dim exists As BorderlessForm = New BorderlessForm(StringTable.GetString(50482), StringTable.GetString(6344))
-                ShowFormDialog(exists)
-            ElseIf DataAccess5.RunTspRule(current, QueryCheckSourceObject(manager)) Then
-                SetWorkerReportsProgress(GetFormState(Me), True)
-                SetWorkerSupportsCancellation(GetFormState(Me), True)
-                ' A reload starts only when the worker is idle, because a BackgroundWorker that is
-                ' already running cannot be started again.
-                If Not IsWorkerBusy(GetFormState(Me)) Then
-                    StartWorkerAsync(GetFormState(Me))
+                ' Trim makes a whitespace-only Title or Owner count as missing.
+                If Trim(current.Title) = "" Or Trim(current.Owner) = "" Then
+                    Dim missing As BorderlessForm = New BorderlessForm(StringTable.GetString(50456), StringTable.GetString(6344))
+                    ShowFormDialog(missing)
+                ElseIf DataAccess5.RunTsmRule(current.Title, current.Owner, current.Note, current.Label, current.Source, current.Description, QueryCheckSourceObject(manager)) Then
+                    Dim exists As BorderlessForm = New BorderlessForm(StringTable.GetString(50482), StringTable.GetString(6344))
+                    ShowFormDialog(exists)
+                ElseIf DataAccess5.RunTspRule(current, QueryCheckSourceObject(manager)) Then
+                    SetWorkerReportsProgress(GetFormState(Me), True)
+                    SetWorkerSupportsCancellation(GetFormState(Me), True)
+                    ' A reload starts only when the worker is idle, because a BackgroundWorker that is
+                    ' already running cannot be started again.
+                    If Not IsWorkerBusy(GetFormState(Me)) Then
+                        StartWorkerAsync(GetFormState(Me))
+                    End If
+
+                    Dim saved As BorderlessForm = New BorderlessForm(StringTable.GetString(50502), StringTable.GetString(6344))
+                    ShowFormDialog(saved)
+
+                    ApplyDefaults()
+                    BindToolStripItemEnabled(ReadToolStripLabel1(Me), True)
+                    BindToolStripItemEnabled(ReadToolStripLabel2(Me), True)
+                    BindToolStripItemEnabled(ReadToolStripButton2(Me), True)
+                    BindToolStripItemEnabled(ReadToolStripButton1(Me), False)
+                    BindToolStripItemEnabled(ReadToolStripButton3(Me), False)
+                    RestoreState(New FormState())
+                Else
+                    Dim failed As BorderlessForm = New BorderlessForm(StringTable.GetString(50516), StringTable.GetString(6344))
+                    ShowFormDialog(failed)
                 End If
-
-                Dim saved As BorderlessForm = New BorderlessForm(StringTable.GetString(50502), StringTable.GetString(6344))
-                ShowFormDialog(saved)
-
-                ApplyDefaults()
-                BindToolStripItemEnabled(ReadToolStripLabel1(Me), True)
-                BindToolStripItemEnabled(ReadToolStripLabel2(Me), True)
-                BindToolStripItemEnabled(ReadToolStripButton2(Me), True)
-                BindToolStripItemEnabled(ReadToolStripButton1(Me), False)
-                BindToolStripItemEnabled(ReadToolStripButton3(Me), False)
-                RestoreState(New FormState())
             Else
-                Dim failed As BorderlessForm = New BorderlessForm(StringTable.GetString(50516), StringTable.GetString(6344))
-                ShowFormDialog(failed)
-            End If
-        Else
-            Dim edited As FormState = New FormState()
-            edited = CaptureState()
+                Dim edited As FormState = New FormState()
+                edited = CaptureState()
 
-            ' The edit is checked against the snapshot in State, which holds the values as last
-            ' loaded or saved.
-            If DataAccess5.RunTsqRule(edited, CType(State, FormState).Title, CType(State, FormState).Owner, CType(State, FormState).Note, CType(State, FormState).Label, CType(State, FormState).Source, CType(State, FormState).Description, QueryCheckSourceObject(manager)) Then
-                SetWorkerReportsProgress(GetFormState(Me), True)
-                SetWorkerSupportsCancellation(GetFormState(Me), True)
-                If Not IsWorkerBusy(GetFormState(Me)) Then
-                    StartWorkerAsync(GetFormState(Me))
+                ' The edit is checked against the snapshot in State, which holds the values as last
+                ' loaded or saved.
+                If DataAccess5.RunTsqRule(edited, CType(State, FormState).Title, CType(State, FormState).Owner, CType(State, FormState).Note, CType(State, FormState).Label, CType(State, FormState).Source, CType(State, FormState).Description, QueryCheckSourceObject(manager)) Then
+                    SetWorkerReportsProgress(GetFormState(Me), True)
+                    SetWorkerSupportsCancellation(GetFormState(Me), True)
+                    If Not IsWorkerBusy(GetFormState(Me)) Then
+                        StartWorkerAsync(GetFormState(Me))
+                    End If
+
+                    Dim saved As BorderlessForm = New BorderlessForm(StringTable.GetString(50530), StringTable.GetString(6344))
+                    ShowFormDialog(saved)
+
+                    ApplyDefaults()
+                    BindToolStripItemEnabled(ReadToolStripLabel1(Me), True)
+                    BindToolStripItemEnabled(ReadToolStripLabel2(Me), True)
+                    BindToolStripItemEnabled(ReadToolStripButton2(Me), True)
+                    BindToolStripItemEnabled(ReadToolStripButton1(Me), False)
+                    BindToolStripItemEnabled(ReadToolStripButton3(Me), False)
+                    ' State is replaced only after a successful save, so the next edit, or a Next
+                    ' click, works from the saved values.
+                    State = edited
+                    RestoreState(CType(State, FormState))
+                Else
+                    Dim failed As BorderlessForm = New BorderlessForm(StringTable.GetString(50544), StringTable.GetString(6344))
+                    ShowFormDialog(failed)
                 End If
-
-                Dim saved As BorderlessForm = New BorderlessForm(StringTable.GetString(50530), StringTable.GetString(6344))
-                ShowFormDialog(saved)
-
-                ApplyDefaults()
-                BindToolStripItemEnabled(ReadToolStripLabel1(Me), True)
-                BindToolStripItemEnabled(ReadToolStripLabel2(Me), True)
-                BindToolStripItemEnabled(ReadToolStripButton2(Me), True)
-                BindToolStripItemEnabled(ReadToolStripButton1(Me), False)
-                BindToolStripItemEnabled(ReadToolStripButton3(Me), False)
-                ' State is replaced only after a successful save, so the next edit, or a Next
-                ' click, works from the saved values.
-                State = edited
-                RestoreState(CType(State, FormState))
-            Else
-                Dim failed As BorderlessForm = New BorderlessForm(StringTable.GetString(50544), StringTable.GetString(6344))
-                ShowFormDialog(failed)
             End If
-        End If
 
         Finally
-        QueryCheckSourceSecond(manager)
+            QueryCheckSourceSecond(manager)
         End Try
     End Sub
 
@@ -175,20 +175,20 @@ Partial Friend Class MainForm
         QueryCheckSourceFirst(manager)
         Try
 
-        ' These are reset before every background run, so each reload requests with Mode 1 and
-        ' Offset 0 regardless of the page shown before.
-        RetryCount = 0
-        Mode = 1
-        Offset = 0
-        DelayMilliseconds = ConvertToInt32(500)
-        FilterText = ""
+            ' These are reset before every background run, so each reload requests with Mode 1 and
+            ' Offset 0 regardless of the page shown before.
+            RetryCount = 0
+            Mode = 1
+            Offset = 0
+            DelayMilliseconds = ConvertToInt32(500)
+            FilterText = ""
 
-        ' DoWork runs on a worker thread, so the page result is handed to the form's thread
-        ' through an invoke rather than bound here.
-        InvokeOnControl(Me, New EventHandler(AddressOf HandleDataTableChanged), New Object() {DataAccess5.GetPage(Mode, DelayMilliseconds, Offset, RetryCount, FilterText, QueryCheckSourceObject(manager)), EventArgs.Empty})
+            ' DoWork runs on a worker thread, so the page result is handed to the form's thread
+            ' through an invoke rather than bound here.
+            InvokeOnControl(Me, New EventHandler(AddressOf HandleDataTableChanged), New Object() {DataAccess5.GetPage(Mode, DelayMilliseconds, Offset, RetryCount, FilterText, QueryCheckSourceObject(manager)), EventArgs.Empty})
 
         Finally
-        QueryCheckSourceSecond(manager)
+            QueryCheckSourceSecond(manager)
         End Try
     End Sub
 
