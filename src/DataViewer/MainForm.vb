@@ -1,3 +1,4 @@
+Imports MySql.Data.MySqlClient
 Namespace DataViewer
 Friend Class MainForm
     Inherits ab.BaseForm
@@ -34,7 +35,7 @@ Friend Class MainForm
         Me.MyProgress1.SetTarget(Me.Panel2)
         Me.MyTextBox1.Text = initialText
         aj.AppContext.CurrentSession = New App.Models2.SessionState
-        queryKey = Localization.StringTable.acbo(51972) & SqlText(Me.MyTextBox1.Text.Trim()) & Localization.StringTable.acbo(51694)
+        queryKey = Localization.StringTable.acbo(51972) & MySqlHelper.EscapeString(Me.MyTextBox1.Text.Trim()) & Localization.StringTable.acbo(51694)
         BackgroundWorker1.WorkerReportsProgress = True
         BackgroundWorker1.WorkerSupportsCancellation = True
         Dim bl As Boolean = Not BackgroundWorker1.IsBusy
@@ -126,7 +127,7 @@ Friend Class MainForm
     End Sub
 
     Private Sub Label23_Click(sender As Object, e As EventArgs) Handles Label23.Click
-        queryKey = Localization.StringTable.acbo(51972) & SqlText(Me.MyTextBox1.Text.Trim()) & Localization.StringTable.acbo(51694)
+        queryKey = Localization.StringTable.acbo(51972) & MySqlHelper.EscapeString(Me.MyTextBox1.Text.Trim()) & Localization.StringTable.acbo(51694)
         BackgroundWorker1.WorkerReportsProgress = True
         BackgroundWorker1.WorkerSupportsCancellation = True
         Dim bl As Boolean = Not BackgroundWorker1.IsBusy
@@ -168,10 +169,6 @@ Friend Class MainForm
         End If
         If CBool(e.Result) Then 货物输入()
     End Sub
-
-    Private Shared Function SqlText(ByVal value As String) As String
-        Return value.Replace("\", "\\").Replace("'", "''")
-    End Function
 
     Private Sub ShowTable(ByVal table As DataTable, ByVal e As EventArgs)
         Try

@@ -1,3 +1,4 @@
+Imports MySql.Data.MySqlClient
 Imports DataAccess2
 Imports App.State2
 Imports Localization
@@ -17,44 +18,44 @@ Partial Class MainForm
             query = ""
             If CompareStrings(TrimText(GetTextBoxText(ReadMyTextBox2(Me))), "", False) <> 0 Then
                 If CompareStrings(query, "", False) <> 0 Then
-                    query = CStr(ConcatFour(query, StringTable.GetString(57252), SqlText(TrimText(GetTextBoxText(ReadMyTextBox2(Me)))), StringTable.GetString(51694)))
+                    query = CStr(ConcatFour(query, StringTable.GetString(57252), MySqlHelper.EscapeString(TrimText(GetTextBoxText(ReadMyTextBox2(Me)))), StringTable.GetString(51694)))
                 Else
-                    query = CStr(ConcatThree(StringTable.GetString(57298), SqlText(TrimText(GetTextBoxText(ReadMyTextBox2(Me)))), StringTable.GetString(51694)))
+                    query = CStr(ConcatThree(StringTable.GetString(57298), MySqlHelper.EscapeString(TrimText(GetTextBoxText(ReadMyTextBox2(Me)))), StringTable.GetString(51694)))
                 End If
             End If
             If CompareStrings(TrimText(GetTextBoxText(ReadMyTextBox4(Me))), "", False) <> 0 Then
                 If CompareStrings(query, "", False) <> 0 Then
-                    query = CStr(ConcatFour(query, StringTable.GetString(57326), SqlText(TrimText(GetTextBoxText(ReadMyTextBox4(Me)))), StringTable.GetString(51694)))
+                    query = CStr(ConcatFour(query, StringTable.GetString(57326), MySqlHelper.EscapeString(TrimText(GetTextBoxText(ReadMyTextBox4(Me)))), StringTable.GetString(51694)))
                 Else
-                    query = CStr(ConcatThree(StringTable.GetString(57362), SqlText(TrimText(GetTextBoxText(ReadMyTextBox4(Me)))), StringTable.GetString(51694)))
+                    query = CStr(ConcatThree(StringTable.GetString(57362), MySqlHelper.EscapeString(TrimText(GetTextBoxText(ReadMyTextBox4(Me)))), StringTable.GetString(51694)))
                 End If
             End If
             If CompareStrings(TrimText(GetComboBoxText(ReadMyComboBox1(Me))), "", False) <> 0 Then
                 If CompareStrings(query, "", False) <> 0 Then
-                    query = CStr(ConcatFour(query, StringTable.GetString(50660), SqlText(TrimText(GetComboBoxText(ReadMyComboBox1(Me)))), StringTable.GetString(11528)))
+                    query = CStr(ConcatFour(query, StringTable.GetString(50660), MySqlHelper.EscapeString(TrimText(GetComboBoxText(ReadMyComboBox1(Me)))), StringTable.GetString(11528)))
                 Else
-                    query = CStr(ConcatThree(StringTable.GetString(50682), SqlText(TrimText(GetComboBoxText(ReadMyComboBox1(Me)))), StringTable.GetString(11528)))
+                    query = CStr(ConcatThree(StringTable.GetString(50682), MySqlHelper.EscapeString(TrimText(GetComboBoxText(ReadMyComboBox1(Me)))), StringTable.GetString(11528)))
                 End If
             End If
             If CompareStrings(TrimText(GetComboBoxText(ReadMyComboBox2(Me))), "", False) <> 0 Then
                 If CompareStrings(query, "", False) <> 0 Then
-                    query = CStr(ConcatFour(query, StringTable.GetString(50696), SqlText(TrimText(GetComboBoxText(ReadMyComboBox2(Me)))), StringTable.GetString(11528)))
+                    query = CStr(ConcatFour(query, StringTable.GetString(50696), MySqlHelper.EscapeString(TrimText(GetComboBoxText(ReadMyComboBox2(Me)))), StringTable.GetString(11528)))
                 Else
-                    query = CStr(ConcatThree(StringTable.GetString(50718), SqlText(TrimText(GetComboBoxText(ReadMyComboBox2(Me)))), StringTable.GetString(11528)))
+                    query = CStr(ConcatThree(StringTable.GetString(50718), MySqlHelper.EscapeString(TrimText(GetComboBoxText(ReadMyComboBox2(Me)))), StringTable.GetString(11528)))
                 End If
             End If
             If CompareStrings(TrimText(GetComboBoxText(ReadMyComboBox3(Me))), "", False) <> 0 Then
                 If CompareStrings(query, "", False) <> 0 Then
-                    query = CStr(ConcatFour(query, StringTable.GetString(50732), SqlText(TrimText(GetComboBoxText(ReadMyComboBox3(Me)))), StringTable.GetString(11528)))
+                    query = CStr(ConcatFour(query, StringTable.GetString(50732), MySqlHelper.EscapeString(TrimText(GetComboBoxText(ReadMyComboBox3(Me)))), StringTable.GetString(11528)))
                 Else
-                    query = CStr(ConcatThree(StringTable.GetString(50758), SqlText(TrimText(GetComboBoxText(ReadMyComboBox3(Me)))), StringTable.GetString(11528)))
+                    query = CStr(ConcatThree(StringTable.GetString(50758), MySqlHelper.EscapeString(TrimText(GetComboBoxText(ReadMyComboBox3(Me)))), StringTable.GetString(11528)))
                 End If
             End If
             If CompareStrings(TrimText(GetComboBoxText(ReadMyComboBox4(Me))), "", False) <> 0 Then
                 If CompareStrings(query, "", False) <> 0 Then
-                    query = CStr(ConcatFour(query, StringTable.GetString(50776), SqlText(TrimText(GetComboBoxText(ReadMyComboBox4(Me)))), StringTable.GetString(11528)))
+                    query = CStr(ConcatFour(query, StringTable.GetString(50776), MySqlHelper.EscapeString(TrimText(GetComboBoxText(ReadMyComboBox4(Me)))), StringTable.GetString(11528)))
                 Else
-                    query = CStr(ConcatThree(StringTable.GetString(50802), SqlText(TrimText(GetComboBoxText(ReadMyComboBox4(Me)))), StringTable.GetString(11528)))
+                    query = CStr(ConcatThree(StringTable.GetString(50802), MySqlHelper.EscapeString(TrimText(GetComboBoxText(ReadMyComboBox4(Me)))), StringTable.GetString(11528)))
                 End If
             End If
             If Not CompareStrings(query, "", False) = 0 Then
@@ -75,10 +76,6 @@ Partial Class MainForm
         End If
         HasValue(client)
     End Sub
-
-    Private Shared Function SqlText(ByVal value As String) As String
-        Return value.Replace("\", "\\").Replace("'", "''")
-    End Function
 
     Private Sub ClearFields(ByVal e As Object, ByVal o As System.EventArgs) Handles Label17.Click
         SetTextBoxText(ReadMyTextBox1(Me), "")

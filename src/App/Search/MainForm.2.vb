@@ -1,3 +1,4 @@
+Imports MySql.Data.MySqlClient
 Imports System.ComponentModel
 Imports App.State2
 Imports DataAccess2
@@ -112,44 +113,44 @@ Namespace App.Search
                 Dim condition As String = ""
                 If Trim(MyTextBox2.Text) <> "" Then
                     If condition <> "" Then
-                        condition = condition & Localization.StringTable.GetString(57252) & SqlText(Trim(MyTextBox2.Text)) & Localization.StringTable.GetString(51694)
+                        condition = condition & Localization.StringTable.GetString(57252) & MySqlHelper.EscapeString(Trim(MyTextBox2.Text)) & Localization.StringTable.GetString(51694)
                     Else
-                        condition = Localization.StringTable.GetString(57298) & SqlText(Trim(MyTextBox2.Text)) & Localization.StringTable.GetString(51694)
+                        condition = Localization.StringTable.GetString(57298) & MySqlHelper.EscapeString(Trim(MyTextBox2.Text)) & Localization.StringTable.GetString(51694)
                     End If
                 End If
                 If Trim(MyTextBox4.Text) <> "" Then
                     If condition <> "" Then
-                        condition = condition & Localization.StringTable.GetString(57326) & SqlText(Trim(MyTextBox4.Text)) & Localization.StringTable.GetString(51694)
+                        condition = condition & Localization.StringTable.GetString(57326) & MySqlHelper.EscapeString(Trim(MyTextBox4.Text)) & Localization.StringTable.GetString(51694)
                     Else
-                        condition = Localization.StringTable.GetString(57362) & SqlText(Trim(MyTextBox4.Text)) & Localization.StringTable.GetString(51694)
+                        condition = Localization.StringTable.GetString(57362) & MySqlHelper.EscapeString(Trim(MyTextBox4.Text)) & Localization.StringTable.GetString(51694)
                     End If
                 End If
                 If Trim(MyComboBox1.Text) <> "" Then
                     If condition <> "" Then
-                        condition = condition & Localization.StringTable.GetString(50660) & SqlText(Trim(MyComboBox1.Text)) & Localization.StringTable.GetString(11528)
+                        condition = condition & Localization.StringTable.GetString(50660) & MySqlHelper.EscapeString(Trim(MyComboBox1.Text)) & Localization.StringTable.GetString(11528)
                     Else
-                        condition = Localization.StringTable.GetString(50682) & SqlText(Trim(MyComboBox1.Text)) & Localization.StringTable.GetString(11528)
+                        condition = Localization.StringTable.GetString(50682) & MySqlHelper.EscapeString(Trim(MyComboBox1.Text)) & Localization.StringTable.GetString(11528)
                     End If
                 End If
                 If Trim(MyComboBox2.Text) <> "" Then
                     If condition <> "" Then
-                        condition = condition & Localization.StringTable.GetString(50696) & SqlText(Trim(MyComboBox2.Text)) & Localization.StringTable.GetString(11528)
+                        condition = condition & Localization.StringTable.GetString(50696) & MySqlHelper.EscapeString(Trim(MyComboBox2.Text)) & Localization.StringTable.GetString(11528)
                     Else
-                        condition = Localization.StringTable.GetString(50718) & SqlText(Trim(MyComboBox2.Text)) & Localization.StringTable.GetString(11528)
+                        condition = Localization.StringTable.GetString(50718) & MySqlHelper.EscapeString(Trim(MyComboBox2.Text)) & Localization.StringTable.GetString(11528)
                     End If
                 End If
                 If Trim(MyComboBox3.Text) <> "" Then
                     If condition <> "" Then
-                        condition = condition & Localization.StringTable.GetString(50732) & SqlText(Trim(MyComboBox3.Text)) & Localization.StringTable.GetString(11528)
+                        condition = condition & Localization.StringTable.GetString(50732) & MySqlHelper.EscapeString(Trim(MyComboBox3.Text)) & Localization.StringTable.GetString(11528)
                     Else
-                        condition = Localization.StringTable.GetString(50758) & SqlText(Trim(MyComboBox3.Text)) & Localization.StringTable.GetString(11528)
+                        condition = Localization.StringTable.GetString(50758) & MySqlHelper.EscapeString(Trim(MyComboBox3.Text)) & Localization.StringTable.GetString(11528)
                     End If
                 End If
                 If Trim(MyComboBox4.Text) <> "" Then
                     If condition <> "" Then
-                        condition = condition & Localization.StringTable.GetString(50776) & SqlText(Trim(MyComboBox4.Text)) & Localization.StringTable.GetString(11528)
+                        condition = condition & Localization.StringTable.GetString(50776) & MySqlHelper.EscapeString(Trim(MyComboBox4.Text)) & Localization.StringTable.GetString(11528)
                     Else
-                        condition = Localization.StringTable.GetString(50802) & SqlText(Trim(MyComboBox4.Text)) & Localization.StringTable.GetString(11528)
+                        condition = Localization.StringTable.GetString(50802) & MySqlHelper.EscapeString(Trim(MyComboBox4.Text)) & Localization.StringTable.GetString(11528)
                     End If
                 End If
                 If condition <> "" Then
@@ -170,10 +171,6 @@ Namespace App.Search
             End If
             IsDataEnabled(db)
         End Sub
-
-        Private Shared Function SqlText(ByVal value As String) As String
-            Return value.Replace("\", "\\").Replace("'", "''")
-        End Function
 
         Public Sub New()
             InitializeComponent()
