@@ -127,14 +127,14 @@ Friend Class TileOverlay
 		If DisplayMode = gk.EndPoint.混合 AndAlso __Failog_1 Is Nothing AndAlso Not __IsLoadding Then
 			__IsLoadding = True
 			If Not __IsLoadFailed Then
-				Dim loadTask As New Action(AddressOf LoadHybridSatelliteTile)
+				Dim loadTask As New Action(AddressOf LoadSatelliteTile)
 				loadTask.BeginInvoke(Nothing, Nothing)
 			End If
 		End If
 		If DisplayMode = gk.EndPoint.混合 AndAlso __Failog_2 Is Nothing AndAlso Not __IsLoadding Then
 			__IsLoadding = True
 			If Not __IsLoadFailed Then
-				Dim loadTask As New Action(AddressOf LoadHybridRoadTile)
+				Dim loadTask As New Action(AddressOf LoadRoadTile)
 				loadTask.BeginInvoke(Nothing, Nothing)
 			End If
 		End If
@@ -248,41 +248,6 @@ Friend Class TileOverlay
 			__Failog_1 = tile
 			__IsLoadding = False
 			If __Failog_1 Is Nothing Then
-				__IsLoadFailed = True
-			End If
-		End SyncLock
-		BMapControl.Invoke(New Action(Sub() BMapControl.Invalidate()))
-	End Sub
-
-	Private Sub LoadHybridSatelliteTile()
-		Dim loader As New MapTiles.MapTileLoader()
-		' The mode is passed explicitly because DisplayMode is 混合 here.
-		Dim style As gj.CacheMode = RenderStyle
-		Dim tile As Image = loader.GetTile(X, Y, GetZoom(), gk.EndPoint.卫星影像, style)
-		SyncLock __TileLock
-			If __RenderStyle <> style Then
-				Return
-			End If
-			__Failog_1 = tile
-			__IsLoadding = False
-			If __Failog_1 Is Nothing Then
-				__IsLoadFailed = True
-			End If
-		End SyncLock
-		BMapControl.Invoke(New Action(Sub() BMapControl.Invalidate()))
-	End Sub
-
-	Private Sub LoadHybridRoadTile()
-		Dim loader As New MapTiles.MapTileLoader()
-		Dim style As gj.CacheMode = RenderStyle
-		Dim tile As Image = loader.GetTile(X, Y, GetZoom(), gk.EndPoint.路网, style)
-		SyncLock __TileLock
-			If __RenderStyle <> style Then
-				Return
-			End If
-			__Failog_2 = tile
-			__IsLoadding = False
-			If __Failog_2 Is Nothing Then
 				__IsLoadFailed = True
 			End If
 		End SyncLock
