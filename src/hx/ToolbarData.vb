@@ -64,8 +64,9 @@ Friend Class ToolbarData
     Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
         If e.Error IsNot Nothing Then
             MessageBox.Show(e.Error.Message)
+        ElseIf CBool(e.Result) Then
+            MyPro()
         End If
-        If e.Error Is Nothing AndAlso CBool(e.Result) Then MyPro()
         MyProgress1.SetActive(False)
     End Sub
 
@@ -136,8 +137,9 @@ Friend Class ToolbarData
     Private Sub BackgroundWorker2_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker2.RunWorkerCompleted
         If e.Error IsNot Nothing Then
             MessageBox.Show(e.Error.Message)
+        ElseIf CBool(e.Result) Then
+            MyPro()
         End If
-        If e.Error Is Nothing AndAlso CBool(e.Result) Then MyPro()
         MyProgress1.SetActive(False)
     End Sub
 
@@ -220,8 +222,9 @@ Friend Class ToolbarData
     Private Sub BackgroundWorker3_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker3.RunWorkerCompleted
         If e.Error IsNot Nothing Then
             MessageBox.Show(e.Error.Message)
+        ElseIf CBool(e.Result) Then
+            MyPro()
         End If
-        If e.Error Is Nothing AndAlso CBool(e.Result) Then MyPro()
         MyProgress1.SetActive(False)
     End Sub
 
