@@ -108,9 +108,6 @@ Class RegistrationForm
                 rand = New Random(Ticks)
             End If
             Dim t As Integer = rand.Next(allCharArray.Length - 1) + 1
-            If t > allCharArray.Length - 1 Then
-                t = allCharArray.Length - 1
-            End If
             If temp = t Then
                 i = i - 1
                 randomCode = Strings.Left(randomCode, i)

@@ -38,9 +38,6 @@ Partial Friend Class RegistrationForm
             ' Split on the leading comma makes chars(0) empty, so indices start at 1.
             ' Next(chars.Length - 1)+1 gives 1 to 30.
             index = random.Next(chars.Length - 1) + 1
-            If index > chars.Length - 1 Then
-                index = chars.Length - 1
-            End If
             ' A repeated index removes the previous character before appending the same one, so no
             ' character appears twice in a row.
             If lastIndex = index Then
