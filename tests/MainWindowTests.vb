@@ -185,7 +185,7 @@ Public Class MainWindowTests
                 Dim rows As Integer = If(day = 4 OrElse day = 6, 3, 2)
                 For k As Integer = 0 To rows - 1
                     Run(conn, "insert into 支出流水(日期, 酒店编号, 索取费用, 现金支付) values (@p0, @p1, @p2, @p3)",
-                        #5/4/2024#.AddDays(day).AddSeconds({0, 86399, 43200}(k)), "B" & Format(#5/4/2024#.AddDays(day), "yyyyMMdd") & "000" & (k + 1), k, 20 * (day + 1) + 5 * k)
+                        #5/4/2024#.AddDays(day).AddSeconds({0, 86399, 43200}(k)), "B" & Format(#5/4/2024#.AddDays(day), "yyyyMMdd") & "000" & (k + 1), k, 20 * (day + 1) + 5.25 * k)
                 Next
             Next
             Run(conn, "insert into 支出流水(日期, 酒店编号, 索取费用, 现金支付) values ('2024-05-03 23:59:59', 'B202405030001', 0, 1000), ('2024-05-11 00:00:00', 'B202405110001', 0, 1000)")
@@ -202,9 +202,9 @@ Public Class MainWindowTests
             Assert.Equal({"4", "5", "6", "7", "8", "9", "10"}, counts.Select(Function(p) p.AxisLabel).ToArray())
             Assert.Equal({2.0, 2, 2, 2, 3, 2, 3}, counts.Select(Function(p) p.YValue).ToArray())
             ' Each day's cash paid less the fees claimed.
-            Assert.Equal({44.0, 84, 124, 164, 312, 244, 432}, dashboard.Chart2.Series("累计上车").Points.Select(Function(p) p.YValue).ToArray())
-            ' The work date's tiles, then the day before's.
-            Assert.Equal({"3", "432", "2", "244"}, {dashboard.CommandLink3.Description, dashboard.CommandLink4.Description, dashboard.CommandLink1.Description, dashboard.CommandLink2.Description})
+            Assert.Equal({44.25, 84.25, 124.25, 164.25, 312.75, 244.25, 432.75}, dashboard.Chart2.Series("累计上车").Points.Select(Function(p) p.YValue).ToArray())
+            ' The work date's tiles, then the day before's, fractions kept.
+            Assert.Equal({"3", "432.75", "2", "244.25"}, {dashboard.CommandLink3.Description, dashboard.CommandLink4.Description, dashboard.CommandLink1.Description, dashboard.CommandLink2.Description})
             Assert.False(dashboard.LoadingCircle1.Active)
 
             Using conn As MySqlConnection = Open()
@@ -213,8 +213,29 @@ Public Class MainWindowTests
             Invoke(dashboard, "LinkLabel2_LinkClicked", dashboard.LinkLabel2, Nothing)
             Assert.False(dashboard.LinkLabel2.Enabled)
             Pump(Function() dashboard.LinkLabel2.Enabled)
-            Assert.Equal({"4", "532"}, {dashboard.CommandLink3.Description, dashboard.CommandLink4.Description})
+            Assert.Equal({"4", "532.75"}, {dashboard.CommandLink3.Description, dashboard.CommandLink4.Description})
             Assert.Equal(4.0, counts(6).YValue)
+
+            ' A password with a semicolon spoils the connection string: the reload's error is shown
+            ' and the chart keeps the last load.
+            Dim spoilt As fs.CommandArgs = aj.AppContext.UserConnectionArgs
+            spoilt.Password = "a;b"
+            aj.AppContext.UserConnectionArgs = spoilt
+            Dim messages As New List(Of Form)
+            Using closer As New Windows.Forms.Timer() With {.Interval = 50}
+                AddHandler closer.Tick, Sub()
+                                            For Each box In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.GetType().DeclaringType Is GetType(MessageBox)).ToList()
+                                                messages.Add(box)
+                                                box.Close()
+                                            Next
+                                        End Sub
+                closer.Start()
+                Invoke(dashboard, "LinkLabel2_LinkClicked", dashboard.LinkLabel2, Nothing)
+                Pump(Function() dashboard.LinkLabel2.Enabled)
+            End Using
+            Assert.Single(messages)
+            Assert.Equal(4.0, counts(6).YValue)
+            Assert.Equal("4", dashboard.CommandLink3.Description)
         Finally
             aj.AppContext.UserConnectionArgs = login
         End Try

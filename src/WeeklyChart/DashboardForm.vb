@@ -106,30 +106,33 @@ Partial Class DashboardForm
         endDate = endDate.AddDays(-1)
         rt = App.Data4.DataAccess5.ReadSummaryByDateRange(startDate, endDate, csp.GetMySqlConnection())
         periodTotals(1).Count = rt.Counter
-        ' CLng rounds to the nearest whole number, with ties to even, so 2.5 becomes 2.
-        periodTotals(2).Count = CLng(rt.Ratio)
+        periodTotals(2).Value = rt.Ratio
         csp.CheckConnectionState()
     End Sub
 
     Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
         Dim index As Integer
-        ' The worker leaves startDate on the day before the work date. Stepping back six days and
-        ' adding one per point labels the days 4 to 10 for work date 10.
-        startDate = startDate.AddDays(-6)
-        Chart2.Series.Item("上车数量").Points.Clear()
-        Chart2.Series.Item("累计上车").Points.Clear()
-        ''输出数据到图像
-        For index = 0 To 6
-            startDate = startDate.AddDays(1)
-            Chart2.Series.Item("上车数量").Points.Add(dailyReadings(index).Count)
-            Chart2.Series.Item("累计上车").Points.Add(dailyReadings(index).Value)
-            Chart2.Series.Item("上车数量").Points.Item(Chart2.Series.Item("上车数量").Points.Count - 1).AxisLabel = startDate.Day.ToString() & ""
-        Next
-        ''标记标题
-        CommandLink3.Description = "" & weekTotals(1).Count.ToString() & ""
-        CommandLink4.Description = "" & weekTotals(2).Value.ToString() & ""
-        CommandLink1.Description = "" & periodTotals(1).Count.ToString() & ""
-        CommandLink2.Description = "" & periodTotals(2).Count.ToString() & ""
+        If e.Error IsNot Nothing Then
+            MessageBox.Show(e.Error.Message)
+        Else
+            ' The worker leaves startDate on the day before the work date. Stepping back six days and
+            ' adding one per point labels the days 4 to 10 for work date 10.
+            startDate = startDate.AddDays(-6)
+            Chart2.Series.Item("上车数量").Points.Clear()
+            Chart2.Series.Item("累计上车").Points.Clear()
+            ''输出数据到图像
+            For index = 0 To 6
+                startDate = startDate.AddDays(1)
+                Chart2.Series.Item("上车数量").Points.Add(dailyReadings(index).Count)
+                Chart2.Series.Item("累计上车").Points.Add(dailyReadings(index).Value)
+                Chart2.Series.Item("上车数量").Points.Item(Chart2.Series.Item("上车数量").Points.Count - 1).AxisLabel = startDate.Day.ToString() & ""
+            Next
+            ''标记标题
+            CommandLink3.Description = "" & weekTotals(1).Count.ToString() & ""
+            CommandLink4.Description = "" & weekTotals(2).Value.ToString() & ""
+            CommandLink1.Description = "" & periodTotals(1).Count.ToString() & ""
+            CommandLink2.Description = "" & periodTotals(2).Value.ToString() & ""
+        End If
         ''监控控件是否可用
         LinkLabel2.Enabled = True
         LoadingCircle1.Active = False
