@@ -222,14 +222,7 @@ Public Class MainWindowTests
             spoilt.Password = "a;b"
             aj.AppContext.UserConnectionArgs = spoilt
             Dim messages As New List(Of Form)
-            Using closer As New Windows.Forms.Timer() With {.Interval = 50}
-                AddHandler closer.Tick, Sub()
-                                            For Each box In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.GetType().DeclaringType Is GetType(MessageBox)).ToList()
-                                                messages.Add(box)
-                                                box.Close()
-                                            Next
-                                        End Sub
-                closer.Start()
+            Using MessageBoxes.Closer(messages)
                 Invoke(dashboard, "LinkLabel2_LinkClicked", dashboard.LinkLabel2, Nothing)
                 Pump(Function() dashboard.LinkLabel2.Enabled)
             End Using

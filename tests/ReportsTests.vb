@@ -204,6 +204,32 @@ Public Class ReportsTests
             Assert.False(progress.Visible)
         Next
     End Sub
+
+    <Fact>
+    Public Sub ALoadThatFailsShowsItsError()
+        Dim messages As New List(Of Form)
+        Using MessageBoxes.Closer(messages)
+            ' A password with a semicolon spoils the connection string of each screen's worker.
+            LogIn()
+            Dim spoilt As fs.CommandArgs = aj.AppContext.UserConnectionArgs
+            spoilt.Password = "a;b"
+            aj.AppContext.UserConnectionArgs = spoilt
+            Screen(Of ht.ReportForm)()
+            Screen(Of DataReports.DataReportForm)()
+            Screen(Of GridReports.ReportGridForm)()
+            Pump(Function() messages.Count >= 3)
+            Assert.Equal(3, messages.Count)
+            ' A database that lacks the tables: the statistics' queries fail.
+            spoilt.Server = Text.RegularExpressions.Regex.Replace(spoilt.Server, "database=[^;]*", "database=information_schema")
+            spoilt.Password = ""
+            aj.AppContext.UserConnectionArgs = spoilt
+            Screen(Of DataReports.DataReportForm)()
+            Screen(Of GridReports.ReportGridForm)()
+            Pump(Function() messages.Count >= 5)
+            Assert.Equal(5, messages.Count)
+        End Using
+    End Sub
+
     ' A table of string columns, as the screens bind one, with the given number of rows.
     Private Shared Function Rows(ByVal columns As Integer, ByVal count As Integer) As DataTable
         Dim t As New DataTable()

@@ -110,7 +110,9 @@ Class DataReportForm
     ''' when setheader reads it.
     ''' </summary>
     Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles LoadWorker.RunWorkerCompleted
-        If e.Error Is Nothing AndAlso CBool(e.Result) Then
+        If e.Error IsNot Nothing Then
+            MessageBox.Show(e.Error.Message)
+        ElseIf CBool(e.Result) Then
             setheader()
 
             kkps()

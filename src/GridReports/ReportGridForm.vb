@@ -189,7 +189,9 @@ Class ReportGridForm
     ''' the bound table are in place before these steps.
     ''' </summary>
     Private Sub BackgroundWorker1_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
-        If e.Error Is Nothing AndAlso CBool(e.Result) Then
+        If e.Error IsNot Nothing Then
+            MessageBox.Show(e.Error.Message)
+        ElseIf CBool(e.Result) Then
             SetTableHeader()
             SetRowLayout()
         End If

@@ -9,8 +9,8 @@ Namespace hm
     ''' </summary>
     Friend Class DataResolver
         ''' <summary>
-        ''' Rows whose date falls on the start day, the end day or between, oldest first. On a
-        ''' failure an empty table comes back, as from the other readers.
+        ''' Rows whose date falls on the start day, the end day or between, oldest first. A failed
+        ''' query throws, so the screen's worker reports it.
         ''' </summary>
         Public Shared Function GetDetailTable(ByVal startPicker As Object, ByVal endPicker As Object, ByVal connection As MySqlConnection) As DataTable
             Return FillRange("select cast(phyDateTime as char) phyDateTime,city,province,country,phyOrderNo,phyBillno,YSBillNo,clientCode,subject,unit,Amount1,field1,field2,field3,field4,Amount2,ClientPrice,KLPrice,LMPrice,OtherPrice from phy where phyDateTime>=?from and phyDateTime<?until order by phyDateTime", "phy", DayOf(startPicker), DayOf(endPicker).AddDays(1), connection)
@@ -18,8 +18,8 @@ Namespace hm
 
         ''' <summary>
         ''' The totals of the same rows in the fields the footer shows: Rate (phyOrderNo), Weight,
-        ''' Offset, Ratio and Scale (field1 to field4) and Margin (ClientPrice). No rows, or a
-        ''' failure, give zeros.
+        ''' Offset, Ratio and Scale (field1 to field4) and Margin (ClientPrice). No rows give zeros;
+        ''' a failed query throws.
         ''' </summary>
         Public Shared Function GetHeaderRecord(ByVal startPicker As Object, ByVal endPicker As Object, ByVal connection As MySqlConnection) As hr.BoardRecord
             Dim totals As New hr.BoardRecord
@@ -35,14 +35,11 @@ Namespace hm
         ' The rows of a statement over the dates from ?from up to, not including, ?until.
         Friend Shared Function FillRange(ByVal sqltxt As String, ByVal tableName As String, ByVal from As Date, ByVal until As Date, ByVal connection As MySqlConnection) As DataTable
             Dim dt As New DataTable(tableName)
-            Try
-                Dim cmdd As New MySqlCommand(sqltxt, connection)
-                cmdd.Parameters.AddWithValue("?from", from)
-                cmdd.Parameters.AddWithValue("?until", until)
-                Dim adapter As New MySqlDataAdapter(cmdd)
-                adapter.Fill(dt)
-            Catch ex As Exception
-            End Try
+            Dim cmdd As New MySqlCommand(sqltxt, connection)
+            cmdd.Parameters.AddWithValue("?from", from)
+            cmdd.Parameters.AddWithValue("?until", until)
+            Dim adapter As New MySqlDataAdapter(cmdd)
+            adapter.Fill(dt)
             Return dt
         End Function
 
@@ -62,7 +59,6 @@ Namespace hm
                     totals.Scale = CDbl(reader.GetValue(4))
                     totals.Margin = CDbl(reader.GetValue(5))
                 End If
-            Catch ex As Exception
             Finally
                 If reader IsNot Nothing Then reader.Close()
             End Try

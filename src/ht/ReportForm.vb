@@ -117,7 +117,11 @@ Partial Class ReportForm
     End Sub
 
     Private Sub btaso(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
-        If e.Error Is Nothing AndAlso CBool(e.Result) Then dtm()
+        If e.Error IsNot Nothing Then
+            MessageBox.Show(e.Error.Message)
+        ElseIf CBool(e.Result) Then
+            dtm()
+        End If
         MyProgress1.SetActive(False)
     End Sub
 
@@ -140,7 +144,11 @@ Partial Class ReportForm
     End Sub
 
     Private Sub btaso2(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker2.RunWorkerCompleted
-        If e.Error Is Nothing AndAlso CBool(e.Result) Then dtm()
+        If e.Error IsNot Nothing Then
+            MessageBox.Show(e.Error.Message)
+        ElseIf CBool(e.Result) Then
+            dtm()
+        End If
         MyProgress1.SetActive(False)
     End Sub
 
@@ -163,7 +171,11 @@ Partial Class ReportForm
     End Sub
 
     Private Sub btaso3(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker3.RunWorkerCompleted
-        If e.Error Is Nothing AndAlso CBool(e.Result) Then dtm()
+        If e.Error IsNot Nothing Then
+            MessageBox.Show(e.Error.Message)
+        ElseIf CBool(e.Result) Then
+            dtm()
+        End If
         MyProgress1.SetActive(False)
     End Sub
 
