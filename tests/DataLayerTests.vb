@@ -74,6 +74,10 @@ Public Class DataLayerTests
             Assert.False(DataAccess4.MySqlGateway.RowExists("CK_CY_DefaultValueChange='zz'", conn))
             Run(conn, "insert into sys values ('zz')")
             Assert.True(DataAccess4.MySqlGateway.RowExists("CK_CY_DefaultValueChange='zz'", conn))
+
+            Assert.Equal("Get_Prize_ps", DataAccess4.MySqlGateway.QueryDataTable(conn).Columns(0).ColumnName)
+            ' A failed query is not passed off as an empty table.
+            Assert.Throws(Of MySqlException)(Function() DataAccess4.MySqlGateway.FillDataTable("select * from no_such_table", "s", conn))
         End Using
     End Sub
 End Class

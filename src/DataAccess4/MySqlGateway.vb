@@ -58,7 +58,7 @@ Class MySqlGateway
             DataTable = DataSet.Tables(CStr(TnFilter))
             Return DataTable
         Catch ex As Exception
-            Return DataTable
+            Throw
         End Try
     End Function
     Public Shared Function RowExists(ByVal field_where, ByVal conn) As Boolean
