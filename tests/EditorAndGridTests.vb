@@ -262,9 +262,14 @@ Public Class EditorAndGridTests
     End Function
 
     <Fact>
-    Public Sub SearchComboShowsItsPromptUntilFocused()
+    Public Sub SearchComboPromptAndTextBoxHintShowUntilFocusedAndKeepTextSetInCode()
         Dim box As New Selectors.SearchComboBox() With {.ShowPromptText = True, .PromptText = "city"}
         Using f = Host(box)
+            ' Text set in code over the prompt stays when the box is first entered.
+            box.Text = "Hankou"
+            Invoke(box, "OnGotFocus", EventArgs.Empty)
+            Assert.Equal("Hankou", box.Text)
+            box.Text = ""
             Invoke(box, "OnLostFocus", EventArgs.Empty)
             Assert.Equal("city", box.Text)
             Assert.Equal(Color.Silver, box.ForeColor)
@@ -275,6 +280,15 @@ Public Class EditorAndGridTests
             Invoke(box, "OnLostFocus", EventArgs.Empty)
             Invoke(box, "OnGotFocus", EventArgs.Empty)
             Assert.Equal("Wuhan", box.Text)
+        End Using
+        ' The same for the text box's hint, and its value reads as that text.
+        Dim input As New Inputs.MenuTextBox() With {.ShowHint = True, .HintText = "city"}
+        Using f = Host(input)
+            Assert.Equal("", input.ReadText())
+            input.Text = "Hankou"
+            Assert.Equal("Hankou", input.ReadText())
+            Invoke(input, "OnGotFocus", EventArgs.Empty)
+            Assert.Equal("Hankou", input.Text)
         End Using
     End Sub
 

@@ -204,8 +204,8 @@ Partial Friend Class MenuTextBox
     Public Function ReadText() As String
         ' While the hint is displayed, Text holds the hint, so callers should read the value
         ' through this method. It returns an empty string when the last focus loss left the box
-        ' empty and the box is not focused now.
-        If Not Me._hasInput And Not Me._isFocused And Me._showHint Then
+        ' empty, the box is not focused now and it shows the hint.
+        If Not Me._hasInput And Not Me._isFocused And Me._showHint And Me.Text = Me._hintText Then
             Return ""
         End If
         Return Me.Text
@@ -217,9 +217,9 @@ Partial Friend Class MenuTextBox
         ' is False.
         If Not Me._showHint Then Return
         If Me._hintReady Then
-            ' The box is cleared only when the last focus loss found it empty, so text the user
-            ' typed is not wiped on refocus.
-            If Not Me._hasInput Then
+            ' The box is cleared only when the last focus loss found it empty and it still shows the
+            ' hint, so text the user typed or code set is not wiped on focus.
+            If Not Me._hasInput AndAlso Me.Text = Me._hintText Then
                 Me.Text = ""
                 Me.ForeColor = Color.Black
             End If

@@ -165,11 +165,11 @@ Namespace Selectors
         ''' 文本框获得焦点.
         ''' </summary>
         Private Sub SearchComboBox_GotFocus(sender As Object, e As System.EventArgs) Handles Me.GotFocus
-            ' The hint is cleared on focus only when no user text was recorded at the last focus
-            ' loss, so real input is never wiped.
+            ' The hint is cleared on focus only while the box shows it and no user text was
+            ' recorded at the last focus loss, so real input or text set in code is never wiped.
             If Me.promptEnabled Then
                 If promptActive Then
-                    If Not hasUserText Then
+                    If Not hasUserText AndAlso Me.Text = Me.promptTextValue Then
                         Me.Text = ""
                         Me.ForeColor = Color.Black
                     End If
