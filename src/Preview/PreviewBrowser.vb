@@ -132,8 +132,9 @@ Class PreviewBrowser
                     Exit Sub
                 End If
                 ' The leading slash is dropped because Path.Combine would treat "/img/a.png" as
-                ' rooted and ignore rootFolder; "img/a.png" stays under it.
-                respot = Path.Combine(rootFolder, request.Url.AbsolutePath.Substring(1))
+                ' rooted and ignore rootFolder; "img/a.png" stays under it. The URL's escapes
+                ' ("%20") are undone, as the file's name holds the characters themselves.
+                respot = Path.Combine(rootFolder, Uri.UnescapeDataString(request.Url.AbsolutePath.Substring(1)))
                 Debug.WriteLine(String.Concat(StringTable.GetString(59530), respot))
                 ' Paths that resolve outside the root get the same 404 as missing files.
                 If Not IsInsideRoot(respot) OrElse Not File.Exists(respot) Then
