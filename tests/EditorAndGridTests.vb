@@ -263,12 +263,14 @@ Public Class EditorAndGridTests
 
     <Fact>
     Public Sub SearchComboPromptAndTextBoxHintShowUntilFocusedAndKeepTextSetInCode()
-        Dim box As New Selectors.SearchComboBox() With {.ShowPromptText = True, .PromptText = "city"}
+        Dim box As New Selectors.SearchComboBox() With {.ShowPromptText = True, .PromptText = "city", .Text = "Hankou"}
         Using f = Host(box)
-            ' Text set in code over the prompt stays when the box is first entered.
-            box.Text = "Hankou"
-            Invoke(box, "OnGotFocus", EventArgs.Empty)
+            ' Text set in code, before the box is shown or after, stays when the box is
+            ' first entered.
             Assert.Equal("Hankou", box.Text)
+            box.Text = "Hanyang"
+            Invoke(box, "OnGotFocus", EventArgs.Empty)
+            Assert.Equal("Hanyang", box.Text)
             box.Text = ""
             Invoke(box, "OnLostFocus", EventArgs.Empty)
             Assert.Equal("city", box.Text)

@@ -198,9 +198,9 @@ Namespace Selectors
 
         Private Sub SearchComboBox_HandleCreated(sender As Object, e As System.EventArgs) Handles Me.HandleCreated
             ' Shows the hint when the handle is created, so the box starts with it visible. With
-            ' an empty hint the text is kept and drawn in black.
+            ' an empty hint, or with text already set, the text is kept and drawn in black.
             If Me.promptEnabled Then
-                If Len(Me.promptTextValue) > 0 Then
+                If Len(Me.promptTextValue) > 0 And (Len(Me.Text) = 0 Or (Me.Text = Me.promptTextValue And Not hasUserText)) Then
                     Me.Text = Me.promptTextValue
                     Me.ForeColor = Color.Silver
                     promptActive = True
